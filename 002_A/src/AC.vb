@@ -20,11 +20,16 @@ Public Class AC
     Private _frameCount As Integer
 
     ''' <summary>
-    ''' Raw user32 SendMessage import, used below to send a fixed message to this control's own
-    ''' window handle.
+    ''' Managed stand-in for the user32 SendMessage call this control made to its own window. The
+    ''' one message sent is WM_HSCROLL (&amp;H114) with SB_LEFT (6), scrolling the tree back to its
+    ''' left edge; here the top visible node is brought into view, which scrolls its left edge in.
     ''' </summary>
-    <System.Runtime.InteropServices.DllImport("user32", EntryPoint:="SendMessage", CharSet:=System.Runtime.InteropServices.CharSet.Auto, SetLastError:=True)> _
     Public Shared Function M(ByVal hWnd As System.IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As System.IntPtr
+        Dim tree As TreeView = TryCast(Control.FromHandle(hWnd), TreeView)
+        If tree IsNot Nothing AndAlso wMsg = &H114 AndAlso wParam = 6 AndAlso tree.TopNode IsNot Nothing Then
+            tree.TopNode.EnsureVisible()
+        End If
+        Return System.IntPtr.Zero
     End Function
 
     ''' <summary>
@@ -56,13 +61,13 @@ Public Class AC
     ''' HideSelection False keeps the selected node highlighted when the control loses focus.
     ''' </summary>
     Private Sub ApplyDefaults()
-        Me.Anchor = LG.Z
+        Me.Anchor = LG.AllSides
         Me.Location = New System.Drawing.Point(0, 32)
         Me.Name = EM.C(10039)
         Me.Size = New System.Drawing.Size(300, 88)
         Me.Font = New Font(EM.C(6000), 10, FontStyle.Bold, GraphicsUnit.Point, CByte(177))
-        Me.BackColor = KG.M
-        Me.ForeColor = KG.N
+        Me.BackColor = KG.CodeViewTextBackColor
+        Me.ForeColor = KG.CodeViewFontAttributeColor
         FullRowSelect = True
         HotTracking = True
         HideSelection = False
@@ -138,7 +143,7 @@ Public Class AC
 
     ''' <summary>
     ''' A missing OH.SC attribute counts as enabled, and a disabled item appears only when
-    ''' GF.QB() returns True. Skipping returns before any OH.FB children are read, so the whole
+    ''' GF.GetIsTextFrameTypeVisible() returns True. Skipping returns before any OH.FB children are read, so the whole
     ''' subtree is dropped.
     ''' </summary>
     Private Sub AddTopNode(ByVal targetNodes As TreeNodeCollection, ByVal itemXml As XmlNode)
@@ -147,7 +152,7 @@ Public Class AC
 
         If Not isEnabled Then
 
-            ok = GF.QB()
+            ok = GF.GetIsTextFrameTypeVisible()
 
         End If
 
@@ -180,7 +185,7 @@ Public Class AC
         Dim ok As Boolean = True
 
         If Not isEnabled Then
-            ok = GF.QB()
+            ok = GF.GetIsTextFrameTypeVisible()
         End If
         If Not ok Then
             Return
@@ -217,7 +222,7 @@ Public Class AC
             CollapseAll()
         End If
 
-        Me.ForeColor = KG.N
+        Me.ForeColor = KG.CodeViewFontAttributeColor
         ' Only color nodes if visible on View.
         If (Me.N().Length > 0) Then
             Me.ColorNodes(Nodes)
@@ -249,7 +254,7 @@ Public Class AC
         Dim isActive As Boolean
         Dim settings As FG = FG.A
 
-        ensureVisible = YF.D.W()
+        ensureVisible = YF.D.UnknownRed()
 
         Dim item As DC
         Dim itemNode As OC
@@ -263,7 +268,7 @@ Public Class AC
             tagText = CStr(itemNode.Tag)
             item = settings.SE().PB(tagText, True)
 
-            isActive = YF.D.DB(tagText)
+            isActive = YF.D.Contains(tagText)
 
             If (isActive) Then
                 If (ensureVisible) Then
@@ -456,14 +461,14 @@ Public Class AC
     ''' </summary>
     Private Sub AC_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.EnabledChanged
         If Me.Enabled Then
-            Me.BackColor = KG.M
-            Me.ForeColor = KG.N
-            Me.SetNodesBackColor(Nodes, KG.M)
+            Me.BackColor = KG.CodeViewTextBackColor
+            Me.ForeColor = KG.CodeViewFontAttributeColor
+            Me.SetNodesBackColor(Nodes, KG.CodeViewTextBackColor)
         Else
 
-            Me.BackColor = KG.SB
-            Me.ForeColor = KG.RB
-            Me.SetNodesBackColor(Nodes, KG.SB)
+            Me.BackColor = KG.ControlFaceColor
+            Me.ForeColor = KG.MidGray
+            Me.SetNodesBackColor(Nodes, KG.ControlFaceColor)
 
         End If
     End Sub

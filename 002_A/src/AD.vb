@@ -12,10 +12,10 @@ Partial Public Class AD
     ''' Both getters read children created in Setup, so they need Setup to have run first.
     ''' </summary>
     Public Function GetHelp() As XmlNode
-        Return Me.mHelp.RB()
+        Return Me.mHelp.GetNodeMedia()
     End Function
     Public Function GetDetails() As XmlNode
-        Return Me.mDetails.DC()
+        Return Me.mDetails.GetNode()
     End Function
 
     Public Sub New()
@@ -30,7 +30,7 @@ Partial Public Class AD
     ''' PositionExpandButton without effect.
     ''' </summary>
     Private Sub InitializeMembers()
-        Me.BackColor = KG.IB
+        Me.BackColor = KG.DefaultAccentColor
         Me.mExpandButton = Nothing
 
 
@@ -59,7 +59,7 @@ Partial Public Class AD
     Private Sub CreateExpandButton()
         Me.mExpandButton = New ZC
 
-        Me.mExpandButton.BackColor = KG.GB
+        Me.mExpandButton.BackColor = KG.HeaderNavy
 
         ' Centres the button in the current width. Example: width 300 gives (300 - 90) \ 2 = 105.
         ' The 3x3 size is replaced by 90x34 through ZC's Resize handler.
@@ -90,13 +90,13 @@ Partial Public Class AD
     Private Sub CreateHelpControl(ByVal i_MyControlName As String, ByVal i_Help As XmlNode, ByVal i_size As Size)
 
         Me.mHelp = New GD
-        Me.mHelp.XB(i_MyControlName, i_Help, i_size)
+        Me.mHelp.BuildMedia(i_MyControlName, i_Help, i_size)
         Dim DistaceFrameToCtrl As Integer = QG.A
         ' Fills AD below the button strip with a QG.A margin on each side: the top is margin + 34,
         ' and the height is Height minus twice the margin minus 34. Details gets the same
         ' rectangle, so visibility alone decides which one shows.
         Me.mHelp.SetBounds(DistaceFrameToCtrl, DistaceFrameToCtrl + ZC.ImageHeight, Me.Width - 2 * DistaceFrameToCtrl, Me.Height - 2 * DistaceFrameToCtrl - ZC.ImageHeight)
-        Me.mHelp.Anchor = LG.Z
+        Me.mHelp.Anchor = LG.AllSides
         Me.mHelp.Name = EM.C(11953)
         Me.Controls.Add(Me.mHelp)
         Me.mHelp.Visible = False
@@ -107,11 +107,11 @@ Partial Public Class AD
 
         Me.mDetails = New HD
 
-        Me.mDetails.IC(i_MyControlDesc, EM.C(12000), i_DetDoc, i_Size)
+        Me.mDetails.SetFromElement(i_MyControlDesc, EM.C(12000), i_DetDoc, i_Size)
 
         Dim DistaceFrameToCtrl As Integer = QG.A
         Me.mDetails.SetBounds(DistaceFrameToCtrl, DistaceFrameToCtrl + ZC.ImageHeight, Me.Width - 2 * DistaceFrameToCtrl, Me.Height - 2 * DistaceFrameToCtrl - ZC.ImageHeight)
-        Me.mDetails.Anchor = LG.Z
+        Me.mDetails.Anchor = LG.AllSides
         Me.mDetails.Name = EM.C(11968)
         Me.Controls.Add(Me.mDetails)
         Me.mDetails.Visible = False

@@ -49,7 +49,7 @@ Public Class AE
     '************************************************************************************************
     Private Sub SetStyle()
 
-        Me.BackColor = KG.JB
+        Me.BackColor = KG.OutlineBlack
 
         myButtons = Nothing
     End Sub
@@ -188,7 +188,7 @@ Public Class AE
         ' fields set here.
         SetPaths(cmcFiles.KD() + ls_currentFile + "ar\")
         Dim NavAndSpObjNodes As XmlNodeList = OH.WI(ls_ModuleFilePath)
-        Dim tp_nodeKind As GF.FF = tp_mode.UJ().A
+        Dim tp_nodeKind As GF.FF = tp_mode.UJ()._Position
 
         Dim nodeTpDisplayScripNodes As XmlNodeList
         ' nodeTp0 supplies the button nodes and the scripts shared by all ZDs. The list from
@@ -253,7 +253,7 @@ Public Class AE
 
         my_Buttons.SetBounds(rect_Containerpos.X, rect_Containerpos.Y, rect_Containerpos.Width, rect_Containerpos.Height)
 
-        my_Buttons.Anchor = LG.U
+        my_Buttons.Anchor = LG.TopLeftRight
         my_Buttons.Name = description
         my_Buttons.HB()
 
@@ -316,7 +316,7 @@ Public Class AE
         new_pnl.CB(Me.NavButtontag, str_g_NavButtonText, str_g_NavButtonImage, Me.str_g_ButtonMouseOver)
 
         new_pnl.SetBounds(grid_offset, doneChoosingContent, nWidth, nHeight)
-        new_pnl.Anchor = LG.Z
+        new_pnl.Anchor = LG.AllSides
 
         new_pnl.Name = ""
         ' ShowOnePanel matches this id against the panel id sent by a button, and Y reports it

@@ -19,7 +19,7 @@ Public Class AF
 
 #Region " Methods "
     Private Sub InitializeControls()
-        Me.PD.Anchor = LG.U
+        Me.PD.Anchor = LG.TopLeftRight
         Dim vCurX As Integer
         Dim vCurWidth As Integer
         Dim vWide As Integer

@@ -85,13 +85,13 @@ Partial Class BF
         '
         'JB
         '
-        Me.JB.Location = New System.Drawing.Point(80, 280)
-        Me.JB.Visible = True
+        Me.buttonOK.Location = New System.Drawing.Point(80, 280)
+        Me.buttonOK.Visible = True
         '
         'KB
         '
-        Me.KB.Location = New System.Drawing.Point(216, 280)
-        Me.KB.Visible = True
+        Me.ButtonCancel.Location = New System.Drawing.Point(216, 280)
+        Me.ButtonCancel.Visible = True
         '
         'TabPageGeneral
         '
@@ -272,7 +272,7 @@ Partial Class BF
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(10, 27)
         Me.ClientSize = New System.Drawing.Size(490, 375)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.KB, Me.JB, Me.TabControl1})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.ButtonCancel, Me.buttonOK, Me.TabControl1})
         Me.Name = ""
         Me.Text = ""
         Me.TabPageGeneral.ResumeLayout(False)

@@ -4,7 +4,7 @@ Option Strict On
 
 ''' <summary>
 ''' Lets the user edit one text frame's settings. putDialogData copies a GF into the check boxes,
-''' colour radio buttons and placement combo, and the LB override reads them back into a new GF
+''' colour radio buttons and placement combo, and the myBtnClicked override reads them back into a new GF
 ''' stored in _newTextFrame. Every control change, and every accepted colour pick, sets _isCanceling
 ''' to True, and isCanceling reports that flag. The two colour buttons open a ColorDialog and keep
 ''' the chosen colours on myColByText. Initialize runs after InitializeComponent, so the result
@@ -27,7 +27,7 @@ Public Class BF
 #Region "Get Dialog Data"
 
     ''' <summary>
-    ''' Stays Nothing until LB runs. Each LB call replaces it with a new GF rather than changing the
+    ''' Stays Nothing until myBtnClicked runs. Each call replaces it with a new GF rather than changing the
     ''' object passed to putDialogData.
     ''' </summary>
     Public _newTextFrame As GF
@@ -50,7 +50,7 @@ Public Class BF
     ''' TextColor. Needs an item selected in cmbToolTips, as putDialogData leaves it. "Bottom" in
     ''' any case, with surrounding spaces, gives True, and anything else gives False.
     ''' </summary>
-    Protected Overrides Sub LB()
+    Protected Overrides Sub myBtnClicked()
         '--This function sets the new text frame details with the current
         '  values in the controls.
         Me._newTextFrame = New GF

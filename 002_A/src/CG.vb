@@ -45,7 +45,7 @@ Public Class CG
                 msgText = EM.C(9745) + GG.J() + EM.C(9740)
 
                 Dim msgForm As New AF
-                msgForm.RE(msgTitle, msgText)
+                msgForm.ShowMessage(msgTitle, msgText)
                 ' The dialog is widened to 600 and disposed as soon as ShowDialog returns; its
                 ' result is not used further.
                 msgForm.Width = 600
@@ -482,7 +482,7 @@ Public Class CG
                     msgText += EM.C(9740)
                     msgText += entryNode.OuterXml
                     msgForm = New AF
-                    msgForm.RE(msgTitle, msgText)
+                    msgForm.ShowMessage(msgTitle, msgText)
                     msgForm.ShowDialog()
                     msgForm.Dispose()
                 End If
@@ -517,7 +517,7 @@ Public Class CG
             errText = ex.ToString
 
             errForm = New AF
-            errForm.RE(errTitle, errText)
+            errForm.ShowMessage(errTitle, errText)
             errForm.ShowDialog()
             errForm.Dispose()
 

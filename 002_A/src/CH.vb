@@ -236,11 +236,11 @@ Public Class CH
     ''' </summary>
     Private Function RunLicenseDialog(ByVal dialogMode As XE) As Boolean
         Dim dialog As WE = New WE(Me)
-        dialog.VC = dialogMode
-        dialog.YC = True
+        dialog.stateToUse = dialogMode
+        dialog.openingFromSettings = True
 
         Cancelled = False
-        Dim accepted As Boolean = dialog.XD
+        Dim accepted As Boolean = dialog.ShowDialogEx
 
         If accepted Then
 

@@ -1,4 +1,5 @@
 Public MustInherit Class DC
+	Inherits abstractMediaItem
 	Implements System.IDisposable
 
 #Region " Enums "

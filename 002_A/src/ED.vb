@@ -185,7 +185,7 @@ Public Class ED
 		label.TextAlign = ContentAlignment.BottomCenter
 		Dim top As Integer = Me.firstItemTop + (index * Me.itemHeight)
 		label.SetBounds(labelLeft, top, columnWidth, controlHeight)
-		label.Anchor = LG.S
+		label.Anchor = LG.LeftRight
 		Me.Controls.Add(label)
 	End Sub
 
@@ -216,16 +216,16 @@ Public Class ED
 
 		Dim top As Integer = Me.firstItemTop + (index * Me.itemHeight)
 		label.SetBounds(checkBoxLeft, top, checkBoxWidth, controlHeight)
-		label.Anchor = LG.S
+		label.Anchor = LG.LeftRight
 		Me.Controls.Add(label)
 		AddHandler label.CheckedChanged, AddressOf OnOptionCheckedChanged
 	End Sub
 
 	''' <summary>
-	''' Reports the panel to a handler. It first sends the header text, then calls ED, then GD
-	''' with the description and current parameter order. After that it makes one al call per
-	''' checkbox, in Controls order, with its checked state, the program order and the
-	''' definition flag. Nothing happens if handler is null.
+	''' Reports the panel to a handler. It first sends the header text to SetSource, then calls
+	''' ClearDisplay, then ApplyCPK with the description and current parameter order. After that it
+	''' makes one ApplyAtomCluster call per checkbox, in Controls order, with its checked state, the
+	''' program order and the definition flag. Nothing happens if handler is null.
 	''' </summary>
 	Public Sub VB(ByVal definition As XmlNode, ByVal handler As HD)
 		If handler Is Nothing Then Return
@@ -236,9 +236,9 @@ Public Class ED
 		Dim attrs As XmlAttributeCollection = definition.Attributes
 		Dim headerText As String = OH.FI(attrs, OH.QG, "", False)
 		Dim desc As XmlNode = definition.SelectSingleNode(OH.IB)
-		handler.LC(headerText, True)
-		handler.ED(True, True)
-		handler.GD(desc, paramOrder)
+		handler.SetSource(headerText, True)
+		handler.ClearDisplay(True, True)
+		handler.ApplyCPK(desc, paramOrder)
 		Dim ctrl As Control
 		For Each ctrl In Me.Controls
 			' Labels and combo boxes fall through without a call; only checkboxes reach the
@@ -248,15 +248,15 @@ Public Class ED
 				Dim item As CheckBox = CType(ctrl, CheckBox)
 				Dim isChecked As Boolean = CheckState.Checked = item.CheckState
 				Dim node As XmlNode = CType(item.Tag, XmlNode)
-				handler.al(isChecked, node, programOrder, Me.NB())
+				handler.ApplyAtomCluster(isChecked, node, programOrder, Me.NB())
 			ElseIf TypeOf (ctrl) Is ComboBox Then
 			End If
 		Next
 	End Sub
 
 	''' <summary>
-	''' Hands the node of every unchecked option to the handler's JD, one call each, in Controls
-	''' order. Checked and indeterminate options are skipped.
+	''' Hands the node of every unchecked option to the handler's ResetAtomStyle, one call each, in
+	''' Controls order. Checked and indeterminate options are skipped.
 	''' </summary>
 	Public Sub WB(ByVal handler As HD)
 		If handler Is Nothing Then Return
@@ -267,20 +267,20 @@ Public Class ED
 				Dim unchecked As Boolean = CheckState.Unchecked = item.CheckState
 				If unchecked Then
 					Dim node As XmlNode = CType(item.Tag, XmlNode)
-					handler.JD(node)
+					handler.ResetAtomStyle(node)
 				End If
 			End If
 		Next
 	End Sub
 
 	''' <summary>
-	''' Calls KD first, then LD for each rule whose two option keys both belong to checked
-	''' checkboxes, and finally clears the selection of the handler's MB. With no rules loaded,
-	''' only KD and the clearing run.
+	''' Calls ClearDistances first, then ShowDistance for each rule whose two option keys both belong
+	''' to checked checkboxes, and finally clears the selection of the handler's myM. With no rules
+	''' loaded, only ClearDistances and the clearing run.
 	''' </summary>
 	Public Sub XB(ByVal handler As HD)
 		If handler Is Nothing Then Return
-		handler.KD()
+		handler.ClearDistances()
 		Dim firstKey As String
 		Dim secondKey As String
 		If ruleNodes IsNot Nothing Then
@@ -290,10 +290,10 @@ Public Class ED
 				secondKey = OH.FI(attrs, OH.AG, "", False)
 				' And does not short-circuit, so both keys are always looked up.
 				Dim bothChecked As Boolean = IsOptionChecked(firstKey) And IsOptionChecked(secondKey)
-				If bothChecked Then handler.LD(attrs, firstKey, secondKey)
+				If bothChecked Then handler.ShowDistance(attrs, firstKey, secondKey)
 			Next
 		End If
-		handler.MB.UnselectAll()
+		handler.myM.UnselectAll()
 	End Sub
 
 	''' <summary>

@@ -31,8 +31,8 @@ Public Class EE
     ''' </summary>
     Private m_IsUpdating As Boolean
 
-    Private Shared ss_LabelNormalColor As Color = KG.KB
-    Private Shared ss_LabelMouseOverColor As Color = KG.LB
+    Private Shared ss_LabelNormalColor As Color = KG.SelectionBaseColor
+    Private Shared ss_LabelMouseOverColor As Color = KG.SelectionColor
 
     Public Event IB As BE
 
@@ -61,7 +61,7 @@ Public Class EE
         InitializeImages()
 
         ' TB reads the same size later and replaces the font only if the size differs.
-        Dim labelFontSize As Single = GF.ZB(GF.DF.E)
+        Dim labelFontSize As Single = GF.GetFontSizeForDevice(GF.DF.vOffsets)
         Font = New System.Drawing.Font("", labelFontSize, System.Drawing.FontStyle.Regular)
 
         ImageList = Me.myImageList
@@ -189,7 +189,7 @@ Public Class EE
         ' call at once.
         If m_IsUpdating = True Then Exit Sub 'don't allow recursion
         m_IsUpdating = True
-        Dim labelFontSize As Single = GF.ZB(GF.DF.E)
+        Dim labelFontSize As Single = GF.GetFontSizeForDevice(GF.DF.vOffsets)
         'If the label font is already set to the font size, don't set it.
         If Me.Font.Size = labelFontSize Then
         Else

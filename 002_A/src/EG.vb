@@ -33,6 +33,11 @@ Friend Module EG
     ''' tracing and culture, run the start-up checks, and open the main window only if the licence
     ''' is valid. Each early step reports its own errors and carries on.
     ''' </summary>
+    <STAThread()>
+    Public Sub Main()
+        J()
+    End Sub
+
     <STAThread()> _
     Public Sub J()
         Dim traceListener As TextWriterTraceListener
@@ -50,7 +55,7 @@ Friend Module EG
             Dim msgTitle As String = EM.C(40596)
             msgText = EM.C(40651) + ex.ToString
             msgForm = New AF
-            msgForm.RE(msgTitle, msgText)
+            msgForm.ShowMessage(msgTitle, msgText)
             msgForm.ShowDialog()
             msgForm.Dispose()
         Catch ex As Exception
@@ -59,7 +64,7 @@ Friend Module EG
             Dim msgTitle As String = EM.C(40716)
             msgText = ex.ToString
             msgForm = New AF
-            msgForm.RE(msgTitle, msgText)
+            msgForm.ShowMessage(msgTitle, msgText)
             msgForm.ShowDialog()
             msgForm.Dispose()
         End Try
@@ -77,7 +82,7 @@ Friend Module EG
             Dim msgTitle As String = EM.C(40735)
             msgText = ex.ToString
             msgForm = New AF
-            msgForm.RE(msgTitle, msgText)
+            msgForm.ShowMessage(msgTitle, msgText)
             msgForm.ShowDialog()
             msgForm.Dispose()
         End Try
@@ -104,7 +109,7 @@ Friend Module EG
             Dim msgTitle As String = EM.C(40848)
             msgText = ex.ToString
             msgForm = New AF
-            msgForm.RE(msgTitle, msgText)
+            msgForm.ShowMessage(msgTitle, msgText)
             msgForm.ShowDialog()
             msgForm.Dispose()
         End Try
@@ -117,7 +122,7 @@ Friend Module EG
                 Return
             End If
 
-            If Not MG.O() Then
+            If Not MG.RunningOnUnsupportedWindowsVersion() Then
                 Return
             End If
 
@@ -138,7 +143,7 @@ Friend Module EG
             Dim msgTitle As String = EM.C(40873)
             msgText = ex.ToString
             msgForm = New AF
-            msgForm.RE(msgTitle, msgText)
+            msgForm.ShowMessage(msgTitle, msgText)
             msgForm.ShowDialog()
             msgForm.Dispose()
         End Try
@@ -158,7 +163,7 @@ Friend Module EG
                     Dim msgTitle As String = EM.C(40716)
                     msgText = ex.ToString
                     msgForm = New AF
-                    msgForm.RE(msgTitle, msgText)
+                    msgForm.ShowMessage(msgTitle, msgText)
                     msgForm.ShowDialog()
                     msgForm.Dispose()
                     Throw
@@ -172,7 +177,7 @@ Friend Module EG
                     Dim msgTitle As String = EM.C(40716)
                     msgText = ex.ToString
                     msgForm = New AF
-                    msgForm.RE(msgTitle, msgText)
+                    msgForm.ShowMessage(msgTitle, msgText)
                     msgForm.ShowDialog()
                     msgForm.Dispose()
                     Throw
@@ -225,7 +230,7 @@ Friend Module EG
                 If msgText IsNot Nothing Then
                     If msgText.Length > 0 Then
                         msgForm = New AF
-                        msgForm.RE(msgTitle, msgText)
+                        msgForm.ShowMessage(msgTitle, msgText)
                         msgForm.Width = 400
                         msgForm.ShowDialog()
                         msgForm.Dispose()

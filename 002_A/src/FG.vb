@@ -86,7 +86,7 @@ Public Class FG
     ''' Visit source handed to history, the bookmark dialog and the text pane. Search selections set
     ''' it to C and bookmark selections set it to D just before TF, then put it back to A.
     ''' </summary>
-    Private myVisitSource As TC.SC = TC.SC.A
+    Private myVisitSource As DatasetItem.ParentKind = DatasetItem.ParentKind.Table
 
     Private myViewSettings As GF
     Private myVoicePlayer As LD
@@ -159,7 +159,7 @@ Public Class FG
         Return myPopupArticle
     End Function
 
-    Public Function VE() As TC.SC
+    Public Function VE() As DatasetItem.ParentKind
         ' Visit source that the next recorded visit will carry.
         Return myVisitSource
     End Function
@@ -203,8 +203,8 @@ Public Class FG
 
         Me.myViewSettings = initGF
 
-        Me.BackColor = KG.A
-        Me.ForeColor = KG.I
+        Me.BackColor = KG.BorderGray
+        Me.ForeColor = KG.ThemePrimaryColor
 
         Dim vaPrimaryScreen As System.Drawing.Rectangle = System.Windows.Forms.Screen.PrimaryScreen.Bounds
         Dim vaWidth, vaHeight As Integer
@@ -219,9 +219,9 @@ Public Class FG
         Me.StartPosition = FormStartPosition.CenterScreen
         Me.MinimumSize = New Size(800, 580)
 
-        OG.AB(Me)
-        OG.BB(Me)
-        OG.CB(Me)
+        RibbonLook.mcSetup(Me)
+        RibbonLook.mcSetupButtons(Me)
+        RibbonLook.mcSetupSearch(Me)
 
         ' The resize grip shows the diagonal sizing cursor. Resize_MouseDown and Resize_MouseUp
         ' track the drag on it.
@@ -272,15 +272,15 @@ Public Class FG
 
         ' ************ Load cmd line bookmarks ***********
         Dim paramPrjName As String = Me.SE().W()
-        ' The name from the content's W is handed to the menu's IC.
-        Me.myMenu.IC(paramPrjName)
+        ' The name from the content's W is handed to the menu's AddChapterMenu.
+        Me.myMenu.AddChapterMenu(paramPrjName)
 
         Me.KeyPreview = True
 
         Me.Icon = cmcgRes2.mcGetResourceIcon(EM.C(31055))
 
-        ' Colour options write KG.N and KG.O, and the numeric option calls UJ().JB. It therefore
-        ' has to run after myViewSettings is assigned.
+        ' Colour options write KG.CodeViewFontAttributeColor and KG.MidlineColor, and the numeric
+        ' option calls UJ().SetTextFrameSize. It therefore has to run after myViewSettings is assigned.
         Me.ParseCommandLine()
 
         'NOTE: Needs to be done prior to InitVoice()
@@ -342,8 +342,9 @@ Public Class FG
     End Function
 
     ''' <summary>
-    ''' Scans every argument for three prefixed options: two colours that go to KG.N and KG.O, and
-    ''' one number that goes to the view settings' JB. ColorTranslator.FromHtml throws on colour
+    ''' Scans every argument for three prefixed options: two colours that go to
+    ''' KG.CodeViewFontAttributeColor and KG.MidlineColor, and one number that goes to the view
+    ''' settings' SetTextFrameSize. ColorTranslator.FromHtml throws on colour
     ''' text it cannot parse, and nothing here catches that, so the exception leaves InitForm.
     ''' </summary>
     Private Sub ParseCommandLine()
@@ -376,7 +377,7 @@ Public Class FG
                 If (argPatChrConverted.StartsWith(EM.C(13495))) Then
                     argPatChrConverted = EM.C(14799) & argPatChrWStr.Substring(EM.C(13495).Length)
                 End If
-                KG.N = System.Drawing.ColorTranslator.FromHtml(argPatChrConverted)
+                KG.CodeViewFontAttributeColor = System.Drawing.ColorTranslator.FromHtml(argPatChrConverted)
 
             ElseIf (vaArg.ToLower.StartsWith(EM.C(42332))) Then
                 argPatChrWStr = vaArg.Substring(EM.C(42365).Length)
@@ -386,7 +387,7 @@ Public Class FG
                     argPatChrConverted = EM.C(14799) & argPatChrWStr.Substring(EM.C(13495).Length)
                 End If
 
-                KG.O = System.Drawing.ColorTranslator.FromHtml(argPatChrConverted)
+                KG.MidlineColor = System.Drawing.ColorTranslator.FromHtml(argPatChrConverted)
 
             ElseIf (vaArg.ToLower.StartsWith(EM.C(42398))) Then
                 argPatChrWStr = vaArg.Substring(EM.C(42398).Length)
@@ -397,7 +398,7 @@ Public Class FG
                 Else
                     intArg = 1
                 End If
-                Me.UJ().JB(intArg)
+                Me.UJ().SetTextFrameSize(intArg)
             End If
         Next
     End Sub
@@ -417,8 +418,8 @@ Public Class FG
         Me.myMenu = New YB
         Me.myMenu.SetBounds(0, 0, 0, 0, System.Windows.Forms.BoundsSpecified.Location)
         Dim menuCtrl As System.Windows.Forms.Control = Me.myMenu
-        ' OG.S applies style C to the menu before it is added to the title area.
-        OG.S(menuCtrl, OG.NG.C)
+        ' RibbonLook.mcAssignImage applies Image1 to the menu before it is added to the title area.
+        RibbonLook.mcAssignImage(menuCtrl, RibbonLook.RibbonImage.Image1)
 
         Me.myAreaTitle.Controls.Add(Me.myMenu)
         ' The title label and picture both fill the title area, so the menu is brought to the
@@ -487,7 +488,7 @@ Public Class FG
         ' width that leaves 180 px, and the anchors keep the same margins as the pane resizes.
         vaWinTreeNavCtrl.SetBounds(vaLeft, vaTop, Me.myAreaMainL.Width - (vaLeft + vaRight), Me.myAreaMainL.Height - (vaTop + vaBottom))
 
-        vaWinTreeNavCtrl.BackColor = KG.E
+        vaWinTreeNavCtrl.BackColor = KG.PanelBlueGray
         vaWinTreeNavCtrl.BorderStyle = System.Windows.Forms.BorderStyle.None
 
         vaWinTreeNavCtrl.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
@@ -512,7 +513,7 @@ Public Class FG
         midx = 2
         ' A 2 px border on every side: a tab with HB 176 and IB 480 gives a 172 by 476 tree.
         Me.myCtrlTreeView.SetBounds(midx, midx, Me.myTabContents.HB - (2 * midx), Me.myTabContents.IB - (2 * midx))
-        Me.myCtrlTreeView.Anchor = LG.Z
+        Me.myCtrlTreeView.Anchor = LG.AllSides
         Me.myCtrlTreeView.BorderStyle = BorderStyle.None
 
         ' The tree starts with one plain root node carrying this caption.
@@ -521,7 +522,7 @@ Public Class FG
         Me.myTextPane = New QB
         midx = 2
         Me.myTextPane.SetBounds(midx, midx, Me.myTabDetails.HB - (2 * midx), Me.myTabDetails.IB - (2 * midx))
-        Me.myTextPane.Anchor = LG.Z
+        Me.myTextPane.Anchor = LG.AllSides
 
         myToolPane = New RB
         Dim asHrzMargin As Integer
@@ -532,7 +533,7 @@ Public Class FG
         ' tool pane.
         myToolPane.SetBounds(asHrzMargin, asVrtMargin, Me.myTabExtra.HB - (2 * asHrzMargin), Me.myTabExtra.IB - (2 * asVrtMargin))
 
-        myToolPane.Anchor = LG.Z
+        myToolPane.Anchor = LG.AllSides
 
         ' GB places each pane inside its tab; the tab captions were set earlier in AddTab.
         Me.myTabContents.GB(myCtrlTreeView)
@@ -634,7 +635,7 @@ Public Class FG
         YG.IB(articleName)
         Me.SetEditDirty(False)
 
-        Me.myAreaSplitter.NB(Me.UJ().D, True)
+        Me.myAreaSplitter.NB(Me.UJ().AutoExpand, True)
         ' Pass True to the tree's EB here; RefreshContents passes False after its own rebuild.
         Me.QE().EB(True)
 
@@ -699,7 +700,7 @@ Public Class FG
             End If
 
             news = New AF
-            news.RE(vaTitle, vaMessageBuf)
+            news.ShowMessage(vaTitle, vaMessageBuf)
             news.ShowDialog(FG.A)
             news.Dispose()
         End If
@@ -760,10 +761,10 @@ Public Class FG
 
     ''' <summary>
     ''' Raised when the splitter finishes moving. Its Z is stored in the view settings' D, the same
-    ''' value LF hands to the splitter's NB, and the layout is redone without OG.DB being skipped.
+    ''' value LF hands to the splitter's NB, and the layout is redone without RibbonLook.mcsetuptoolbar being skipped.
     ''' </summary>
     Private Sub Splitter_Done(ByVal dm As UB) Handles myAreaSplitter.W
-        Me.UJ().D = Me.myAreaSplitter.Z
+        Me.UJ().AutoExpand = Me.myAreaSplitter.Z
         Me.RJ(False)
     End Sub
 
@@ -1016,7 +1017,7 @@ Public Class FG
             Me.myTourDlg.Focus()
         End If
 
-        Dim currentArticleName As String = Global.A.YF.D.U
+        Dim currentArticleName As String = Global.A.YF.D.NotesUrl
         Me.myTourDlg.EB(currentArticleName)
 
     End Sub
@@ -1053,7 +1054,7 @@ Public Class FG
             If Me.myTourDlg.IsDisposed Then
                 'Continue/pass through
             Else
-                Dim currentArticleName As String = Global.A.YF.D.U
+                Dim currentArticleName As String = Global.A.YF.D.NotesUrl
                 Me.myTourDlg.EB(currentArticleName)
             End If
         End If
@@ -1064,14 +1065,14 @@ Public Class FG
     ''' visible history dialog is refreshed at once through BG.
     ''' </summary>
     Private Sub RecordHistory(ByVal articleCollection As DC, ByVal prevPage As Integer, ByVal newPage As Integer)
-        Dim visitSource As TC.SC
+        Dim visitSource As DatasetItem.ParentKind
 
         visitSource = Me.myVisitSource
         Me.myHistory.D(visitSource, articleCollection, prevPage, newPage)
 
         If (Not Me.myHistoryDlg Is Nothing) Then
             If Me.myHistoryDlg.Visible Then
-                Me.myHistoryDlg.BG()
+                Me.myHistoryDlg.ShowData()
             End If
         End If
 
@@ -1092,13 +1093,13 @@ Public Class FG
             Me.myHistoryDlg.ShowInTaskbar = False
 
             Me.myHistoryDlg.Owner = Me
-            Me.myHistoryDlg.CG()
+            Me.myHistoryDlg.myShowEnabling()
             Me.myHistoryDlg.Show()
 
         Else
             Me.myHistoryDlg.Focus()
         End If
-        Me.myHistoryDlg.BG()
+        Me.myHistoryDlg.ShowData()
     End Sub
 
     ''' <summary>
@@ -1106,19 +1107,19 @@ Public Class FG
     ''' restore the entry's page V and frame W before myNavigating is set, because XJ ignores writes
     ''' while it is True. TF then navigates without ShowArticle resetting that page.
     ''' </summary>
-    Private Sub HistoryDlg_Selected(ByVal selHist As TC) Handles myHistoryDlg.WF
+    Private Sub HistoryDlg_Selected(ByVal selHist As DatasetItem) Handles myHistoryDlg.PageSelected
         Dim selDocToGB As DC
 
-        Dim xlatPath As String = selHist.N
+        Dim xlatPath As String = selHist.Name
         selDocToGB = Me.myContent.PB(xlatPath, True)
         If (Not selDocToGB Is Nothing) Then
-            Me.XJ(selHist.V)
-            Me.ZJ(selHist.W)
+            Me.XJ(selHist.Length)
+            Me.ZJ(selHist.Scale)
 
             Me.myNavigating = True
-            Me.myVisitSource = TC.SC.A
+            Me.myVisitSource = DatasetItem.ParentKind.Table
             Me.TF(selDocToGB)
-            Me.myVisitSource = TC.SC.A
+            Me.myVisitSource = DatasetItem.ParentKind.Table
             Me.myNavigating = False
 
         End If
@@ -1141,7 +1142,7 @@ Public Class FG
     Private Sub RefreshBookmarkDlg(ByVal homeArticle As DC, ByVal prevPage As Integer, ByVal curPage As Integer)
         If (Me.myBookmarkDlg IsNot Nothing) Then
             If Me.myBookmarkDlg.Visible Then
-                Dim sourceType As TC.SC
+                Dim sourceType As DatasetItem.ParentKind
 
                 sourceType = Me.myVisitSource
                 Me.myBookmarkDlg.DG(sourceType, homeArticle, prevPage)
@@ -1213,7 +1214,7 @@ Public Class FG
         Me.RefreshBookmarkDlg(Me.VJ(), pg, npg)
     End Sub
 
-    Private Sub BookmarkDlg_Selected(ByVal selGraph As TC) Handles myBookmarkDlg.WF
+    Private Sub BookmarkDlg_Selected(ByVal selGraph As DatasetItem) Handles myBookmarkDlg.WF
         Me.NG(selGraph)
     End Sub
 
@@ -1222,19 +1223,19 @@ Public Class FG
     ''' W. The visit is tagged D, so history and panels can tell it came from a bookmark. The source
     ''' is reset to A afterwards.
     ''' </summary>
-    Public Sub NG(ByVal selGraph As TC)
+    Public Sub NG(ByVal selGraph As DatasetItem)
         Dim selDocToGB As DC
 
-        Dim xlatPath As String = selGraph.N
+        Dim xlatPath As String = selGraph.Name
         selDocToGB = Me.myContent.PB(xlatPath, True)
         If (Not selDocToGB Is Nothing) Then
-            Me.XJ(selGraph.V)
-            Me.ZJ(selGraph.W)
+            Me.XJ(selGraph.Length)
+            Me.ZJ(selGraph.Scale)
 
             Me.myNavigating = True
-            Me.myVisitSource = TC.SC.D
+            Me.myVisitSource = DatasetItem.ParentKind.Results
             Me.TF(selDocToGB)
-            Me.myVisitSource = TC.SC.A
+            Me.myVisitSource = DatasetItem.ParentKind.Table
             Me.myNavigating = False
 
         End If
@@ -1281,7 +1282,7 @@ Public Class FG
                 Dim vaIdResourceDlg As AF
 
                 vaIdResourceDlg = New AF
-                vaIdResourceDlg.RE(vaTitle, vaMessageBuf)
+                vaIdResourceDlg.ShowMessage(vaTitle, vaMessageBuf)
 
                 Dim vaDlgResult As DialogResult
 
@@ -1352,7 +1353,7 @@ Public Class FG
                     selDocToGB = Me.myContent.PB(selectedTextArticleDoc, True)
 
                     Me.myNavigating = True
-                    Me.myVisitSource = TC.SC.A
+                    Me.myVisitSource = DatasetItem.ParentKind.Table
 
                     Me.TF(selDocToGB)
                     Me.myNavigating = False
@@ -1494,7 +1495,7 @@ Public Class FG
         Me.ZJ(fourth)
 
         Me.myNavigating = True
-        Me.myVisitSource = TC.SC.A
+        Me.myVisitSource = DatasetItem.ParentKind.Table
 
         Me.TF(currentTarget)
         Me.myNavigating = False
@@ -1547,7 +1548,7 @@ Public Class FG
 
             doc = Me.VJ()
 
-            Dim app As String = MG.V
+            Dim app As String = MG.CompatibilityModeVersionText
             vaPageTitle = doc.RB()
             ' A page with an empty RB title falls back to its TB in upper case.
             If (vaPageTitle.Length = 0) Then
@@ -1569,7 +1570,7 @@ Public Class FG
             Dim msg As String = amErrMsg
 
             Dim f As AF = New AF
-            f.RE(title, msg)
+            f.ShowMessage(title, msg)
             f.ShowDialog()
             f.Dispose()
         End If
@@ -1579,6 +1580,9 @@ Public Class FG
 #End Region
 
     Private Sub UpdateHistoryPanel(ByVal homeArticle As DC, ByVal prevPage As Integer, ByVal curPage As Integer)
+        If (HB IsNot Nothing) Then
+            HB.D(homeArticle, prevPage, curPage)
+        End If
     End Sub
 
     ''' <summary>
@@ -1606,20 +1610,20 @@ Public Class FG
     ''' Same page-restoring navigation as a history selection, but the visit is tagged C as coming
     ''' from search.
     ''' </summary>
-    Private Sub SearchDlg_Selected(ByVal selTrace As TC) Handles mySearchDlg.WF
+    Private Sub SearchDlg_Selected(ByVal selTrace As DatasetItem) Handles mySearchDlg.WF
         Dim selDocToGB As DC
 
-        Dim xlatPath As String = selTrace.N
+        Dim xlatPath As String = selTrace.Name
         selDocToGB = Me.myContent.PB(xlatPath, True)
         If (Not selDocToGB Is Nothing) Then
-            Me.XJ(selTrace.V)
-            Me.ZJ(selTrace.W)
+            Me.XJ(selTrace.Length)
+            Me.ZJ(selTrace.Scale)
 
             Me.myNavigating = True
-            Me.myVisitSource = TC.SC.C
+            Me.myVisitSource = DatasetItem.ParentKind.Info
 
             Me.TF(selDocToGB)
-            Me.myVisitSource = TC.SC.A
+            Me.myVisitSource = DatasetItem.ParentKind.Table
             Me.myNavigating = False
 
         End If
@@ -1631,6 +1635,13 @@ Public Class FG
 
         ' The search settings path LD is handed to the extras object's O.
         Me.myExtras.O(searchParams)
+
+        ' The history panel (HB, list BG.A) takes its texts from the extras list AG.D, so it is
+        ' set up only when that list was loaded.
+        If (AG.D IsNot Nothing) Then
+            BG.A = New DatasetItemCollection
+            Me.HB = New BG
+        End If
 
     End Sub
 
@@ -1650,21 +1661,21 @@ Public Class FG
     ''' Public version of the selection handlers for a TC entry: page and frame are restored, the
     ''' visit is tagged A, and a beep follows a successful jump.
     ''' </summary>
-    Public Sub AH(ByVal selTrace As TC)
+    Public Sub AH(ByVal selTrace As DatasetItem)
         Dim selDocToGB As DC
 
-        Dim xlatPath As String = selTrace.N
+        Dim xlatPath As String = selTrace.Name
         selDocToGB = Me.myContent.PB(xlatPath, True)
         If (Not selDocToGB Is Nothing) Then
-            Me.XJ(selTrace.V)
-            Me.ZJ(selTrace.W)
+            Me.XJ(selTrace.Length)
+            Me.ZJ(selTrace.Scale)
 
             Me.myNavigating = True
-            Me.myVisitSource = TC.SC.A
+            Me.myVisitSource = DatasetItem.ParentKind.Table
 
             Me.TF(selDocToGB)
 
-            Me.myVisitSource = TC.SC.A
+            Me.myVisitSource = DatasetItem.ParentKind.Table
             Me.myNavigating = False
             'NOTE: Audible beep will do
             Beep()
@@ -1709,7 +1720,7 @@ Public Class FG
     Private Sub PlayVoice(ByVal selectedArticle As DC, ByVal prevPage As Integer, ByVal curPage As Integer)
 
         If (UG.S AndAlso (Not myVoicePlayer Is Nothing)) Then
-            myVoicePlayer.AB(selectedArticle, prevPage, curPage)
+            myVoicePlayer.mcPlayMedia(selectedArticle, prevPage, curPage)
         End If
 
     End Sub
@@ -1718,14 +1729,14 @@ Public Class FG
 
         If (UG.S) Then
             If (Not myVoicePlayer Is Nothing) Then
-                myVoicePlayer.Y()
+                myVoicePlayer.mcStop()
             End If
         End If
 
     End Sub
 
     ''' <summary>
-    ''' Passes the current article, page YJ and frame AK to the player's W along with CB.
+    ''' Passes the current article, page YJ and frame AK to the player's mcPlay along with CB.
     ''' </summary>
     Private Sub LoadVoice(ByVal CB As Boolean)
 
@@ -1735,35 +1746,35 @@ Public Class FG
             Dim prevPage As Integer
 
             prevPage = Me.AK(Me.VJ())
-            myVoicePlayer.W(Me.VJ(), selArticlePage, prevPage, CB)
+            myVoicePlayer.mcPlay(Me.VJ(), selArticlePage, prevPage, CB)
 
         End If
 
     End Sub
 
     ''' <summary>
-    ''' Each tick asks the player for its page C. When D reports that page, both timers stop and O
-    ''' is called for it. The page is stored in myVoicePage whether or not it finished.
+    ''' Each tick asks the player for its state (mcIntReturn). When isPropCopied reports it finished,
+    ''' both timers stop and mcGetEmbededErrorNumber reports its error, if any. The page is stored in myVoicePage whether or not it finished.
     ''' </summary>
     Private Sub VoiceTimer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles myVoiceByOggTimer1.Tick
         If (UG.S) Then
-            Dim thePage As Integer = myVoicePlayer.C()
-            If (myVoicePlayer.D(thePage)) Then
+            Dim thePage As Integer = myVoicePlayer.mcIntReturn()
+            If (myVoicePlayer.isPropCopied(thePage)) Then
                 myVoiceByOggTimer1.Enabled = False
                 Me.myVoiceByOggTimer3.Enabled = False
-                myVoicePlayer.O(thePage)
+                myVoicePlayer.mcGetEmbededErrorNumber(thePage)
             End If
             Me.myVoicePage = thePage
         End If
     End Sub
 
     ''' <summary>
-    ''' Polls the player's A flag every 99 ms, and once it is set calls M and stops only this timer.
+    ''' Polls the player's canPlay every 99 ms, and once it is set calls mcResume and stops only this timer.
     ''' </summary>
     Private Sub VoiceTimer3_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles myVoiceByOggTimer3.Tick
         If (UG.S) Then
-            If (myVoicePlayer.A) Then
-                myVoicePlayer.M()
+            If (myVoicePlayer.canPlay) Then
+                myVoicePlayer.mcResume()
                 Me.myVoiceByOggTimer3.Enabled = False
             End If
 
@@ -1815,7 +1826,7 @@ Public Class FG
     Private Sub RefreshTextPane(ByVal homePg As DC, ByVal prevPage As Integer, ByVal curPage As Integer)
 
         If (Not Me.myTextPane Is Nothing) Then
-            Dim visitSource As TC.SC
+            Dim visitSource As DatasetItem.ParentKind
 
             visitSource = Me.myVisitSource
 
@@ -1908,7 +1919,7 @@ Public Class FG
 
         If (Not Me.myHistoryDlg Is Nothing) Then
             If Me.myHistoryDlg.Visible() Then
-                Me.myHistoryDlg.CG()
+                Me.myHistoryDlg.myShowEnabling()
             End If
         End If
 
@@ -1951,8 +1962,8 @@ Public Class FG
     End Sub
 
     ''' <summary>
-    ''' Builds a version report and hands it to cmcFiles.VC. The report carries app version MG.V,
-    ''' path MG.U, a status text chosen from ip, an id string and a flag text set when UG.S is True.
+    ''' Builds a version report and hands it to cmcFiles.VC. The report carries app version MG.CompatibilityModeVersionText,
+    ''' path MG.CurrentVersion, a status text chosen from ip, an id string and a flag text set when UG.S is True.
     ''' </summary>
     Private Sub ReportVersion(ByVal ip As UG.TG)
         Dim prdrlNum As Integer
@@ -1967,8 +1978,8 @@ Public Class FG
         Dim oth As String
         Dim releaseDate As String
         Dim doc1 As String = EM.C(43719)
-        Dim desktopPageVersion As String = MG.V
-        Dim styleDesktopPageDirectory As String = MG.U
+        Dim desktopPageVersion As String = MG.CompatibilityModeVersionText
+        Dim styleDesktopPageDirectory As String = MG.CurrentVersion
 
         pgRevId = UG.S
 
@@ -2185,20 +2196,20 @@ Public Class FG
     End Sub
 
     ''' <summary>
-    ''' Applies font changes only on OK, when BC or CC reports a change and AC returns settings. BC
-    ''' is then passed on to the viewer through QJ.
+    ''' Applies font changes only on OK, when mdlgFs_FontChanged or mdlgFs_ColorChanged reports a
+    ''' change and mdlgFs_Result returns settings. mdlgFs_FontChanged is then passed on through QJ.
     ''' </summary>
     Public Sub HI()
-        Dim dlgFonts As JF = New JF
-        Dim fontSettings As KF = Me.UJ().WB()
+        Dim dlgFonts As dlgSampleMultiple = New dlgSampleMultiple
+        Dim fontSettings As KF = Me.UJ().getTextFrameFormatSettings()
 
-        dlgFonts.FC(fontSettings)
+        dlgFonts.mdlgIni_SearchOptionSample(fontSettings)
         If (dlgFonts.ShowDialog(Me) = DialogResult.OK) Then
-            If (dlgFonts.BC() Or dlgFonts.CC()) Then
-                fontSettings = dlgFonts.AC()
+            If (dlgFonts.mdlgFs_FontChanged() Or dlgFonts.mdlgFs_ColorChanged()) Then
+                fontSettings = dlgFonts.mdlgFs_Result()
                 If (fontSettings IsNot Nothing) Then
-                    Me.UJ().XB(fontSettings)
-                    Me.QJ(dlgFonts.BC())
+                    Me.UJ().setTextFrameFormatSettings(fontSettings)
+                    Me.QJ(dlgFonts.mdlgFs_FontChanged())
                 End If
             End If
         End If
@@ -2207,17 +2218,17 @@ Public Class FG
 
     ''' <summary>
     ''' On OK a non-Nothing result replaces myViewSettings. It is pushed to the viewer and notebook
-    ''' only when IC reports that this is needed.
+    ''' only when isCanceling reports that this is needed.
     ''' </summary>
     Private Sub BtnTools_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles myBtnTitleTools.Click
         Dim dlgTools As BF = New BF
 
-        dlgTools.KC(Me.myViewSettings)
+        dlgTools.putDialogData(Me.myViewSettings)
         If (dlgTools.ShowDialog(Me) = DialogResult.OK) Then
-            Dim newSettings As GF = dlgTools.E
+            Dim newSettings As GF = dlgTools._newTextFrame
             If (newSettings IsNot Nothing) Then
                 Me.myViewSettings = newSettings
-                If (dlgTools.IC()) Then
+                If (dlgTools.isCanceling()) Then
                     Me.JI()
                 End If
             End If
@@ -2235,31 +2246,32 @@ Public Class FG
     End Sub
 
     ''' <summary>
-    ''' Resets the settings through FB and lets KG.LC read them before they are reapplied.
+    ''' Resets the settings through setDefaults and lets KG.ApplyColorTheme read them before they
+    ''' are reapplied.
     ''' </summary>
     Public Sub KI()
-        Me.myViewSettings.FB()
-        KG.LC(Me.myViewSettings)
+        Me.myViewSettings.setDefaults()
+        KG.ApplyColorTheme(Me.myViewSettings)
         Me.JI()
     End Sub
 
     Public Sub LI(ByVal value As Integer)
-        Me.myViewSettings.JB(value)
+        Me.myViewSettings.SetTextFrameSize(value)
         Me.JI()
     End Sub
 
     Public Sub MI()
-        Me.myViewSettings.KB()
+        Me.myViewSettings.ToggleIsSeries()
         Me.JI()
     End Sub
 
     Public Sub NI()
-        Me.myViewSettings.LB()
+        Me.myViewSettings.ClearIsSeries()
         Me.JI()
     End Sub
 
     Private Sub ResetViewSettings()
-        Global.A.GF.PB()
+        Global.A.GF.ToggleIsTextFrameTypeVisible()
         Me.RefreshPage()
     End Sub
 
@@ -2318,7 +2330,7 @@ Public Class FG
     ''' frame.
     ''' </summary>
     Private Sub BtnVoice_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles myBtnToolbarVoice.Click
-        Global.A.GF.IB()
+        Global.A.GF.ToggleIsDateStampPt()
 
         Dim curPage As Integer = Me.YJ()
         Dim newPage As Integer = Me.AK(Me.VJ())
@@ -2429,7 +2441,7 @@ Public Class FG
     ''' Dispatches menu commands. Commands that set noURL to False end with a message box naming the
     ''' command and p1. That covers cmdViewWinSearch and any command not listed.
     ''' </summary>
-    Private Sub Menu_Command(ByVal cmd As YB.mceCommands, ByVal p1 As String) Handles myMenu.FC
+    Private Sub Menu_Command(ByVal cmd As YB.mceCommands, ByVal p1 As String) Handles myMenu.mnuCommand
         Dim noURL As Boolean = True
         Dim method As String
         Select Case cmd
@@ -2464,29 +2476,29 @@ Public Class FG
             Case YB.mceCommands.cmdViewPageTitleChk
 
                 ' Each view checkbox inverts one view setting and calls RJ(True). That reapplies
-                ' the layout without OG.DB. EK reads the same four flags back as bits.
-                UJ().I = Not UJ().I
+                ' the layout without RibbonLook.mcsetuptoolbar. EK reads the same four flags back as bits.
+                UJ().ShowPageTitle = Not UJ().ShowPageTitle
                 Me.RJ(True)
 
             Case YB.mceCommands.cmdViewPageTextChk
 
-                UJ().J = Not UJ().J
+                UJ().ShowPageText = Not UJ().ShowPageText
                 Me.RJ(True)
 
             Case YB.mceCommands.cmdViewPagePathChk
 
-                UJ().M = Not UJ().M
+                UJ().ShowPagePath = Not UJ().ShowPagePath
                 Me.RJ(True)
 
             Case YB.mceCommands.cmdViewNodeChapterChk
 
-                UJ().N = Not UJ().N
+                UJ().AutoExpandPageNumber = Not UJ().AutoExpandPageNumber
                 Me.RJ(True)
 
             Case YB.mceCommands.cmdViewPaneNavigationChk
 
                 ' The flag is inverted before the splitter's MB runs, so MB sees the new value.
-                UJ().D = Not UJ().D
+                UJ().AutoExpand = Not UJ().AutoExpand
                 Me.myAreaSplitter.MB()
 
             Case YB.mceCommands.cmdViewBookmarkTourChk
@@ -2539,7 +2551,7 @@ Public Class FG
                 Dim cmnd0 As String = cmcFiles.DB
                 cmcFiles.UC(cmcFiles.HD & cmnd0)
 
-            Case YB.mceCommands.cmdHelpAckAccelrys
+            Case YB.mceCommands.cmdHelpAckSeltezo
                 Dim cmnd0 As String = cmcFiles.EB
                 cmcFiles.UC(cmcFiles.HD & cmnd0)
 
@@ -2574,11 +2586,11 @@ Public Class FG
                 Me.HI()
 
             Case YB.mceCommands.cmdOptPageIdChk
-                UJ().E = Not UJ().E
+                UJ().Visible = Not UJ().Visible
                 Me.RJ(True)
 
             Case YB.mceCommands.cmdOptPageGlossaryChk
-                UJ().O = Not UJ().O
+                UJ().ShowPageDimensions = Not UJ().ShowPageDimensions
                 Me.RJ(True)
 
             Case Else
@@ -2889,7 +2901,7 @@ Public Class FG
     ''' Ends a title drag. The last outline is drawn once more, which erases it because reversible
     ''' frames invert the screen. The form then moves to the outline's corner.
     ''' </summary>
-    Private Sub Title_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myTitleTextLbl.MouseUp, myTitleTextPic.MouseUp, myAreaTitle.MouseUp
+    Private Sub Title_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myTitleTextLbl.MouseUp, myTitleTextPic.MouseUp, myAreaTitle.MouseUp, MyBase.MouseUp
         Me.myDragging = False
 
         ControlPaint.DrawReversibleFrame(Me.myDragFrame, Me.BackColor, FrameStyle.Thick)
@@ -2898,7 +2910,7 @@ Public Class FG
 
     End Sub
 
-    Private Sub Title_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myTitleTextLbl.MouseMove, myTitleTextPic.MouseMove, myAreaTitle.MouseMove
+    Private Sub Title_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myTitleTextLbl.MouseMove, myTitleTextPic.MouseMove, myAreaTitle.MouseMove, MyBase.MouseMove
         If Me.myDragging Then
             ControlPaint.DrawReversibleFrame(Me.myDragFrame, Me.BackColor, FrameStyle.Thick)
             ' The outline follows the cursor's offset from the press point. Pressing at (100, 10)
@@ -2913,7 +2925,7 @@ Public Class FG
     ''' Starts a title drag at the form's current bounds and draws the first outline, which
     ''' MouseMove and MouseUp later erase.
     ''' </summary>
-    Private Sub Title_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myTitleTextLbl.MouseDown, myTitleTextPic.MouseDown, myAreaTitle.MouseDown
+    Private Sub Title_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myTitleTextLbl.MouseDown, myTitleTextPic.MouseDown, myAreaTitle.MouseDown, MyBase.MouseDown
         Me.myDragging = True
 
         Me.myDragStart = New System.Drawing.Point(e.X, e.Y)
@@ -2929,7 +2941,7 @@ Public Class FG
     Private Sub Resize_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myBtnFrmResize.MouseMove
         If Me.myResizing Then
             ControlPaint.DrawReversibleFrame(Me.myDragFrame, Me.BackColor, FrameStyle.Thick)
-            Me.myDragFrame = New Rectangle((e.X - Me.myDragStart.X) + Me.Left, (e.Y - Me.myDragStart.Y) + Me.Top, Me.Width, Me.Height)
+            Me.myDragFrame = New Rectangle(Me.Left, Me.Top, Me.Width + (e.X - Me.myDragStart.X), Me.Height + (e.Y - Me.myDragStart.Y))
             ControlPaint.DrawReversibleFrame(Me.myDragFrame, Me.BackColor, FrameStyle.Thick)
         End If
     End Sub
@@ -2966,14 +2978,14 @@ Public Class FG
 
     ''' <summary>
     ''' Picks the layout class for the viewer's current width, then lets the viewer apply it through
-    ''' IB. OG.DB runs only when prevMCB is False.
+    ''' IB. RibbonLook.mcsetuptoolbar runs only when prevMCB is False.
     ''' </summary>
     Public Sub RJ(ByVal prevMCB As Boolean)
 
         Dim reload As Boolean = Me.UpdateLayout(Me.myAreaMainR.Width)
         Me.myAreaMainR.IB(prevMCB)
         If (prevMCB = False) Then
-            OG.DB(Me, False)
+            RibbonLook.mcsetuptoolbar(Me, False)
         End If
 
     End Sub
@@ -2994,12 +3006,12 @@ Public Class FG
 
         Select Case ip
             Case Is < 600
-                reload = viewSettings.YB(Global.A.GF.CF.A)
+                reload = viewSettings.SetLevel(Global.A.GF.CF.PageDefaults)
 
             Case 600 To 1000
-                reload = viewSettings.YB(Global.A.GF.CF.C)
+                reload = viewSettings.SetLevel(Global.A.GF.CF.SiteDefaults)
             Case Else
-                reload = viewSettings.YB(Global.A.GF.CF.D)
+                reload = viewSettings.SetLevel(Global.A.GF.CF.Output)
         End Select
 
         Return reload
@@ -3126,7 +3138,7 @@ Public Class FG
 
         result = New BitArray(4, False)
 
-        result.[Set](0, Me.UJ().D)
+        result.[Set](0, Me.UJ().AutoExpand)
         result.[Set](1, Me.myTabContents.JB)
         result.[Set](2, Me.myTabDetails.JB)
         result.[Set](3, Me.myTabExtra.JB)
@@ -3143,10 +3155,10 @@ Public Class FG
 
         result = New BitArray(4, False)
 
-        result.[Set](0, Me.UJ().I)
-        result.[Set](1, Me.UJ().J)
-        result.[Set](2, Me.UJ().M)
-        result.[Set](3, Me.UJ().N)
+        result.[Set](0, Me.UJ().ShowPageTitle)
+        result.[Set](1, Me.UJ().ShowPageText)
+        result.[Set](2, Me.UJ().ShowPagePath)
+        result.[Set](3, Me.UJ().AutoExpandPageNumber)
 
         Return result
     End Function
@@ -3190,7 +3202,7 @@ Public Class FG
     ''' <summary>
     ''' Called from Dispose before the component container is disposed. It shuts down history,
     ''' bookmarks, search, extras, HB, content and notebook, and sets their fields to Nothing. It
-    ''' finishes with OG.FB on both main areas. Afterwards GB is Nothing and TJ reports mode A.
+    ''' finishes with RibbonLook.mcRemoveCorners on both main areas. Afterwards GB is Nothing and TJ reports mode A.
     ''' </summary>
     Public Sub KK()
         Me.myHistory.E()
@@ -3219,9 +3231,9 @@ Public Class FG
         myNotebook = Nothing
 
         Dim ctrl As System.Windows.Forms.Control = Me.myAreaMainL
-        OG.FB(ctrl)
+        RibbonLook.mcRemoveCorners(ctrl)
         ctrl = Me.myAreaMainR
-        OG.FB(ctrl)
+        RibbonLook.mcRemoveCorners(ctrl)
 
     End Sub
 

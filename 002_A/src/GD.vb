@@ -50,12 +50,12 @@ Public Class GD : Inherits UserControl
     Private captionMarginBottom As Integer = 10
     Private captionMarginRight As Integer = 10
     ''' <summary>
-    ''' Passed to MG.D to place the player inside this control, only when contentSize is not empty.
+    ''' Passed to MG.GetAlignedLocation to place the player inside this control, only when contentSize is not empty.
     ''' </summary>
     Private contentAlign As ContentAlignment
     ''' <summary>
     ''' An empty Size (0,0) makes Update2Align fill the control minus the QG.A margin; any other
-    ''' value goes to MG.E with the control size to get the player size.
+    ''' value goes to MG.ScaleToFit with the control size to get the player size.
     ''' </summary>
     Private contentSize As Size
     ''' <summary>
@@ -150,11 +150,11 @@ Public Class GD : Inherits UserControl
         Dim nMargin As Integer
 
         With Me
-            myLinkLbl.BackColor = KG.NB
-            myLinkLbl.DisabledLinkColor = KG.OB
-            myLinkLbl.LinkColor = KG.PB
-            myLinkLbl.VisitedLinkColor = KG.QB
-            .BackColor = KG.IB
+            myLinkLbl.BackColor = KG.DimTextColor
+            myLinkLbl.DisabledLinkColor = KG.MarkerBlue
+            myLinkLbl.LinkColor = KG.LightGrayBack
+            myLinkLbl.VisitedLinkColor = KG.NeutralSilver
+            .BackColor = KG.DefaultAccentColor
         End With
 
         ' A load failure is shown in a message box and not rethrown, so construction continues
@@ -205,7 +205,7 @@ Public Class GD : Inherits UserControl
     ''' <summary>
     ''' nodeMedia must not be Nothing, since its Attributes are read without a check. The movie is
     ''' loaded before the loop, caption and size state is applied; hostSize later drives the player
-    ''' size through MG.E.
+    ''' size through MG.ScaleToFit.
     ''' </summary>
     Public Sub BuildMedia( _
     ByVal mediaId As String, _
@@ -226,7 +226,7 @@ Public Class GD : Inherits UserControl
         ' fxLoop is read with a default of True and passed through GF.MB; the result drives
         ' caption visibility, while looping comes from xmlPlayLoop.
         fxLoop = OH.EI(nodeAttrs, OH.UD, True)
-        fxLoop = GF.MB(fxLoop)
+        fxLoop = GF.ToggleShowSeriesNumbers(fxLoop)
         xmlPlayLoop = OH.EI(nodeAttrs, OH.YD, False)
 
         ' align
@@ -295,8 +295,8 @@ Public Class GD : Inherits UserControl
         Me.nodeMedia = Nothing
         Dim fxLoop As Boolean = False
 
-        ' Caption visibility here comes from GF.MB(False).
-        fxLoop = GF.MB(fxLoop)
+        ' Caption visibility here comes from GF.ToggleShowSeriesNumbers(False).
+        fxLoop = GF.ToggleShowSeriesNumbers(fxLoop)
 
         alignment = ContentAlignment.MiddleCenter
 
@@ -350,16 +350,16 @@ Public Class GD : Inherits UserControl
             myF1_inBox.SetBounds(nMargin, nMargin, Me.Width - (2 * nMargin), Me.Height - (2 * nMargin))
 
         Else
-            ' Only rectContainer.Size reaches MG.E and MG.D, so capPos is used directly as a
+            ' Only rectContainer.Size reaches MG.ScaleToFit and MG.GetAlignedLocation, so capPos is used directly as a
             ' position inside this control.
             Dim rectContainer As Rectangle = New Rectangle(Me.Location, Me.Size)
 
             Dim capPos As Point
             Dim clientSize As Size
 
-            clientSize = MG.E(contentSize, _
+            clientSize = MG.ScaleToFit(contentSize, _
                 rectContainer.Size)
-            capPos = MG.D(clientSize, rectContainer.Size, Me.contentAlign)
+            capPos = MG.GetAlignedLocation(clientSize, rectContainer.Size, Me.contentAlign)
 
 
             myF1_inBox.SetBounds(capPos.X, capPos.Y, clientSize.Width, clientSize.Height)

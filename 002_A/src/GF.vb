@@ -79,7 +79,7 @@ Public Class GF
         setDefaults()
     End Sub
 
-    Private Sub setDefaults()
+    Public Sub setDefaults()
 
         'Set these default values
         Me.ShowPageDimensions = True
@@ -143,8 +143,8 @@ Public Class GF
     ''' </summary>
     Public Function getTextFrameFormatSettings() As KF
 
-        Dim aColor As Drawing.Color = KG.ZB()
-        Dim bColor As Drawing.Color = KG.BC()
+        Dim aColor As Drawing.Color = KG.CODE_view_text_bg_Color()
+        Dim bColor As Drawing.Color = KG.CODE_view_text_fontattr_Color()
 
         Dim retval As New KF(
           GetTextFrameFontName(),
@@ -161,13 +161,13 @@ Public Class GF
 
     ''' <summary>
     ''' The font setters are shared, so unpacking one KF changes the font for all frames. The whole
-    ''' object is then handed to KG.HC.
+    ''' object is then handed to KG.SET_Color_Setting.
     ''' </summary>
     Public Sub setTextFrameFormatSettings(ByVal theFrameSettings As KF)
         'unpack the frame settings object "theFrameSettings" (KF)
-        SetTextFrameFontName(theFrameSettings.M())
-        SetTextFrameFontSize(theFrameSettings.N())
-        KG.HC(theFrameSettings)
+        SetTextFrameFontName(theFrameSettings.mcpNameId())
+        SetTextFrameFontSize(theFrameSettings.mcpSizeId())
+        KG.SET_Color_Setting(theFrameSettings)
     End Sub
 
     ''' <summary>

@@ -91,9 +91,9 @@ Public Class GH
         Dim label1 As String = ""
         Dim label2 As String = ""
         Dim label3 As String = ""
-        ' The glyph from MG.V() goes into m_Glyph, and RowEnd writes it once at the end of
+        ' The glyph from MG.CompatibilityModeVersionText() goes into m_Glyph, and RowEnd writes it once at the end of
         ' every row.
-        Dim glyph As String = MG.V()
+        Dim glyph As String = MG.CompatibilityModeVersionText()
 
         ' m_IsGroup picks the source collection, BG.A or YF.D. GetItem reads the same flag, so
         ' m_Count and the items it returns always come from one collection. All of these
@@ -102,10 +102,10 @@ Public Class GH
         m_IsGroup = dialog.O
         If m_IsGroup Then
             m_Count = BG.A.Count
-            m_Face = BG.A.U()
+            m_Face = BG.A.NotesUrl()
         Else
             m_Count = YF.D.Count
-            m_Face = YF.D.U()
+            m_Face = YF.D.NotesUrl()
         End If
         m_Glyph = glyph
         ' These two flags pick one of two style strings in BoxHtml and InfoRow. m_ShowSideInfo
@@ -141,13 +141,13 @@ Public Class GH
     ''' </summary>
     ''' <param name="index">The index value of the input collection.</param>
     ''' <returns>The value from the input collection.</returns>
-    Private Shared Function GetItem(ByVal index As Integer) As TC
+    Private Shared Function GetItem(ByVal index As Integer) As DatasetItem
         ' The index goes straight to CB with no range check. Callers decide whether a slot is
         ' real by comparing the index with m_Count.
         If m_IsGroup Then
-            Return BG.A.CB(index)
+            Return BG.A.ItemT(index)
         End If
-        Return YF.D.CB(index)
+        Return YF.D.ItemT(index)
     End Function
 
     ''' <summary>
@@ -328,13 +328,13 @@ Public Class GH
     ''' Loads the settings for the print.
     ''' </summary>
     Private Shared Sub LoadSettings()
-        ' Each setting comes from MG.W with two EM.C arguments and is kept in a shared field
+        ' Each setting comes from MG.GetAppSetting with two EM.C arguments and is kept in a shared field
         ' for every box. m_Width and m_Height are later passed through CInt in SideInfo, so
         ' they must hold integer text, or CInt throws InvalidCastException.
-        m_Prefix = MG.W(EM.C(61332), EM.C(61371))
-        m_Suffix = MG.W(EM.C(61468), EM.C(46031))
-        m_Width = MG.W(EM.C(61499), EM.C(61526))
-        m_Height = MG.W(EM.C(61533), EM.C(61560))
+        m_Prefix = MG.GetAppSetting(EM.C(61332), EM.C(61371))
+        m_Suffix = MG.GetAppSetting(EM.C(61468), EM.C(46031))
+        m_Width = MG.GetAppSetting(EM.C(61499), EM.C(61526))
+        m_Height = MG.GetAppSetting(EM.C(61533), EM.C(61560))
     End Sub
 
     ''' <summary>
@@ -516,7 +516,7 @@ Public Class GH
     ''' <returns>Row field as formatted string</returns>
     Private Shared Function BoxHtml(ByVal index As Integer) As String
 
-        Dim box As TC
+        Dim box As DatasetItem
         Dim available As Boolean
         Dim bottomValue As Integer
         Dim topValue As Integer
@@ -528,17 +528,17 @@ Public Class GH
         box = GetItem(index)
 
         Dim boxText As String = ""
-        If available Then boxText = box.N
+        If available Then boxText = box.Name
         Dim boxColor As String = ""
-        If available Then boxColor = box.O
+        If available Then boxColor = box.DefinedType
         Dim boxStyle As String = ""
-        If available Then boxStyle = box.S
+        If available Then boxStyle = box.DisplayUnit
         Dim boxContent As String = ""
-        If available Then boxContent = box.Y
+        If available Then boxContent = box.Text
         topValue = 0
-        If available Then topValue = box.W
+        If available Then topValue = box.Scale
         bottomValue = 0
-        If available Then bottomValue = box.V
+        If available Then bottomValue = box.Length
 
         ' An unavailable or empty box has empty text, so infoHtml becomes EmptyCell.
         Dim infoHtml As String = FormatInfo(boxText, topValue, bottomValue)
@@ -701,8 +701,8 @@ Public Class GH
     ''' <param name="secondIndex">The index of the second photobox.</param>
     Private Shared Function PairHtml(ByVal firstIndex As Integer, ByVal secondIndex As Integer) As String
 
-        Dim first As TC
-        Dim second As TC
+        Dim first As DatasetItem
+        Dim second As DatasetItem
         Dim firstAvailable As Boolean
         Dim secondAvailable As Boolean
         Dim sb As System.Text.StringBuilder = New System.Text.StringBuilder
@@ -715,25 +715,25 @@ Public Class GH
         secondAvailable = secondIndex < m_Count
 
         Dim text1 As String = ""
-        If firstAvailable Then text1 = first.N
+        If firstAvailable Then text1 = first.Name
         Dim color1 As String = ""
-        If firstAvailable Then color1 = first.O
+        If firstAvailable Then color1 = first.DefinedType
         Dim style1 As String = ""
-        If firstAvailable Then style1 = first.S
+        If firstAvailable Then style1 = first.DisplayUnit
         Dim top1 As Integer = 0
-        If firstAvailable Then top1 = first.W
+        If firstAvailable Then top1 = first.Scale
         Dim bottom1 As Integer = 0
-        If firstAvailable Then bottom1 = first.V
+        If firstAvailable Then bottom1 = first.Length
         Dim text2 As String = ""
-        If secondAvailable Then text2 = second.N
+        If secondAvailable Then text2 = second.Name
         Dim color2 As String = ""
-        If secondAvailable Then color2 = second.O
+        If secondAvailable Then color2 = second.DefinedType
         Dim style2 As String = ""
-        If secondAvailable Then style2 = second.S
+        If secondAvailable Then style2 = second.DisplayUnit
         Dim top2 As Integer = 0
-        If secondAvailable Then top2 = second.W
+        If secondAvailable Then top2 = second.Scale
         Dim bottom2 As Integer = 0
-        If secondAvailable Then bottom2 = second.V
+        If secondAvailable Then bottom2 = second.Length
 
         ' A pair is written as two strips. The first holds both InfoRows and the second both
         ' SideInfos, each separated by CellSeparator. The box's stored content (Y) is never

@@ -748,14 +748,14 @@ Partial Public Class HD
 
             ' scale the image to the largest size that fits dispBounds and maintains aspect ratio
             Dim dispSize As System.Drawing.Size
-            dispSize = MG.E(mySizeSource, dispBounds.Size)
+            dispSize = MG.ScaleToFit(mySizeSource, dispBounds.Size)
 
             ' offset the image inside dispBounds so that it looks nice
             Dim topLeft As System.Drawing.Point
 
             ' The offset is relative to this control, because myM.SetBounds works in this
             ' control's coordinates.
-            topLeft = MG.D(dispSize, dispBounds.Size, myAlignment)
+            topLeft = MG.GetAlignedLocation(dispSize, dispBounds.Size, myAlignment)
 
 
             ' set the final bounds
@@ -801,14 +801,14 @@ Partial Public Class HD
     ''' </summary>
     Private Sub InitControl()
 
-        myM.BackColor = KG.GB
-        myLinkLbl.BackColor = KG.NB
+        myM.BackColor = KG.HeaderNavy
+        myLinkLbl.BackColor = KG.DimTextColor
 
-        myLinkLbl.DisabledLinkColor = KG.OB
-        myLinkLbl.LinkColor = KG.PB
-        myLinkLbl.VisitedLinkColor = KG.QB
+        myLinkLbl.DisabledLinkColor = KG.MarkerBlue
+        myLinkLbl.LinkColor = KG.LightGrayBack
+        myLinkLbl.VisitedLinkColor = KG.NeutralSilver
 
-        Me.BackColor = KG.IB
+        Me.BackColor = KG.DefaultAccentColor
 
         Dim M As Integer
 
@@ -852,7 +852,7 @@ Partial Public Class HD
         sameAsLarge = OH.EI(d_src, OH.UD, True)
         ' The OH.UD attribute defaults to True when missing, and GF.MB then transforms that
         ' value.
-        sameAsLarge = GF.MB(sameAsLarge)
+        sameAsLarge = GF.ToggleShowSeriesNumbers(sameAsLarge)
 
         Dim thePos As Drawing.ContentAlignment
         thePos = OH.NI(d_src, Drawing.ContentAlignment.MiddleCenter)

@@ -35,7 +35,7 @@ Public Class HE
     ' SetStyle( )
     '************************************************************************************************
     Private Sub SetStyle()
-        BackColor = KG.IB
+        BackColor = KG.DefaultAccentColor
     End Sub
 #End Region
 #Region " O( ) : Registers the controls "

@@ -11,7 +11,7 @@ Imports Telsavex.mc.Settings.Template.XMLstr.mcXMLsettings
 ''' <summary>
 ''' Shows one picture in a bordered box. PopulateMediaItem reads caption, alignment and
 ''' auto-size settings from an XML node and loads the image file. PositionMediaItem then sizes
-''' the picture with mcGetSizeForBestFit, places it by the alignment and pins the caption link
+''' the picture with MG.ScaleToFit, places it by the alignment and pins the caption link
 ''' near the picture's lower-right corner. Positioning runs on every Resize and on
 ''' PositionMediaItemWithinBox, never during loading. CleanIt runs from Dispose and releases the
 ''' image and child references, after which the Resize handler does nothing.
@@ -31,7 +31,7 @@ Public Class JD
     ''' </summary>
     Private myIsAutoSize As Boolean
     ''' <summary>
-    ''' Path of the loaded image, handed to cmcFiles.MovieConverter by the Launch item; empty
+    ''' Path of the loaded image, handed to cmcFiles.UC by the Launch item; empty
     ''' until PopulateMediaItem succeeds.
     ''' </summary>
     Private myImagePath As String
@@ -61,15 +61,15 @@ Public Class JD
     ''' </summary>
     Private Sub InitializeCustomStuff()
         '===================================================
-        myP.BackColor = c_zero
-        myLinkLbl.BackColor = c_one
+        myP.BackColor = KG.HeaderNavy
+        myLinkLbl.BackColor = KG.DimTextColor
 
-        myLinkLbl.DisabledLinkColor = c_five
-        myLinkLbl.LinkColor = c_six
-        myLinkLbl.VisitedLinkColor = c_seven
-        Me.BackColor = c_eight
+        myLinkLbl.DisabledLinkColor = KG.MarkerBlue
+        myLinkLbl.LinkColor = KG.LightGrayBack
+        myLinkLbl.VisitedLinkColor = KG.NeutralSilver
+        Me.BackColor = KG.DefaultAccentColor
         '===================================================
-        Dim tmpBorder As Integer = myPaintGlobals.myBorderSize
+        Dim tmpBorder As Integer = QG.A
         '===================================================
         myP.SetBounds(tmpBorder, tmpBorder, (CInt(Me.Width - (2 * tmpBorder))), (CInt(Me.Height - (2 * tmpBorder))))        'size of picture
         '===================================================
@@ -94,10 +94,10 @@ Public Class JD
         Dim tmpAttributes As System.Xml.XmlAttributeCollection = aNode.Attributes
         ' The caption defaults to True when the attribute is absent, and mcCaptionAllowed then
         ' has the final say.
-        tmpCaptionEnabled = mcGetAttributeBoolean(tmpAttributes, mcXMLstr_CaptionEnabled, True)
-        tmpCaptionEnabled = mcCaptionAllowed(tmpCaptionEnabled)
-        tmpAlignment = mcGetAttributeAlignment(tmpAttributes, Drawing.ContentAlignment.MiddleCenter)
-        tmpIsAutoSize = mcGetAttributeBoolean(tmpAttributes, mcXMLstr_IsAutoSize, False)
+        tmpCaptionEnabled = OH.EI(tmpAttributes, OH.UD, True)
+        tmpCaptionEnabled = GF.ToggleShowSeriesNumbers(tmpCaptionEnabled)
+        tmpAlignment = OH.NI(tmpAttributes, Drawing.ContentAlignment.MiddleCenter)
+        tmpIsAutoSize = OH.EI(tmpAttributes, OH.VD, False)
 
         ' A zero alignment value keeps the alignment already held.
         If Not (tmpAlignment = Nothing) Then
@@ -132,8 +132,8 @@ Public Class JD
         Dim newPicLocation As Drawing.Point
         Dim containerRect As New Rectangle(Me.Location, Me.Size)
         ' Requires a loaded image; the Resize handler checks this before calling.
-        Dim adjImageSize As Drawing.Size = mcGetSizeForBestFit(Me.myP.Image.Size, containerRect.Size)
-        newPicLocation = mcGetLocationGivenAlignment(adjImageSize, containerRect.Size, Me.myAlignment)
+        Dim adjImageSize As Drawing.Size = MG.ScaleToFit(Me.myP.Image.Size, containerRect.Size)
+        newPicLocation = MG.GetAlignedLocation(adjImageSize, containerRect.Size, Me.myAlignment)
         Me.myP.SetBounds(newPicLocation.X, newPicLocation.Y, adjImageSize.Width, adjImageSize.Height)
 
         If myCaptionEnabled Then
@@ -161,11 +161,11 @@ Public Class JD
 #Region " PopMenus   "
 
     Private Sub launchItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniLaunch.Click
-        cmcFiles.MovieConverter(myImagePath)
+        cmcFiles.UC(myImagePath)
     End Sub
 
     Private Sub enableSyncMenu_clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniPositioningEnable.Click
-        EnableAutoPositioning(Me)
+        HH.E(Me)
     End Sub
 
     Private Sub infoItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniInfo.Click
@@ -189,7 +189,7 @@ Public Class JD
     Public Sub CleanIt()
         Me.myNode = Nothing
 
-        DestroyGrayOut()
+        HH.I()
 
         If Me.myP IsNot Nothing Then
             If Not Me.myP.Image Is Nothing Then

@@ -60,38 +60,38 @@ Public Class JG
         ' We have a _PropertySettings object, so use it to persist the
         ' data elements
 
-        mvar_boShowTimeChecked = propertySettings.M
-        mvar_boLeftChecked = propertySettings.N
-        mvar_boMidChecked = propertySettings.I
-        mvar_boTimeChecked = propertySettings.J
-        mvar_boRightChecked = propertySettings.D
+        mvar_boShowTimeChecked = propertySettings.ShowPagePath
+        mvar_boLeftChecked = propertySettings.AutoExpandPageNumber
+        mvar_boMidChecked = propertySettings.ShowPageTitle
+        mvar_boTimeChecked = propertySettings.ShowPageText
+        mvar_boRightChecked = propertySettings.AutoExpand
 
     End Sub
 
     Private Sub cmcSetInterface()
         Dim oShell As FG = FG.A
-        oShell.UJ().M = mvar_boShowTimeChecked
-        oShell.UJ().N = mvar_boLeftChecked
-        oShell.UJ().I = mvar_boMidChecked
-        oShell.UJ().J = mvar_boTimeChecked
-        oShell.UJ().D = mvar_boRightChecked
+        oShell.UJ().ShowPagePath = mvar_boShowTimeChecked
+        oShell.UJ().AutoExpandPageNumber = mvar_boLeftChecked
+        oShell.UJ().ShowPageTitle = mvar_boMidChecked
+        oShell.UJ().ShowPageText = mvar_boTimeChecked
+        oShell.UJ().AutoExpand = mvar_boRightChecked
         ' FE.MB is called only when FE.Z disagrees with the restored D flag.
-        If (mvar_boRightChecked <> oShell.FE.Z) Then
-            oShell.FE.MB()
+        If (mvar_boRightChecked <> oShell.myAreaSplitter.Z) Then
+            oShell.myAreaSplitter.MB()
         End If
         oShell.RJ(True)
     End Sub
 
     Private Sub cmcNone()
         Dim oShell As FG = FG.A
-        oShell.UJ().N = False
-        oShell.UJ().M = False
-        oShell.UJ().I = False
-        oShell.UJ().J = False
-        oShell.UJ().D = False
+        oShell.UJ().AutoExpandPageNumber = False
+        oShell.UJ().ShowPagePath = False
+        oShell.UJ().ShowPageTitle = False
+        oShell.UJ().ShowPageText = False
+        oShell.UJ().AutoExpand = False
         ' Here FE.MB runs only when FE.Z is True, since D has just been set to False.
-        If oShell.FE.Z Then
-            oShell.FE.MB()
+        If oShell.myAreaSplitter.Z Then
+            oShell.myAreaSplitter.MB()
         End If
         oShell.RJ(True)
     End Sub

@@ -54,8 +54,8 @@ Public Class JH
 
         ' One DB value turns exactly one set on. True shows the enabled texts, and False shows
         ' the disabled texts.
-        Me.m_EnabledTips.Active = settings.DB
-        Me.m_DisabledTips.Active = Not settings.DB
+        Me.m_EnabledTips.Active = settings.SitePagePrintAtBottomOfPage
+        Me.m_DisabledTips.Active = Not settings.SitePagePrintAtBottomOfPage
 
     End Sub
 
@@ -68,8 +68,8 @@ Public Class JH
 
         ' This replaces the WD text that the constructor set in both tooltips, so WD shows the
         ' same text whatever the DB state.
-        Me.m_EnabledTips.SetToolTip(form.WD, text)
-        Me.m_DisabledTips.SetToolTip(form.WD, text)
+        Me.m_EnabledTips.SetToolTip(form.myBtnTitleTools, text)
+        Me.m_DisabledTips.SetToolTip(form.myBtnTitleTools, text)
     End Sub
 
     ''' <summary>
@@ -80,21 +80,21 @@ Public Class JH
 
         ' Each control gets one fixed text from EM.C. SetDisabledTips sets the same fifteen
         ' controls with other strings.
-        Me.m_EnabledTips.SetToolTip(form.OD, EM.C(23193))
-        Me.m_EnabledTips.SetToolTip(form.HE, EM.C(65034))
-        Me.m_EnabledTips.SetToolTip(form.PD, EM.C(65067))
-        Me.m_EnabledTips.SetToolTip(form.VD, EM.C(8501))
-        Me.m_EnabledTips.SetToolTip(form.WD, EM.C(8462))
-        Me.m_EnabledTips.SetToolTip(form.JE, EM.C(65084))
-        Me.m_EnabledTips.SetToolTip(form.QD, EM.C(65099))
-        Me.m_EnabledTips.SetToolTip(form.YD, EM.C(65112))
-        Me.m_EnabledTips.SetToolTip(form.ZD, EM.C(65139))
-        Me.m_EnabledTips.SetToolTip(form.UD, EM.C(65158))
-        Me.m_EnabledTips.SetToolTip(form.RD, EM.C(65185))
-        Me.m_EnabledTips.SetToolTip(form.TD, EM.C(65212))
-        Me.m_EnabledTips.SetToolTip(form.SD, EM.C(65237))
-        Me.m_EnabledTips.SetToolTip(form.LE, EM.C(65262))
-        Me.m_EnabledTips.SetToolTip(form.AE, EM.C(38185))
+        Me.m_EnabledTips.SetToolTip(form.myBtnFrmClose, EM.C(23193))
+        Me.m_EnabledTips.SetToolTip(form.myBtnFrmMaximize, EM.C(65034))
+        Me.m_EnabledTips.SetToolTip(form.myBtnFrmMinimize, EM.C(65067))
+        Me.m_EnabledTips.SetToolTip(form.myBtnTitleHelp, EM.C(8501))
+        Me.m_EnabledTips.SetToolTip(form.myBtnTitleTools, EM.C(8462))
+        Me.m_EnabledTips.SetToolTip(form.myBtnTitleRefresh, EM.C(65084))
+        Me.m_EnabledTips.SetToolTip(form.myBtnFrmResize, EM.C(65099))
+        Me.m_EnabledTips.SetToolTip(form.myBtnToolbarPrev, EM.C(65112))
+        Me.m_EnabledTips.SetToolTip(form.myBtnToolbarNext, EM.C(65139))
+        Me.m_EnabledTips.SetToolTip(form.myBtnToolbarContents, EM.C(65158))
+        Me.m_EnabledTips.SetToolTip(form.myBtnToolbarBookmark, EM.C(65185))
+        Me.m_EnabledTips.SetToolTip(form.myBtnToolbarHistory, EM.C(65212))
+        Me.m_EnabledTips.SetToolTip(form.myBtnToolbarVoice, EM.C(65237))
+        Me.m_EnabledTips.SetToolTip(form.myBtnToolbarFullScreen, EM.C(65262))
+        Me.m_EnabledTips.SetToolTip(form.myBtnToolbarSearch, EM.C(38185))
 
     End Sub
 
@@ -104,21 +104,21 @@ Public Class JH
     ''' <param name="form">The components object for setting the tooltips.</param>
     Private Sub SetDisabledTips(ByRef form As FG)
 
-        Me.m_DisabledTips.SetToolTip(form.OD, EM.C(65299))
-        Me.m_DisabledTips.SetToolTip(form.HE, EM.C(65334))
-        Me.m_DisabledTips.SetToolTip(form.PD, EM.C(65391))
-        Me.m_DisabledTips.SetToolTip(form.VD, EM.C(65432))
-        Me.m_DisabledTips.SetToolTip(form.WD, EM.C(65451))
-        Me.m_DisabledTips.SetToolTip(form.JE, EM.C(65486))
-        Me.m_DisabledTips.SetToolTip(form.QD, EM.C(65521))
-        Me.m_DisabledTips.SetToolTip(form.YD, EM.C(65558))
-        Me.m_DisabledTips.SetToolTip(form.ZD, EM.C(65605))
-        Me.m_DisabledTips.SetToolTip(form.UD, EM.C(65644))
-        Me.m_DisabledTips.SetToolTip(form.RD, EM.C(65693))
-        Me.m_DisabledTips.SetToolTip(form.TD, EM.C(65732))
-        Me.m_DisabledTips.SetToolTip(form.SD, EM.C(65769))
-        Me.m_DisabledTips.SetToolTip(form.LE, EM.C(65802))
-        Me.m_DisabledTips.SetToolTip(form.AE, EM.C(65847))
+        Me.m_DisabledTips.SetToolTip(form.myBtnFrmClose, EM.C(65299))
+        Me.m_DisabledTips.SetToolTip(form.myBtnFrmMaximize, EM.C(65334))
+        Me.m_DisabledTips.SetToolTip(form.myBtnFrmMinimize, EM.C(65391))
+        Me.m_DisabledTips.SetToolTip(form.myBtnTitleHelp, EM.C(65432))
+        Me.m_DisabledTips.SetToolTip(form.myBtnTitleTools, EM.C(65451))
+        Me.m_DisabledTips.SetToolTip(form.myBtnTitleRefresh, EM.C(65486))
+        Me.m_DisabledTips.SetToolTip(form.myBtnFrmResize, EM.C(65521))
+        Me.m_DisabledTips.SetToolTip(form.myBtnToolbarPrev, EM.C(65558))
+        Me.m_DisabledTips.SetToolTip(form.myBtnToolbarNext, EM.C(65605))
+        Me.m_DisabledTips.SetToolTip(form.myBtnToolbarContents, EM.C(65644))
+        Me.m_DisabledTips.SetToolTip(form.myBtnToolbarBookmark, EM.C(65693))
+        Me.m_DisabledTips.SetToolTip(form.myBtnToolbarHistory, EM.C(65732))
+        Me.m_DisabledTips.SetToolTip(form.myBtnToolbarVoice, EM.C(65769))
+        Me.m_DisabledTips.SetToolTip(form.myBtnToolbarFullScreen, EM.C(65802))
+        Me.m_DisabledTips.SetToolTip(form.myBtnToolbarSearch, EM.C(65847))
 
     End Sub
 

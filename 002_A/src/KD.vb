@@ -19,13 +19,13 @@ Public Class KD
 
     Private Sub InitializeCustomStuff()
         '===================================================
-        myLinkLbl.BackColor = c_one
-        myLinkLbl.DisabledLinkColor = c_five
-        myLinkLbl.LinkColor = c_six
-        myLinkLbl.VisitedLinkColor = c_seven
-        Me.BackColor = c_eight
+        myLinkLbl.BackColor = KG.DimTextColor
+        myLinkLbl.DisabledLinkColor = KG.MarkerBlue
+        myLinkLbl.LinkColor = KG.LightGrayBack
+        myLinkLbl.VisitedLinkColor = KG.NeutralSilver
+        Me.BackColor = KG.DefaultAccentColor
         '===================================================
-        Dim tmpBorder As Integer = myPaintGlobals.myBorderSize
+        Dim tmpBorder As Integer = QG.A
         '===================================================
         myW.SetBounds(tmpBorder, tmpBorder, (CInt(Me.Width - (2 * tmpBorder))), (CInt(Me.Height - (2 * tmpBorder))))        'size of picture
         '===================================================

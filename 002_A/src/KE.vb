@@ -218,7 +218,7 @@ Public Class KE
 	Private Sub DisposeSlideShow()
 		myTimer.Stop()
 		If (Not (m_ip Is Nothing)) Then
-			m_ip.Dispose()
+			m_ip.I()
 			m_ip = Nothing
 		End If
 		myTimer = Nothing

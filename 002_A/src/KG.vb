@@ -6,15 +6,15 @@ Public Class KG
     Public Shared TitleNavy As Color = Color.FromArgb(0, 47, 110)
     Public Shared PanelBlueGray As Color = Color.FromArgb(212, 216, 224)
     ''' <summary>
-    ''' ThemePrimaryColor, the three accents and the four private code-view colours have no
+    ''' ThemePrimaryColor, the three accents and the four code-view colours have no
     ''' initializer, so they hold Color.Empty until a theme, SET_Color_Setting or a setter
     ''' assigns them.
     ''' </summary>
     Public Shared ThemePrimaryColor As Color
     Public Shared InfoBackColor As Color = Color.FromArgb(250, 250, 210)
-    Private Shared CodeViewTextBackColor As Color
-    Private Shared CodeViewFontAttributeColor As Color
-    Private Shared MidlineColor As Color
+    Public Shared CodeViewTextBackColor As Color
+    Public Shared CodeViewFontAttributeColor As Color
+    Public Shared MidlineColor As Color
     Private Shared LinkColor As Color
     Public Shared AccentColor1 As Color
     Public Shared AccentColor2 As Color
@@ -113,16 +113,16 @@ Public Class KG
     End Function
 
     ''' <summary>
-    ''' O feeds both the primary colour and the code-view font-attribute colour, and all three
+    ''' mcpFg_Text feeds both the primary colour and the code-view font-attribute colour, and all three
     ''' accents go back to DefaultAccentColor. Chrome colours are left as they are.
     ''' </summary>
     Public Shared Sub SET_Color_Setting(ByVal custom_color_setting As KF)
-        ThemePrimaryColor = custom_color_setting.O()
-        CodeViewTextBackColor = custom_color_setting.S()
-        CodeViewFontAttributeColor = custom_color_setting.O()
-        MidlineColor = custom_color_setting.V()
+        ThemePrimaryColor = custom_color_setting.mcpFg_Text()
+        CodeViewTextBackColor = custom_color_setting.mcpBg_Text()
+        CodeViewFontAttributeColor = custom_color_setting.mcpFg_Text()
+        MidlineColor = custom_color_setting.mcpBg_Search()
 
-        LinkColor = custom_color_setting.U()
+        LinkColor = custom_color_setting.mcpFg_Search()
 
         AccentColor3 = DefaultAccentColor
         AccentColor1 = DefaultAccentColor
@@ -208,13 +208,13 @@ Public Class KG
     End Sub
 
     ''' <summary>
-    ''' The palette comes from the GF's W value: EF.A selects light, EF.C selects dark, and any
+    ''' The palette comes from the GF's ColorByCtrl: TextColor selects light, ComponentColor selects dark, and any
     ''' other value leaves the current colours unchanged.
     ''' </summary>
     Public Shared Sub ApplyColorTheme(ByVal dialog_type As GF)
-        If dialog_type.W = GF.EF.A Then
+        If dialog_type.ColorByCtrl = GF.EF.TextColor Then
             Set_Light_Color_Theme_Explicitly()
-        ElseIf dialog_type.W = GF.EF.C Then
+        ElseIf dialog_type.ColorByCtrl = GF.EF.ComponentColor Then
             Set_Dark_Color_Theme_Explicitly()
         End If
     End Sub

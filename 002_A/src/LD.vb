@@ -8,10 +8,10 @@ Imports Telsavex.mc.Settings.Template.XMLstr.mcXMLsettings
 
 ''' <summary>
 ''' Plays an item's Ogg sound through the shared RSPOGGVorbis player and mirrors player state on
-''' mcMain's Play button and update timer. mcPlayMedia stops any current sound and builds the
-''' item's path with CreateItemPath. It checks that an .ogg exists beside that path, qualifies
-''' the path by the item's hierarchy and opens it. mcPlay uses the same path to copy a matching
-''' .ogg or .oog from the SVGEditDir preference, or hands it to cmcFiles.MovieConverter.
+''' FG's voice button and its two voice timers (update and play). mcPlayMedia stops any current
+''' sound and builds the item's path with CreateItemPath. It checks that an .ogg exists beside
+''' that path, qualifies the path by the item's hierarchy and opens it. mcPlay uses the same path
+''' to copy a matching .ogg or .oog from the SVGEditDir preference, or hands it to cmcFiles.UC.
 ''' </summary>
 Public Class LD
 
@@ -35,19 +35,19 @@ Public Class LD
 
     Private Sub mcOpen(ByVal fullVorbisPath As String)
 
-        Dim theMain As mcMain = mcMain.Instance
+        Dim theMain As FG = FG.A
         Dim m_l_a_iMissedApp As Integer
 
         m_l_a_iMissedApp = RSPOGGVorbis.OGGPlayer.open(fullVorbisPath)
 
-        ' The update timer button is enabled whatever open returned.
-        theMain.myUpdateTimerBTN.Enabled = True
+        ' The update timer is enabled whatever open returned.
+        theMain.myVoiceByOggTimer1.Enabled = True
     End Sub
 
     Private Sub mcOpenPlay(ByVal fullvorbisPath As String)
         mcOpen(fullvorbisPath)
-        Dim theMain As mcMain = mcMain.Instance
-        theMain.myPlayBTN.Enabled = True
+        Dim theMain As FG = FG.A
+        theMain.myVoiceByOggTimer3.Enabled = True
     End Sub
 
     Private Sub mcPause()
@@ -61,23 +61,23 @@ Public Class LD
     End Sub
 
     ''' <summary>
-    ''' Disables the update timer button before cancelling playback.
+    ''' Disables the update timer before cancelling playback.
     ''' </summary>
     Private Sub mcCancel()
-        Dim theMain As mcMain = mcMain.Instance
-        theMain.myUpdateTimerBTN.Enabled = False
+        Dim theMain As FG = FG.A
+        theMain.myVoiceByOggTimer1.Enabled = False
         Dim m_l_iStopit As Integer
         m_l_iStopit = RSPOGGVorbis.OGGPlayer.cancel
     End Sub
 
     Public Sub mcGetEmbededErrorNumber(ByVal theerrornumber As Integer)
 
-        Dim theMain As mcMain = mcMain.Instance
+        Dim theMain As FG = FG.A
         Dim m_l_sErroremsg As String
         m_l_sErroremsg = RSPOGGVorbis.OGGPlayer.getlasterrordescription(theerrornumber)
         ' The description goes to the error label with a marker prefix unless it reads no
         ' error, ignoring case and surrounding spaces.
-        If String.Compare(m_l_sErroremsg.Trim.ToLower, "no error") <> 0 Then theMain.mcSetErrLabelAdv("<<MYERROR>>" + m_l_sErroremsg)
+        If String.Compare(m_l_sErroremsg.Trim.ToLower, "no error") <> 0 Then theMain.HK("<<MYERROR>>" + m_l_sErroremsg)
     End Sub
 
     ''' <summary>
@@ -110,13 +110,13 @@ Public Class LD
     ''' </summary>
     Private Function CreateItemPath(ByVal x As abstractMediaItem, ByVal fileNumberUsed As Integer, ByVal boxIndex As Integer) As String
 
-        Dim theMain As mcMain = mcMain.Instance
+        Dim theMain As FG = FG.A
         Dim itemDir As String
         Dim useDefault As Boolean
         Dim isMultiFile As Boolean
         useDefault = True
-        itemDir = theMain.mcMediaNames().GetOggDir(x, useDefault)
-        Dim itemName As String = theMain.mcMediaNames().GetOggName(x, useDefault)
+        itemDir = GetOggDir(x, useDefault)
+        Dim itemName As String = GetOggName(x, useDefault)
         isMultiFile = fileNumberUsed > 1
 
         Dim qualifiedVorbisName As String
@@ -142,8 +142,8 @@ Public Class LD
 
         If mayNeedToCreateItemPath Then
 
-            Dim svgfName As String = mcGetPreference("SVGViewDir", "")
-            Dim splabname As String = mcGetPreference("SVGEditDir", "")
+            Dim svgfName As String = MG.GetAppSetting("SVGViewDir", "")
+            Dim splabname As String = MG.GetAppSetting("SVGEditDir", "")
 
             If svgfName = String.Empty Or splabname = String.Empty Then
 
@@ -168,17 +168,17 @@ Public Class LD
             vorbisfileName = IO.Path.ChangeExtension(vorbisfileName, "ogg")
 
             If IO.File.Exists(vorbisfileName) Then
-                cmcFiles.MyCopyFile(svgfName, vorbisfileName)
+                cmcFiles.YC(svgfName, vorbisfileName)
             Else
                 ' Falls back to the .oog extension; if neither file exists nothing is copied
                 ' and no message is shown.
                 vorbisfileName = IO.Path.ChangeExtension(vorbisfileName, "oog")
                 If IO.File.Exists(vorbisfileName) Then
-                    cmcFiles.MyCopyFile(svgfName, vorbisfileName)
+                    cmcFiles.YC(svgfName, vorbisfileName)
                 End If
             End If
         Else
-            cmcFiles.MovieConverter(full_vorbis_path)
+            cmcFiles.UC(full_vorbis_path)
         End If
 
 
@@ -217,14 +217,14 @@ Public Class LD
         Dim canStart As Boolean
         Dim soundOn As Boolean
         Dim isFound As Boolean
-        Dim theMain As mcMain = mcMain.Instance
+        Dim theMain As FG = FG.A
         isFound = False
         If x Is Nothing Then
-            theMain.mcSetPlayEnabled(isFound)
+            theMain.UI(isFound)
             Exit Sub
         End If
 
-        soundOn = mcSoundEnabled()
+        soundOn = UG.S()
         isPlayable = isPlayableType(x)
 
         Dim vorbisPath As String
@@ -241,12 +241,60 @@ Public Class LD
             mcPlaysimple(itemPath, playNow)
             isFound = True
         ElseIf mcShowDebugErrors() Then
-            theMain.mcSetErrLabelAdv("Sound file not found: " + vorbisPath)
+            theMain.HK("Sound file not found: " + vorbisPath)
         End If
 
         ' Play is enabled for found, playable items regardless of the sound setting.
         canStart = isFound And isPlayable
-        theMain.mcSetPlayEnabled(canStart)
+        theMain.UI(canStart)
     End Sub
+
+    ''' <summary>
+    ''' Voice files sit in the project's media folder, under the item's hierarchy folder when it
+    ''' has one.
+    ''' </summary>
+    Private Function GetOggDir(ByVal x As abstractMediaItem, ByVal useDefault As Boolean) As String
+        Dim dir As String = cmcFiles.EoProjDir() & cmcFiles.ReportMediaDir
+        mcAppendHierarchyPath("", dir, x.GetHierarchyName())
+        Return dir
+    End Function
+
+    ''' <summary>
+    ''' An article's voice file is named after the article's key.
+    ''' </summary>
+    Private Function GetOggName(ByVal x As abstractMediaItem, ByVal useDefault As Boolean) As String
+        If TypeOf x Is DC Then Return CType(x, DC).TB()
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Appends the hierarchy folder, when there is one, and the media file's name to
+    ''' qualifiedPath.
+    ''' </summary>
+    Private Sub mcAppendHierarchyPath(ByVal mediaPath As String, ByRef qualifiedPath As String, ByVal hierarchyName As String)
+        If hierarchyName.Length > 0 Then qualifiedPath = IO.Path.Combine(qualifiedPath, hierarchyName)
+        qualifiedPath = IO.Path.Combine(qualifiedPath, IO.Path.GetFileName(mediaPath))
+    End Sub
+
+    ''' <summary>
+    ''' A group plays when one of its items is a playable type.
+    ''' </summary>
+    Private Function mcGroupIsPlayable(ByVal group As groupMediaItem) As Boolean
+        For Each item As abstractMediaItem In group.GetItems()
+            If isPlayableType(item) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Missing sound files are reported in debug builds only.
+    ''' </summary>
+    Private Function mcShowDebugErrors() As Boolean
+#If DEBUG Then
+        Return True
+#Else
+        Return False
+#End If
+    End Function
 
 End Class

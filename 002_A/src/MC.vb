@@ -9,7 +9,7 @@ Public Class MC
     ''' Items read from the node; every ReadNode replaces the list, and disposal empties and
     ''' releases it.
     ''' </summary>
-    Protected LB As UC
+    Protected LB As EntryList
 
     Public Sub New(ByVal name As String, ByVal text As String, ByVal node As XmlNode, ByVal flag As Boolean)
         MyBase.New(Global.A.DC.f.M, name, text, node)
@@ -33,7 +33,7 @@ Public Class MC
     Public Function YC(ByVal index As Integer) As String
         index = index - 1
         If index >= 0 Then
-            Return Me.LB.D(index).J()
+            Return Me.LB.Item(index).J()
         End If
         Return ""
     End Function
@@ -45,7 +45,7 @@ Public Class MC
     Public Function ZC(ByVal index As Integer) As String
         index = index - 1
         If index >= 0 Then
-            Return Me.LB.D(index).M()
+            Return Me.LB.Item(index).M()
         End If
         Return Nothing
     End Function
@@ -65,7 +65,7 @@ Public Class MC
     ''' built from parent itself, so the list always holds at least one item.
     ''' </summary>
     Private Sub ReadItems(ByVal parent As XmlNode)
-        Me.LB = New UC()
+        Me.LB = New EntryList()
         Dim item As LC
         Dim hasNodes As Boolean
         Dim nodes As XmlNodeList = parent.SelectNodes(OH.GB)
@@ -79,12 +79,12 @@ Public Class MC
             For Each node As XmlNode In nodes
                 item = New LC()
                 item.N(node)
-                Me.LB.A(item)
+                Me.LB.Add(item)
             Next
         Else
             item = New LC()
             item.N(parent)
-            Me.LB.A(item)
+            Me.LB.Add(item)
         End If
     End Sub
 
@@ -134,8 +134,8 @@ Public Class MC
             Dim index As Integer
             Dim count As Integer = Me.LB.Count
             For index = count To 1 Step -1
-                item = Me.LB.D(index - 1)
-                Me.LB.C(index - 1)
+                item = Me.LB.Item(index - 1)
+                Me.LB.RemoveAt(index - 1)
                 item.Dispose()
                 item = Nothing
             Next

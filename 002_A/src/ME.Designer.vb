@@ -20,7 +20,7 @@ Partial Class [ME]
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
 		DefaultComposeSettings.BackColor = System.Drawing.Color.Brown
-		DefaultComposeSettings.DefaultFont = New System.Drawing.Font(CommonMc.cComicFont, 10)
+		DefaultComposeSettings.DefaultFont = New System.Drawing.Font(EM.C(6000), 10)
 		DefaultComposeSettings.Enabled = False
 		DefaultComposeSettings.ForeColor = System.Drawing.Color.Gold
 	End Sub

@@ -125,7 +125,7 @@ Imports System.Web
 	End Sub
 
 	''' <summary>
-	''' Transforms the XML from OH.BuildBookIndex with the stylesheet and three parameters,
+	''' Transforms the XML from OH.QJ (the book index) with the stylesheet and three parameters,
 	''' writes the result into sbHtml and loads it into the editor.
 	''' </summary>
 	Private Sub DoHtmlInit(ByVal txiActualIndex As Integer, ByVal newVirtualIndex As Integer)
@@ -136,7 +136,7 @@ Imports System.Web
 		Dim sw As System.IO.StringWriter
 
 		Dim strCleanImgName As String
-		Dim ok As Xml.XmlDocument = OH.BuildBookIndex()
+		Dim ok As Xml.XmlDocument = OH.QJ()
 
 		' Execute the transform and output the results to a StringBuilder.
 		sbHtml = New System.Text.StringBuilder()
@@ -146,17 +146,17 @@ Imports System.Web
 		' Pass the parameter to the style sheet using an XsltArgumentList.
 		args = New Xml.Xsl.XsltArgumentList()
 
-		strCleanImgName = Telsavex.mc.mcGlobals.cmcFiles.GetCurrentImageName()
+		strCleanImgName = Telsavex.mc.mcGlobals.cmcFiles.FD()
 
 		Dim bConvertedString As Boolean = False
 		' The URL-encoded form is used only to test whether the name needs the
-		' OH.MakeOrigBeforeResizingImg substitution and ampersand escaping. bConvertedString
+		' OH.FJ substitution and ampersand escaping. bConvertedString
 		' later reverses that escaping in the output.
 		Dim strCheckEncoding As String = HttpUtility.UrlPathEncode(strCleanImgName)
 
 		If (strCheckEncoding.IndexOf(CONST_STRING_ENCODED_AMPERSAND) <> -1) Then
 			bConvertedString = True
-			strCleanImgName = OH.MakeOrigBeforeResizingImg(strCleanImgName)
+			strCleanImgName = OH.FJ(strCleanImgName)
 			strCleanImgName = strCleanImgName.Replace("&", "&amp;")
 		End If
 
@@ -169,7 +169,7 @@ Imports System.Web
 			'  Load the source document.
 			Dim urlr As Xml.XmlUrlResolver = New Xml.XmlUrlResolver
 			urlr.Credentials = System.Net.CredentialCache.DefaultCredentials
-			Dim ev As Security.Policy.Evidence = Me.GetType.Assembly.Evidence
+			Dim ev As System.Security.Policy.Evidence = Me.GetType.Assembly.Evidence
 			' Stylesheet imports and includes are resolved with default credentials, under the
 			' evidence of this assembly.
 			Dim xqr As Xml.XmlSecureResolver = New Xml.XmlSecureResolver(urlr, ev)

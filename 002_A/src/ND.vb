@@ -242,7 +242,7 @@ Public Class ND
 
     ''' <summary>
     ''' Writes the body's inline background colour as EM.C(14799) followed by the given value.
-    ''' It does nothing when there is no document or no body. Callers pass a KG.YB value, or an
+    ''' It does nothing when there is no document or no body. Callers pass a KG.GetHtmlColorText value, or an
     ''' empty string for kinds with no margin rule, in which case only the prefix is written.
     ''' </summary>
     Private Sub SetDocBackColor(ByVal strColor As String)
@@ -306,8 +306,8 @@ Public Class ND
             If (objXmlNode IsNot Nothing) Then
                 strVisibility = OH.FI(objXmlNode.Attributes, EM.C(15485), "", False)
                 ' The section is visible unless its attribute value matches EM.C(15496) under
-                ' MG.M.
-                bVisible = Not MG.M(EM.C(15496), strVisibility, True)
+                ' MG.ContainsText.
+                bVisible = Not MG.ContainsText(EM.C(15496), strVisibility, True)
                 objHtmlElement = htmlTextRange.all.item(strId, 0)
                 If (objHtmlElement IsNot Nothing) Then
                     ' Display is set to one of two strings. CursorIsOnCopyRight later compares
@@ -396,11 +396,11 @@ Public Class ND
             bShowOrigImage = False
             bShowWordsHref = False
         Else
-            bIsEE = eeCur.N
-            bShowFooter = eeCur.M
-            bShowDbImage = eeCur.I
-            bShowOrigImage = eeCur.J
-            bShowWordsHref = eeCur.E
+            bIsEE = eeCur.AutoExpandPageNumber
+            bShowFooter = eeCur.ShowPagePath
+            bShowDbImage = eeCur.ShowPageTitle
+            bShowOrigImage = eeCur.ShowPageText
+            bShowWordsHref = eeCur.Visible
         End If
         ' The original image stays enabled only when both the UJ() setting and UG.Z for this
         ' item are True.
@@ -500,9 +500,9 @@ Public Class ND
 
         Select Case objNwsMemData.OB()
             Case DC.f.I, DC.f.J
-                strMargins = KG.YB(KG.DB)
+                strMargins = KG.GetHtmlColorText(KG.DefaultThemeColor)
             Case DC.f.M
-                strMargins = KG.YB(KG.ZB())
+                strMargins = KG.GetHtmlColorText(KG.CODE_view_text_bg_Color())
         End Select
 
         Me.SetDocBackColor(strMargins)
@@ -556,11 +556,11 @@ Public Class ND
             bShowOrigImage = False
             bShowWordsHref = False
         Else
-            bIsEE = eeCur.N
-            bShowFooter = eeCur.M
-            bShowDbImage = eeCur.I
-            bShowOrigImage = eeCur.J
-            bShowWordsHref = eeCur.E
+            bIsEE = eeCur.AutoExpandPageNumber
+            bShowFooter = eeCur.ShowPagePath
+            bShowDbImage = eeCur.ShowPageTitle
+            bShowOrigImage = eeCur.ShowPageText
+            bShowWordsHref = eeCur.Visible
         End If
 
         Dim mdi As DC = mcApp.UE()
@@ -669,7 +669,7 @@ Public Class ND
                 Dim strDetails As String = ex.ToString
                 Dim strTitle As String = EM.C(17312)
                 dlgError = New AF
-                dlgError.RE(strTitle, strDetails)
+                dlgError.ShowMessage(strTitle, strDetails)
                 dlgError.Width = 400
                 Dim drResult As DialogResult = dlgError.ShowDialog()
                 dlgError.Dispose()
@@ -677,8 +677,8 @@ Public Class ND
                 Throw
             End Try
         Else
-            ' Later calls set the body colour from KG.DB and patch the current page from sb.
-            Dim strMargins As String = KG.YB(KG.DB)
+            ' Later calls set the body colour from KG.DefaultThemeColor and patch the current page from sb.
+            Dim strMargins As String = KG.GetHtmlColorText(KG.DefaultThemeColor)
             Me.SetDocBackColor(strMargins)
             Me.ApplyTemplateSections(sb)
         End If
@@ -800,17 +800,17 @@ Public Class ND
         objNwsMemData = sm2.VJ()
         intCutOffHeight = sm2.YJ()
 
-        strFontName = cmcFontName.mcGetName(GF.SB())
+        strFontName = cmcFontName.mcGetName(GF.GetTextFrameFontName())
 
-        strForeColor = KG.YB(KG.BC())
-        strBackColor = KG.YB(KG.ZB())
+        strForeColor = KG.GetHtmlColorText(KG.CODE_view_text_fontattr_Color())
+        strBackColor = KG.GetHtmlColorText(KG.CODE_view_text_bg_Color())
 
         ' Sizes are written as the Single text followed by EM.C(17399). For example, 12
         ' becomes "12" & EM.C(17399).
-        intLargeFont = GF.ZB(GF.DF.D)
-        intMediumFont = GF.ZB(GF.DF.A)
-        intSmallFont = GF.ZB(GF.DF.C)
-        intSmallerFont = GF.ZB(GF.DF.I)
+        intLargeFont = GF.GetFontSizeForDevice(GF.DF.SeriesNumbers)
+        intMediumFont = GF.GetFontSizeForDevice(GF.DF.TextFrame)
+        intSmallFont = GF.GetFontSizeForDevice(GF.DF.PageNumbers)
+        intSmallerFont = GF.GetFontSizeForDevice(GF.DF.hOffsets)
 
         'This is being set here for lack of a better place.
         sbIfBodyElement = htmlTextRange.body
@@ -937,10 +937,10 @@ Public Class ND
         objStyleSheet = objSSC.item(0)
         objRules = objStyleSheet.rules
 
-        intLargeFont = GF.ZB(GF.DF.D)
-        intMediumFont = GF.ZB(GF.DF.A)
-        intSmallFont = GF.ZB(GF.DF.C)
-        intSmallerFont = GF.ZB(GF.DF.I)
+        intLargeFont = GF.GetFontSizeForDevice(GF.DF.SeriesNumbers)
+        intMediumFont = GF.GetFontSizeForDevice(GF.DF.TextFrame)
+        intSmallFont = GF.GetFontSizeForDevice(GF.DF.PageNumbers)
+        intSmallerFont = GF.GetFontSizeForDevice(GF.DF.hOffsets)
 
         ' The selectors and sizes match EstablishStyleSheetModels. The colour writes are left
         ' out, and EM.C(17962) and EM.C(18001) fall to Case Else, which changes nothing.
@@ -1093,7 +1093,7 @@ Public Class ND
                 If (eeCur Is Nothing) Then
                     bIsFooter = False
                 Else
-                    bIsFooter = eeCur.M
+                    bIsFooter = eeCur.ShowPagePath
                 End If
         End Select
 
@@ -1135,13 +1135,13 @@ Public Class ND
 
     ''' <summary>
     ''' Searches for strFind only from a range set to objHeads' text. Each match gets the two
-    ''' execCommand calls with the KG.YB values.
+    ''' execCommand calls with the KG.GetHtmlColorText values.
     ''' </summary>
     Private Sub CommonTagReplace(ByVal strFind As String, ByVal bodyTextRange As IHTMLBodyElement, ByVal objHeads As IHTMLElement)
         Dim objTextRange As IHTMLTxtRange
         Dim strStrong As String
-        Dim strBold As String = KG.YB(KG.GC())
-        strStrong = KG.YB(KG.DC())
+        Dim strBold As String = KG.GetHtmlColorText(KG.LINK_COLOR())
+        strStrong = KG.GetHtmlColorText(KG.MIDLINE_Color())
         objTextRange = bodyTextRange.createTextRange
         objTextRange.moveToElementText(objHeads)
         Do Until objTextRange.findText(strFind) = False
@@ -1166,7 +1166,7 @@ Public Class ND
         Dim mc As FG = FG.A
         Dim eeCur As GF = mc.UJ()
         Dim CmcLibFilter As String = ZF.C
-        bCommonTagEnabled = mc.VE() = TC.SC.C
+        bCommonTagEnabled = mc.VE() = DatasetItem.ParentKind.Info
         bCommonTagReady = CmcLibFilter.Trim.Length > 0
         bCommonTag = bCommonTagEnabled And bCommonTagReady
         bNormalHeads = False
@@ -1175,7 +1175,7 @@ Public Class ND
         If (eeCur Is Nothing) Then
             bNormalHeadsEnabled = False
         Else
-            bNormalHeadsEnabled = eeCur.O
+            bNormalHeadsEnabled = eeCur.ShowPageDimensions
         End If
 
         If (bNormalHeadsEnabled) Then

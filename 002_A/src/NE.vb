@@ -22,7 +22,7 @@ Public Class NE
     ''' </summary>
     Private actionType As String ' Action/Command/etc
     ''' <summary>
-    ''' Name of the control the commands run against. MG.I resolves it under the parent control
+    ''' Name of the control the commands run against. MG.FindControl resolves it under the parent control
     ''' at run time, and it is empty when the attribute is missing.
     ''' </summary>
     Private variableName As String
@@ -302,17 +302,17 @@ Public Class NE
 
     ''' <summary>
     ''' Guarded by a static flag shared by all calls of this overload, so a call made while one
-    ''' is running returns without doing anything. After seq.BB(childNode), the sequence's U and
-    ''' V supply the index and action list, which go to the other overload together with the
+    ''' is running returns without doing anything. After seq.SlideShowEventHandler(childNode), the
+    ''' sequence's GetCurrentSlideShowSlide and GetSlideOEContext supply the index and action list, which go to the other overload together with the
     ''' sequence's parent control.
     ''' </summary>
-    Public Shared Sub QB(ByVal seq As KE, ByVal childNode As KE.IE)
+    Public Shared Sub QB(ByVal seq As KE, ByVal childNode As KE.SlideShowEventEnum)
         Static isExecuting As Boolean
         If Not isExecuting Then
             isExecuting = True
-            seq.BB(childNode)
-            Dim curActionIndex As Integer = seq.U()
-            Dim curActionList As OE = seq.V()
+            seq.SlideShowEventHandler(childNode)
+            Dim curActionIndex As Integer = seq.GetCurrentSlideShowSlide()
+            Dim curActionList As OE = seq.GetSlideOEContext()
             NE.QB(curActionList, curActionIndex, seq.Parent)
             isExecuting = False
         End If
@@ -347,7 +347,7 @@ Public Class NE
                 Dim actType As String = action.AB
                 ' Command-kind actions whose control is not found reach ExecO with Nothing,
                 ' which reports the command instead of running it.
-                child = MG.I(name, parentControl)
+                child = MG.FindControl(name, parentControl)
                 ' Command, defined and return actions pass the index minus one, while object
                 ' and process actions pass it unchanged. For a command action, index 1 selects
                 ' references(0), meaning the lines before the first loop line.
@@ -363,14 +363,14 @@ Public Class NE
                     ' Only the pre and post commands run here, around the creation call; the
                     ' main commands are not used by this kind.
                     ExecuteSingle(action.preCommands, -1, child)
-                    objTarget.BD(actionIndex, objCreate)
+                    objTarget.AddMonomerLabel(actionIndex, objCreate)
                     ExecuteSingle(action.postCommands, -1, child)
                 ElseIf (actType = OH.RF) Then
                     ' defined
                     Dim varCreate As String = action.CB
                     Dim varTarget As HD = CType(child, HD)
                     ExecuteSingle(action.preCommands, -1, child)
-                    varTarget.CD(actionIndex - 1, varCreate)
+                    varTarget.AddChainLabel(actionIndex - 1, varCreate)
                     ExecuteSingle(action.postCommands, -1, child)
                 ElseIf (actType = OH.SF) Then
                     ' process
@@ -378,13 +378,13 @@ Public Class NE
                     Dim defaultValue As Integer = action.EB
                     Dim processTarget As HD = CType(child, HD)
                     ExecuteSingle(action.preCommands, -1, child)
-                    processTarget.DD(actionIndex, processCreate, defaultValue)
+                    processTarget.AddResidueLabel(actionIndex, processCreate, defaultValue)
                     ExecuteSingle(action.postCommands, -1, child)
                 ElseIf (actType = OH.UF) Then
                     ' return
                     Dim retVal As GD = CType(child, GD)
                     If Not retVal Is Nothing Then
-                        retVal.RC(actionIndex - 1)
+                        retVal.JumpToFrame(actionIndex - 1)
                     End If
                 End If
             Next
@@ -405,7 +405,7 @@ Public Class NE
         For index As Integer = numActions - 1 To 0 Step -1
             Dim action As NE = actionList.D(index)
             Dim name As String = action.Z
-            child = MG.I(name, parentControl)
+            child = MG.FindControl(name, parentControl)
             ExecuteSingle(count, action, child)
         Next index
     End Sub
@@ -514,43 +514,43 @@ Public Class NE
                 Case EM.C(21005).ToLower
                     ' These first cases act on a GD target; any other control type throws on
                     ' the cast.
-                    CType(target, GD).MC(CInt(CmdSplit(1)))
+                    CType(target, GD).GotoFrame(CInt(CmdSplit(1)))
                 Case EM.C(21026).ToLower
-                    CType(target, GD).OC(CmdSplit(1))
+                    CType(target, GD).bgColor(CmdSplit(1))
                 Case EM.C(21043).ToLower
-                    CType(target, GD).LC(CmdSplit(1), CmdSplit(2))
+                    CType(target, GD).SetVariable(CmdSplit(1), CmdSplit(2))
                 Case EM.C(21068).ToLower
-                    CType(target, GD).NC()
+                    CType(target, GD).Play()
                 Case EM.C(21079).ToLower
-                    CType(target, GD).PC(CmdSplit(1))
+                    CType(target, GD).flashVars(CmdSplit(1))
                 Case EM.C(21100).ToLower
-                    CType(target, GD).QC(CInt(CmdSplit(1)))
+                    CType(target, GD).scaleMode(CInt(CmdSplit(1)))
 
 
                 Case EM.C(21121).ToLower
-                    CType(target, HD).MD(CmdSplit(1), CmdSplit(2))
+                    CType(target, HD).ShowDistanceFromSpecs(CmdSplit(1), CmdSplit(2))
 
                 ' Cases with two labels accept either of two spellings for the same call.
                 Case EM.C(21138).ToLower, EM.C(21159).ToLower
-                    CType(target, HD).MB.put_BackColor(Convert.ToUInt32(CmdSplit(1)))
+                    CType(target, HD).myM.put_BackColor(Convert.ToUInt32(CmdSplit(1)))
                 Case EM.C(21186).ToLower, EM.C(21219).ToLower
-                    CType(target, HD).MB.put_GraphicsQuality(CInt(CmdSplit(1)))
+                    CType(target, HD).myM.put_GraphicsQuality(CInt(CmdSplit(1)))
                 Case EM.C(21258).ToLower, EM.C(21279).ToLower
-                    CType(target, HD).MB.put_LineWidth(CDbl(CmdSplit(1)))
+                    CType(target, HD).myM.put_LineWidth(CDbl(CmdSplit(1)))
                 Case EM.C(21306).ToLower, EM.C(21319).ToLower
-                    CType(target, HD).MB.put_Mouse(CInt(CmdSplit(1)))
+                    CType(target, HD).myM.put_Mouse(CInt(CmdSplit(1)))
                 Case EM.C(21338).ToLower, EM.C(21353).ToLower
-                    CType(target, HD).LC(CmdSplit(1), True)
+                    CType(target, HD).SetSource(CmdSplit(1), True)
                 Case EM.C(21374).ToLower, EM.C(21385).ToLower
-                    CType(target, HD).MB.put_Spin(CInt(CmdSplit(1)))
+                    CType(target, HD).myM.put_Spin(CInt(CmdSplit(1)))
                 Case EM.C(21402).ToLower, EM.C(21425).ToLower
-                    CType(target, HD).MB.put_Projection(CInt(CmdSplit(1)))
+                    CType(target, HD).myM.put_Projection(CInt(CmdSplit(1)))
                 Case EM.C(21454).ToLower, EM.C(21473).ToLower
-                    CType(target, HD).MB.put_DepthCue(CInt(CmdSplit(1)))
+                    CType(target, HD).myM.put_DepthCue(CInt(CmdSplit(1)))
                 Case EM.C(21498).ToLower
-                    CType(target, HD).CD(CInt(CmdSplit(1)), CmdSplit(2))
+                    CType(target, HD).AddChainLabel(CInt(CmdSplit(1)), CmdSplit(2))
                 Case EM.C(21533).ToLower
-                    CType(target, HD).BD(CInt(CmdSplit(1)), CmdSplit(2))
+                    CType(target, HD).AddMonomerLabel(CInt(CmdSplit(1)), CmdSplit(2))
 
 
                 ' These two act on the target's parent as a ZD rather than on the target. The
@@ -561,83 +561,83 @@ Public Class NE
                     CType(target.Parent, ZD).DC(target.Name, CmdSplit)
 
                 Case EM.C(21640).ToLower
-                    CType(target, HD).MB.SetDisplayStyle(CmdSplit(1), CmdSplit(2))
+                    CType(target, HD).myM.SetDisplayStyle(CmdSplit(1), CmdSplit(2))
                 Case EM.C(21673).ToLower
-                    CType(target, HD).MB.SetAtomDisplayStyle(CmdSplit(1))
+                    CType(target, HD).myM.SetAtomDisplayStyle(CmdSplit(1))
                 Case EM.C(21714).ToLower
-                    CType(target, HD).MB.SetDNADisplayStyle(CmdSplit(1))
+                    CType(target, HD).myM.SetDNADisplayStyle(CmdSplit(1))
                 Case EM.C(21753).ToLower
-                    CType(target, HD).MB.SetLabelDisplayStyle(CmdSplit(1))
+                    CType(target, HD).myM.SetLabelDisplayStyle(CmdSplit(1))
                 Case EM.C(21796).ToLower
-                    CType(target, HD).MB.SetProteinDisplayStyle(CmdSplit(1))
+                    CType(target, HD).myM.SetProteinDisplayStyle(CmdSplit(1))
                 Case EM.C(21843).ToLower
-                    CType(target, HD).MB.SetSurfaceDisplayStyle(CmdSplit(1))
+                    CType(target, HD).myM.SetSurfaceDisplayStyle(CmdSplit(1))
 
                 Case EM.C(21890).ToLower
-                    CType(target, HD).MB.SetColor(Convert.ToUInt32(CmdSplit(1)))
+                    CType(target, HD).myM.SetColor(Convert.ToUInt32(CmdSplit(1)))
                 Case EM.C(21909).ToLower
-                    CType(target, HD).MB.SetColorScheme(CmdSplit(1), CmdSplit(2))
+                    CType(target, HD).myM.SetColorScheme(CmdSplit(1), CmdSplit(2))
                 Case EM.C(21940).ToLower
-                    CType(target, HD).MB.SetAtomColorScheme(CmdSplit(1))
+                    CType(target, HD).myM.SetAtomColorScheme(CmdSplit(1))
                 Case EM.C(21979).ToLower
-                    CType(target, HD).MB.SetSurfaceColorScheme(CmdSplit(1))
+                    CType(target, HD).myM.SetSurfaceColorScheme(CmdSplit(1))
 
                 Case EM.C(22024).ToLower
-                    CType(target, HD).MB.SurfaceCreate()
+                    CType(target, HD).myM.SurfaceCreate()
                 Case EM.C(22053).ToLower, EM.C(22084).ToLower
-                    CType(target, HD).MB.SurfacesRemove()
+                    CType(target, HD).myM.SurfacesRemove()
 
                 Case EM.C(22113).ToLower
-                    CType(target, HD).MB.LabelsAdd()
+                    CType(target, HD).myM.LabelsAdd()
                 Case EM.C(22134).ToLower
-                    CType(target, HD).MB.LabelsRemove()
+                    CType(target, HD).myM.LabelsRemove()
 
                 Case EM.C(22161).ToLower
-                    CType(target, HD).MB.MonitorCreate(CmdSplit(1))
+                    CType(target, HD).myM.MonitorCreate(CmdSplit(1))
                 Case EM.C(22190).ToLower, EM.C(22221).ToLower
-                    CType(target, HD).MB.MonitorsRemove()
+                    CType(target, HD).myM.MonitorsRemove()
 
                 ' Unlike the cases around them, these call HD's own members rather than MB,
                 ' passing True as the second argument.
                 Case EM.C(22250).ToLower
                     Dim selTarget As HD = CType(target, HD)
-                    selTarget.MC(CmdSplit(1), True)
+                    selTarget.LoadFile(CmdSplit(1), True)
                 Case EM.C(22275).ToLower
                     Dim q As HD = CType(target, HD)
-                    q.NC(CmdSplit(1), True)
+                    q.ImportFile(CmdSplit(1), True)
                 Case EM.C(22306).ToLower
-                    CType(target, HD).MB.Undo()
+                    CType(target, HD).myM.Undo()
                 Case EM.C(22317).ToLower
-                    CType(target, HD).MB.Redo()
+                    CType(target, HD).myM.Redo()
                 Case EM.C(22328).ToLower
-                    CType(target, HD).MB.Cut()
+                    CType(target, HD).myM.Cut()
                 Case EM.C(22337).ToLower
-                    CType(target, HD).MB.Copy()
+                    CType(target, HD).myM.Copy()
                 Case EM.C(22348).ToLower
-                    CType(target, HD).MB.Paste()
+                    CType(target, HD).myM.Paste()
                 Case EM.C(22361).ToLower
-                    CType(target, HD).MB.Delete()
+                    CType(target, HD).myM.Delete()
 
 
                 Case EM.C(22376).ToLower
-                    CType(target, HD).MB.SelectAll()
+                    CType(target, HD).myM.SelectAll()
                 Case EM.C(22397).ToLower
-                    CType(target, HD).MB.UnselectAll()
+                    CType(target, HD).myM.UnselectAll()
                 Case EM.C(22422).ToLower
-                    CType(target, HD).MB.SetObjectProperty(CmdSplit(1), CmdSplit(2))
+                    CType(target, HD).myM.SetObjectProperty(CmdSplit(1), CmdSplit(2))
                 Case EM.C(22459).ToLower
-                    CType(target, HD).MB.SelectFromSpec(CmdSplit(1))
+                    CType(target, HD).myM.SelectFromSpec(CmdSplit(1))
 
                 Case EM.C(22490).ToLower
-                    CType(target, HD).MB.Rotate(CSng(CmdSplit(1)), CSng(CmdSplit(2)), CSng(CmdSplit(3)))
+                    CType(target, HD).myM.Rotate(CSng(CmdSplit(1)), CSng(CmdSplit(2)), CSng(CmdSplit(3)))
                 Case EM.C(22505).ToLower
-                    CType(target, HD).MB.Translate(CSng(CmdSplit(1)), CSng(CmdSplit(2)), CSng(CmdSplit(3)))
+                    CType(target, HD).myM.Translate(CSng(CmdSplit(1)), CSng(CmdSplit(2)), CSng(CmdSplit(3)))
                 Case EM.C(22526).ToLower
-                    CType(target, HD).MB.Zoom(CSng(CmdSplit(1)))
+                    CType(target, HD).myM.Zoom(CSng(CmdSplit(1)))
                 Case EM.C(22537).ToLower
-                    CType(target, HD).MB.FitToView()
+                    CType(target, HD).myM.FitToView()
                 Case EM.C(22558).ToLower
-                    CType(target, HD).MB.Refresh()
+                    CType(target, HD).myM.Refresh()
 
                 ' An unknown command word is reported through the target's top-level form,
                 ' which must be an FG. The message wraps the word in EM.C(22575) and

@@ -140,7 +140,7 @@ Public Class UG
 
     ''' <summary>
     ''' The Static firstCall makes the setting lookup run only once. The mode is on unless the
-    ''' trimmed, lower-cased value from MG.W equals Er5360, and FG.AF(Er21545) forces it on either
+    ''' trimmed, lower-cased value from MG.GetAppSetting equals Er5360, and FG.AF(Er21545) forces it on either
     ''' way. Later calls return the cached modeFlag, including any change made through U(Boolean).
     ''' </summary>
     Public Shared Function U() As Boolean
@@ -148,7 +148,7 @@ Public Class UG
         Dim value As String
         If firstCall Then
             firstCall = False
-            value = MG.W(Er10556, Er5360)
+            value = MG.GetAppSetting(Er10556, Er5360)
             UG.U(String.Compare(value.Trim.ToLower, Er5360) <> 0)
             If FG.AF(Er21545) Then
                 UG.U(True)
@@ -161,12 +161,12 @@ Public Class UG
     End Sub
 
     ''' <summary>
-    ''' Recomputes settingEnabled from MG.W(Er10615, Er53346) in the same way U() does. It then
+    ''' Recomputes settingEnabled from MG.GetAppSetting(Er10615, Er53346) in the same way U() does. It then
     ''' always turns on flags N, M and J (ordinals 7, 6 and 5), whatever that setting is.
     ''' </summary>
     Public Shared Sub V()
         Dim value As String
-        value = MG.W(Er10615, Er53346)
+        value = MG.GetAppSetting(Er10615, Er53346)
         settingEnabled = String.Compare(value.Trim.ToLower, Er5360) <> 0
         UG.J(RG.N, True)
         UG.J(RG.M, True)
@@ -188,7 +188,7 @@ Public Class UG
     Public Shared Function Y(ByVal A As GC) As SG
         Dim result As SG = SG.D
         Dim current As FG = FG.A
-        If YF.D.DB(A.TB) Then
+        If YF.D.Contains(A.TB) Then
             Return SG.A
         End If
         Return SG.I
@@ -360,7 +360,7 @@ Public Class UG
             End If
 
             Dim modified As Date
-            modified = MG.A(value)
+            modified = MG.DateFromYyMmDd(value)
 
             isValid = False
             isValid = True

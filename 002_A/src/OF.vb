@@ -43,16 +43,16 @@ Public Class [OF]
     ''' </summary>
     Private m_IsReadOnly As Boolean
     ''' <summary>
-    ''' The {0} is filled with YF.D.U() when the confirmation box is built.
+    ''' The {0} is filled with YF.D.NotesUrl() when the confirmation box is built.
     ''' </summary>
     Private m_DeleteAllPrompt As String = "Delete all page comments of {0}?"
 #End Region
 
 #Region "Events"
     ''' <summary>
-    ''' Signature of WF; the argument is the entry fetched with YF.D.CB for the clicked row.
+    ''' Signature of WF; the argument is the entry fetched with YF.D.ItemT for the clicked row.
     ''' </summary>
-    Public Delegate Sub i(ByVal aDataItem As TC)
+    Public Delegate Sub i(ByVal aDataItem As DatasetItem)
 
     ''' <summary>
     ''' Raised only from ListEntryClicked, after the new index is stored and its comment is shown.
@@ -150,7 +150,7 @@ Public Class [OF]
         ' them.
         Dim togglebtnwidth As Integer = myCtrlOpenInfo.Width + myCtrlOpenCreate.Width + Z
 
-        myCtrlAddLbl.ForeColor = KG.TB
+        myCtrlAddLbl.ForeColor = KG.SlateBlue
         myCtrlPageCommentTitle.ForeColor = System.Drawing.Color.Black
 
         '*** first line -> current file + buttons
@@ -265,7 +265,7 @@ Public Class [OF]
 #Region "Show Comments"
     ''' <summary>
     ''' Exits silently when YF.D is Nothing. Otherwise the list is refilled with OF and the row at
-    ''' YF.D.Y is selected with NF, under m_PreventSelectionChangeList.
+    ''' YF.D.Index is selected with NF, under m_PreventSelectionChangeList.
     ''' </summary>
     Public Sub BG()
         'only show current contents without changing dirty status of
@@ -278,7 +278,7 @@ Public Class [OF]
         Me.OF(myCtrlPagesList, YF.D)
 
         m_PreventSelectionChangeList = True
-        lCurrentSheet = YF.D.Y           'list selected
+        lCurrentSheet = YF.D.Index           'list selected
         Me.NF(myCtrlPagesList, lCurrentSheet)
 
         m_PreventSelectionChangeList = False
@@ -294,7 +294,7 @@ Public Class [OF]
     ''' the text is "Group: " + RB() + " (3)"; when aCount is 1 there is no count. The text always
     ''' goes into the Tag but only onto the label when the file is writable.
     ''' </summary>
-    Public Sub DG(ByVal aEvent As TC.SC, ByVal aItem As DC, ByVal aCount As Integer)
+    Public Sub DG(ByVal aEvent As DatasetItem.ParentKind, ByVal aItem As DC, ByVal aCount As Integer)
         Dim st As String = ""
         Dim stShow As String
 
@@ -329,8 +329,8 @@ Public Class [OF]
         End If
 
         'change list if pagecomment added on clicked object
-        If (aEvent = TC.SC.D) Then
-            Dim lCurrentSheet As Integer = YF.D.Y
+        If (aEvent = DatasetItem.ParentKind.Results) Then
+            Dim lCurrentSheet As Integer = YF.D.Index
             If (lCurrentSheet <> -1) Then
                 Dim lFlagChange As Boolean = False
 
@@ -366,20 +366,20 @@ Public Class [OF]
 
     ''' <summary>
     ''' Writes the text box into YF.D at aSheet through QB, then calls OB. Callers pass the old
-    ''' YF.D.Y before they change it, so typed text is kept. A read-only file gets no write.
+    ''' YF.D.Index before they change it, so typed text is kept. A read-only file gets no write.
     ''' </summary>
     Public Sub FG(ByVal aSheet As Integer)
         If (m_IsReadOnly) Then Exit Sub
 
         Dim lcomment As String = myCtrlPageCommentText.Text
-        YF.D.QB(lcomment, aSheet)
+        YF.D.SetText(lcomment, aSheet)
 
         'Make current file dirty
-        YF.D.OB()
+        YF.D.SaveXMLToFile()
     End Sub
 
     ''' <summary>
-    ''' When YF.D.Y is -1 the title becomes "Page comment " with an empty argument and the text box
+    ''' When YF.D.Index is -1 the title becomes "Page comment " with an empty argument and the text box
     ''' shows "No page selected." Otherwise the entry from CB supplies the title argument through
     ''' O() and the text through Y. relayout_frame then runs, so the buttons always match what is
     ''' shown.
@@ -388,14 +388,14 @@ Public Class [OF]
         'Determine Current Sheet, Maxsheettext
         Dim lCurSheet As Integer
         Dim lMaxSheetText As String = "Page comment {0}"
-        lCurSheet = YF.D.Y
+        lCurSheet = YF.D.Index
         If (lCurSheet = -1) Then
             myCtrlPageCommentTitle.Text = String.Format(lMaxSheetText, "")
             myCtrlPageCommentText.Text = "No page selected."
         Else
-            Dim itm As TC = YF.D.CB(lCurSheet)
-            myCtrlPageCommentTitle.Text = String.Format(lMaxSheetText, itm.O())
-            myCtrlPageCommentText.Text = itm.Y
+            Dim itm As DatasetItem = YF.D.ItemT(lCurSheet)
+            myCtrlPageCommentTitle.Text = String.Format(lMaxSheetText, itm.DefinedType())
+            myCtrlPageCommentText.Text = itm.Text
         End If
 
         'Framework
@@ -416,7 +416,7 @@ Public Class [OF]
         myCtrlPagesList.Enabled = lEnabled
         myCtrlBtnDeleteAll.Enabled = lEnabled And Not m_IsReadOnly And YF.D.Count > 0
 
-        lCurrentSheet = YF.D.Y
+        lCurrentSheet = YF.D.Index
 
         myAreaPageComment.Enabled = lEnabled And Not (lCurrentSheet = -1) And Not m_IsReadOnly
         myCtrlPageCommentText.Enabled = lEnabled And Not (lCurrentSheet = -1) And Not m_IsReadOnly
@@ -472,8 +472,8 @@ Public Class [OF]
         ' Only OK creates anything. The read-only flag for the new item is taken from cmcFiles.OC
         ' on the returned path. NewListOpen then refills the combo.
         If (l_Dlg_CreateLibrary.ShowDialog(Me) = DialogResult.OK) Then
-            Dim l_Path As String = l_Dlg_CreateLibrary.TG()
-            Dim l_Prompt As String = l_Dlg_CreateLibrary.UG()
+            Dim l_Path As String = l_Dlg_CreateLibrary.getFullHermFN()
+            Dim l_Prompt As String = l_Dlg_CreateLibrary.getTitle()
             Dim l_readonly As Boolean = cmcFiles.OC(l_Path)
             Dim itm As cmcFiles.smcUserFile = New cmcFiles.smcUserFile(l_Path, l_Prompt, l_readonly)
             NewPageCollOpen(itm)
@@ -492,7 +492,7 @@ Public Class [OF]
     Private Sub BtnDeleteClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles myCtrlBtnDelete.Click
         ' QG and act.QE().EB(False) run after this call, so the list and the comment pane are
         ' rebuilt from YF.D.
-        YF.D.EB()
+        YF.D.RemoveCurrentItem()
         QG()
         Dim act As Global.A.FG = Global.A.FG.A
         act.QE().EB(False)
@@ -502,11 +502,11 @@ Public Class [OF]
         Dim lResult As DialogResult
         Dim lPrompt As String
         Dim lCaption As String = Me.Text & " - Delete all"
-        lPrompt = String.Format(m_DeleteAllPrompt, YF.D.U())
+        lPrompt = String.Format(m_DeleteAllPrompt, YF.D.NotesUrl())
         ' Nothing changes unless the user answers Yes.
         lResult = MessageBox.Show(lPrompt, lCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
         If (lResult = DialogResult.Yes) Then
-            YF.D.FB()
+            YF.D.Clear()
             QG()
             Dim act As Global.A.FG = Global.A.FG.A
             act.QE().EB(False)
@@ -516,14 +516,14 @@ Public Class [OF]
     Private Sub BtnMoveUpClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles myCtrlBtnMoveUp.Click
         ' The current text is saved into the current index before GB is called and the list is
         ' redrawn.
-        FG(YF.D.Y)
-        YF.D.GB()
+        FG(YF.D.Index)
+        YF.D.MoveNext()
         QG()
     End Sub
 
     Private Sub BtnMoveDownClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles myCtrlBtnMoveDown.Click
-        FG(YF.D.Y)
-        YF.D.HB()
+        FG(YF.D.Index)
+        YF.D.MovePrevious()
         QG()
     End Sub
 
@@ -533,7 +533,7 @@ Public Class [OF]
     ''' </summary>
     Public Sub QG()
         If (Not m_IsReadOnly) Then
-            YF.D.OB()
+            YF.D.SaveXMLToFile()
         End If
         BG()
         NewCommentShow()
@@ -549,17 +549,17 @@ Public Class [OF]
     Private Sub ListEntryClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles myCtrlPagesList.MouseUp
         If (m_PreventSelectionChangeList) Then Exit Sub
 
-        FG(YF.D.Y)
+        FG(YF.D.Index)
         Dim lList As ListView = CType(sender, ListView)
         If (lList.SelectedIndices.Count > 0) Then
-            Dim lSelItem As TC
+            Dim lSelItem As DatasetItem
             Dim lSheet As Integer = lList.SelectedIndices(0)
-            lSelItem = YF.D.CB(lSheet)
+            lSelItem = YF.D.ItemT(lSheet)
             If (Not lSelItem Is Nothing) Then
                 m_SelectionChangeList = True
 
                 'switch to slide that operator clicked on
-                YF.D.Y = lSheet
+                YF.D.Index = lSheet
 
                 'show current sheet comment to operator
                 NewCommentShow()
@@ -593,13 +593,13 @@ Public Class [OF]
 
 #Region "Help"
     ''' <summary>
-    ''' The help topic key comes from cmcFiles.IB and the help file from DD.HelpNamespace of the
-    ''' shared FG instance.
+    ''' The help topic key comes from cmcFiles.IB and the help file from myHelpProvider.HelpNamespace
+    ''' of the shared FG instance.
     ''' </summary>
     Protected Overrides Sub TD()
         Dim lProject As Global.A.FG = Global.A.FG.A
         Dim lKey As String = cmcFiles.IB
-        Help.ShowHelp(Me, lProject.DD.HelpNamespace, HelpNavigator.Topic, lKey)
+        Help.ShowHelp(Me, lProject.myHelpProvider.HelpNamespace, HelpNavigator.Topic, lKey)
     End Sub
 #End Region
 

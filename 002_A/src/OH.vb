@@ -535,7 +535,7 @@ Public Class OH
     ''' <summary>
     ''' Resolves an integer from a reference held in the PF attribute, written as a control
     ''' name, a dot and a property name. The reference must split into exactly two parts. For
-    ''' box.Width, box and container go to Global.A.MG.I; if that returns a GD, its KC("Width")
+    ''' box.Width, box and container go to Global.A.MG.FindControl; if that returns a GD, its KC("Width")
     ''' text is converted with Val, which reads leading digits and gives 0 for non-numeric text.
     ''' No dot, two or more dots, or a control of another type all leave defaultValue.
     ''' </summary>
@@ -549,10 +549,10 @@ Public Class OH
             propertyName = parts(1)
             ' The Global qualifier is needed because MG inside this class names the shared
             ' string field, not the type.
-            found = Global.A.MG.I(controlName, container)
+            found = Global.A.MG.FindControl(controlName, container)
             If TypeOf found Is GD Then
                 source = CType(found, GD)
-                text = source.KC(propertyName)
+                text = source.GetVariable(propertyName)
                 result = CInt(Val(text))
             End If
         End If
@@ -1743,5 +1743,64 @@ Public Class OH
             End If
         Next
         Return value
+    End Function
+
+    ''' <summary>
+    ''' Kinds of slide data named by field 4 of a slide-show command, read by KE.LoadSlideShow.
+    ''' </summary>
+    Public Const cSLIDE_SHOW_DATA_TYPE_NONE As String = "0"
+    Public Const cSLIDE_SHOW_DATA_TYPE_GROUP As String = "1"
+    Public Const cSLIDE_SHOW_DATA_TYPE_DIR As String = "2"
+    Public Const cSLIDE_SHOW_DATA_TYPE_DETAILS As String = "3"
+    Public Const cSLIDE_SHOW_DATA_TYPE_ALL_CONSTULTS As String = "4"
+
+    ''' <summary>
+    ''' One slide per file of the folder, in name order: slide n loads file n into the control
+    ''' named idConst.
+    ''' </summary>
+    Public Shared Function GetSlideShowByDirName(ByVal idConst As String, ByVal dirName As String) As String
+        Dim files As String() = IO.Directory.GetFiles(dirName)
+        Array.Sort(files, StringComparer.OrdinalIgnoreCase)
+        Return BuildSlideShow(idConst, files)
+    End Function
+
+    ''' <summary>
+    ''' No slide groups are kept in this program, so the show has no slides.
+    ''' </summary>
+    Public Shared Function GetSlideShowByGroupId(ByVal idConst As String, ByVal groupId As String) As String
+        Return BuildSlideShow(idConst, New String() {})
+    End Function
+
+    ''' <summary>
+    ''' No slide details are kept in this program, so the show has no slides.
+    ''' </summary>
+    Public Shared Function GetSlideShowByDetails(ByVal idConst As String, ByVal detailsType As String, ByVal detailsSubType As String) As String
+        Return BuildSlideShow(idConst, New String() {})
+    End Function
+
+    ''' <summary>
+    ''' No slide data is kept in this program, so the show has no slides.
+    ''' </summary>
+    Public Shared Function GetAllSlideShowData(ByVal idConst As String) As String
+        Return BuildSlideShow(idConst, New String() {})
+    End Function
+
+    ''' <summary>
+    ''' The slide show as one action element (XB) for the control named idConst (KF): each slide
+    ''' is a load-file command line, and loop lines separate the slides, so NE runs segment n - 1
+    ''' for slide n.
+    ''' </summary>
+    Private Shared Function BuildSlideShow(ByVal idConst As String, ByVal slideFiles As String()) As String
+        Dim lines As New List(Of String)
+        For Each slideFile As String In slideFiles
+            If lines.Count > 0 Then lines.Add(EM.C(705))
+            lines.Add(EM.C(22250) & EM.C(15742) & slideFile)
+        Next
+        Dim doc As New XmlDocument()
+        Dim action As XmlElement = doc.CreateElement(XB)
+        action.SetAttribute(KF, idConst)
+        action.InnerText = String.Join(EM.C(9740), lines)
+        doc.AppendChild(action)
+        Return doc.OuterXml
     End Function
 End Class

@@ -101,10 +101,10 @@ Partial Class PE
 
     End Sub
     ''' <summary>
-    ''' Returns MG.V()'s text unchanged.
+    ''' Returns MG.CompatibilityModeVersionText()'s text unchanged.
     ''' </summary>
     Private Function GetVersionText() As String
-        Dim ReturnMessage As String = MG.V()
+        Dim ReturnMessage As String = MG.CompatibilityModeVersionText()
 
         ReturnMessage = ReturnMessage + ""
         Return ReturnMessage

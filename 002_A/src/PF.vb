@@ -20,9 +20,10 @@ Partial Public Class PF
     ''' InitAppearance, which lays out the controls, then calls InitData to find the first missing
     ''' file name in the directory from MD, then calls myShowData to copy that name and number into
     ''' the controls. This order matters because myShowData reads the fields that InitData sets. On
-    ''' OK, myCheckAndSaveFile rejects an empty title, builds the content through Global.A.RC.JB and
-    ''' writes it with PC. Only a successful write sets DialogResult to OK, after which callers read
-    ''' getFullHermFN and getTitle.
+    ''' OK, myCheckAndSaveFile rejects an empty title, builds the content through
+    ''' DatasetItemCollection.NewDataset and writes it with PC. Only a successful write sets
+    ''' DialogResult to OK, after which callers read getFullHermFN and getTitle. A click on the form
+    ''' itself shows the data again through myShowData.
     ''' </summary>
     Public Sub New()
         MyBase.New()
@@ -58,7 +59,7 @@ Partial Public Class PF
     Dim mFormatCheckFileSave As String = ""
 
     'contains the current project
-    Dim mcProject As String = MG.S()
+    Dim mcProject As String = MG.CurrentUser()
 
     ''' <summary>
     ''' Returns an empty string when InitData found no free number within the maximum, so the result
@@ -141,7 +142,7 @@ Partial Public Class PF
                 aMessage = String.Format(mFormatCheckFileLength, mcNextHermNum, mcMxNbOfHermPg)
                 'create a dialog with the given message 
                 aDialog = New AF
-                aDialog.RE(aCaption, aMessage)
+                aDialog.ShowMessage(aCaption, aMessage)
                 'show the dialog synchronously 
 
                 aDialog.ShowDialog()
@@ -185,7 +186,7 @@ Partial Public Class PF
     ''' title and description start from the padded number, so each new page gets a distinct
     ''' default. If anything throws, the exception text replaces the info box content.
     ''' </summary>
-    Private Sub myShowData()
+    Private Sub myShowData() Handles Me.Click
         'Shows the information held by this page in the form's controls.
 
         Dim fnHerm As String = Me.mFullHermFN
@@ -258,7 +259,7 @@ Partial Public Class PF
 
         ' in this order as we are reducing the size of the control
         Me.myCtrlGrpDscr.SetBounds(aLeft, aTop, aWidth, aHeight, BoundsSpecified.Y Or BoundsSpecified.Height)
-        Me.myCtrlGrpDscr.Anchor = LG.Z
+        Me.myCtrlGrpDscr.Anchor = LG.AllSides
 
 
         '***************************************
@@ -302,7 +303,7 @@ Partial Public Class PF
         Else
 
             'handle on the generation of the text file
-            Dim aHermContentWithMetadata As String = Global.A.RC.JB(False, aHermTitleMeta, aHermContent, aHermBaseDir)
+            Dim aHermContentWithMetadata As String = Global.A.DatasetItemCollection.NewDataset(False, aHermTitleMeta, aHermContent, aHermBaseDir)
 
             ' save the file on disk, according to the action
             aRes = Telsavex.mc.mcGlobals.cmcFiles.PC(aFullHermFN, aHermContentWithMetadata)
@@ -317,7 +318,7 @@ Partial Public Class PF
             Dim aDialog As AF
             Dim aDlgRes As DialogResult
             aDialog = New AF
-            aDialog.RE(aCaption, aMessage)
+            aDialog.ShowMessage(aCaption, aMessage)
             'show the dialog synchronously 
             aDlgRes = aDialog.ShowDialog()
             aDialog.Dispose()

@@ -109,26 +109,26 @@ Public Class PaddingBorderPanel
         Dim xmlAttributes As System.Xml.XmlAttributeCollection = xmlNode.Attributes
 
         'get margins
-        stringTemp = XmlManager.GetXmlAttributeValue(xmlAttributes, XmlManager.KeyBorderAll, "", False)
+        stringTemp = OH.FI(xmlAttributes, OH.FE, "", False)
         ' An empty string means no value, so the control keeps its current value; text such as
         ' "abc" makes CType throw InvalidCastException, and a number outside 0 to 100 is rejected
         ' by the control.
         If stringTemp.Length > 0 Then
             myCtrlBorderAll.Value = CType(stringTemp, Int32)
         End If
-        stringTemp = XmlManager.GetXmlAttributeValue(xmlAttributes, XmlManager.KeyBorderLeft, "", False)
+        stringTemp = OH.FI(xmlAttributes, OH.GE, "", False)
         If stringTemp.Length > 0 Then
             myCtrlBorderL.Value = CType(stringTemp, Int32)
         End If
-        stringTemp = XmlManager.GetXmlAttributeValue(xmlAttributes, XmlManager.KeyBorderTop, "", False)
+        stringTemp = OH.FI(xmlAttributes, OH.HE, "", False)
         If stringTemp.Length > 0 Then
             myCtrlBorderT.Value = CType(stringTemp, Int32)
         End If
-        stringTemp = XmlManager.GetXmlAttributeValue(xmlAttributes, XmlManager.KeyBorderRight, "", False)
+        stringTemp = OH.FI(xmlAttributes, OH.IE, "", False)
         If stringTemp.Length > 0 Then
             myCtrlBorderR.Value = CType(stringTemp, Int32)
         End If
-        stringTemp = XmlManager.GetXmlAttributeValue(xmlAttributes, XmlManager.KeyBorderBottom, "", False)
+        stringTemp = OH.FI(xmlAttributes, OH.JE, "", False)
         If stringTemp.Length > 0 Then
             myCtrlBorderB.Value = CType(stringTemp, Int32)
         End If

@@ -5,9 +5,9 @@
 Friend Class QI
 
   ''' <summary>
-  ''' emptyDate is never assigned, so it holds the default DateTime.
+  ''' The earliest date a FileTime holds, so ToBytes can store it.
   ''' </summary>
-  Private Shared emptyDate As DateTime
+  Private Shared emptyDate As DateTime = DateTime.FromFileTime(0)
   Friend M As AI
 
   Public Sub New(ByVal info As AI)

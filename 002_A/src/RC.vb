@@ -105,7 +105,7 @@ Public Class DatasetItemCollection
     Private _notesUrl As String = ""
     Private _nodeText2 As String = ""
     Private _nodeText3 As String = ""
-    Private _unknownColor As Color = KG.N
+    Private _unknownColor As Color = KG.CodeViewFontAttributeColor
     Private _unknownRed As Boolean = False
 
     Public Function NotesUrl() As String
@@ -245,13 +245,13 @@ Public Class DatasetItemCollection
     End Sub
     ''' <summary>
     ''' Builds the text of a new dataset XML by joining fixed EM.C fragments with the OH.AJ stamp
-    ''' (used twice), firstValue, the owner and secondValue. The owner is MG.S() unless useAlternate
+    ''' (used twice), firstValue, the owner and secondValue. The owner is MG.CurrentUser() unless useAlternate
     ''' selects a fixed value, and is wrapped in the EM.C(10212)/EM.C(10231) pair.
     ''' </summary>
     Public Overloads Shared Function NewDataset(ByVal firstValue As String, ByVal secondValue As String, ByVal useAlternate As Boolean) As String
         Dim result As String = ""
         Dim stamp As String = OH.AJ()
-        Dim owner As String = MG.S()
+        Dim owner As String = MG.CurrentUser()
         If useAlternate = True Then owner = EM.C(10195)
         owner = EM.C(10212) & owner & EM.C(10231)
         result = result & EM.C(10238) & stamp & EM.C(10321) & stamp & EM.C(10352)
@@ -345,7 +345,7 @@ Public Class DatasetItemCollection
         Dim colorNode As System.Xml.XmlNode = root.SelectSingleNode(OH.NB)
         If colorNode IsNot Nothing Then
             Dim colorText As String = OH.FI(colorNode.Attributes, OH.TG, "", False)
-            ' The existing _unknownColor, initially KG.N, is handed to OH.OI along with the text.
+            ' The existing _unknownColor, initially KG.CodeViewFontAttributeColor, is handed to OH.OI along with the text.
             _unknownColor = OH.OI(colorText, _unknownColor)
             _unknownRed = OH.EI(colorNode.Attributes, OH.UG, False)
         End If

@@ -116,7 +116,7 @@ Partial Class RE
         'myCtrlAlignment
         '
         Me.myCtrlAlignment.Location = New System.Drawing.Point(16, 48)
-        Me.myCtrlAlignment.JB = System.Drawing.ContentAlignment.MiddleCenter
+        Me.myCtrlAlignment.Alignment = System.Drawing.ContentAlignment.MiddleCenter
         Me.myCtrlAlignment.Name = "myCtrlAlignment"
         Me.myCtrlAlignment.Size = New System.Drawing.Size(140, 104)
         Me.myCtrlAlignment.TabIndex = 0

@@ -45,8 +45,8 @@ Partial Public Class RE
     End Sub
 
     'handle subclassed control events
-    Private Sub myCtrlAlignment_OnAlignmentChanged(ByVal ctrl As WC) Handles myCtrlAlignment.IB
-        Dim iAlignment As ContentAlignment = ctrl.JB
+    Private Sub myCtrlAlignment_OnAlignmentChanged(ByVal ctrl As WC) Handles myCtrlAlignment.ValueChanged
+        Dim iAlignment As ContentAlignment = ctrl.Alignment
         ' Each alignment change is forwarded straight to HH.C.
         HH.C(iAlignment)
     End Sub
@@ -76,7 +76,7 @@ Partial Public Class RE
             End If
             ialignment = OH.NI(LabelAttrbs, ContentAlignment.MiddleCenter)
 
-            myCtrlAlignment.JB = ialignment
+            myCtrlAlignment.Alignment = ialignment
 
             ' Events are re-enabled only after both controls are updated, so later user clicks
             ' reach HH again.

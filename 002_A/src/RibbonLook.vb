@@ -138,14 +138,14 @@ Public Class RibbonLook
         ostl.QD.BackgroundImage = cmcgRes2.mcGetResourceImage(EM.C(49715))
         iFullHt = ostl.QD.BackgroundImage.Height
         ostl.QD.SetBounds(tPosX, tPosY, nWdth, iFullHt)   ' top level
-        ostl.QD.Anchor = LG.U
+        ostl.QD.Anchor = LG.TopLeftRight
         ostl.QD.Dock = DockStyle.None
         ostl.RD.BackgroundImage = cmcgRes2.mcGetResourceImage(EM.C(49748))
         iSrchHt = ostl.RD.BackgroundImage.Height
         ' RD sits one pixel above the client bottom; with client height 500 and an image 30 tall,
         ' Y is 469 and the strip ends at 499.
         tPosY = ostl.ClientSize.Height - 1 - iSrchHt
-        ostl.RD.Anchor = LG.V
+        ostl.RD.Anchor = LG.BottomLeftRight
         ostl.RD.Dock = DockStyle.None
         ostl.RD.SetBounds(tPosX, tPosY, nWdth, iSrchHt)
 
@@ -230,16 +230,16 @@ Public Class RibbonLook
         Select Case BorderNum
             Case 0
                 sFiller = Rng1
-                vDockStl = LG.U
+                vDockStl = LG.TopLeftRight
             Case 1
                 sFiller = Rng2
-                vDockStl = LG.Y
+                vDockStl = LG.RightTopBottom
             Case 2
                 sFiller = Rng3
-                vDockStl = LG.V
+                vDockStl = LG.BottomLeftRight
             Case 3
                 sFiller = Rng4
-                vDockStl = LG.W
+                vDockStl = LG.LeftTopBottom
         End Select
 
         oImage = cmcgRes2.mcGetResourceImage(sFiller)
@@ -306,16 +306,16 @@ Public Class RibbonLook
         Select Case CornerNum
             Case 4
                 sFiller = Crnr1
-                vDockStl = LG.M
+                vDockStl = LG.TopLeft
             Case 5
                 sFiller = Crnr2
-                vDockStl = LG.N
+                vDockStl = LG.TopRight
             Case 6
                 sFiller = Crnr3
-                vDockStl = LG.I
+                vDockStl = LG.BottomLeft
             Case 7
                 sFiller = Crnr4
-                vDockStl = LG.J
+                vDockStl = LG.BottomRight
         End Select
 
         oImage = cmcgRes2.mcGetResourceImage(sFiller)
@@ -350,10 +350,10 @@ Public Class RibbonLook
 
         'sets anchor and docking properties
         imgCorner.Anchor = vDockStl
-        ' The control's Region is set to what MG.C returns for the bitmap and Color.Black. Windows
+        ' The control's Region is set to what MG.RegionFromBitmap returns for the bitmap and Color.Black. Windows
         ' Forms only paints and hit-tests a control inside its Region, and the image is cast to
         ' Bitmap for this call.
-        imgCorner.Region = MG.C(CType(oImage, Bitmap), Color.Black)
+        imgCorner.Region = MG.RegionFromBitmap(CType(oImage, Bitmap), Color.Black)
 
         ostl.Controls.Add(imgCorner)
 
@@ -372,42 +372,42 @@ Public Class RibbonLook
         nWdth = ostl.ClientSize.Width - 2
         '***************************************************************************************'
         ' create main FT
-        Dim oCtl As Control = ostl.BE
+        Dim oCtl As Control = ostl.myAreaTitle
         mcAssignImage(oCtl, RibbonImage.Image1)
-        nFtHgt = ostl.BE.BackgroundImage.Height
-        ostl.BE.SetBounds(tPosX, tPosY, nWdth, nFtHgt)   ' top level
-        ostl.BE.Anchor = LG.U
-        ostl.BE.Dock = DockStyle.None
-        oCtl = ostl.CE
+        nFtHgt = ostl.myAreaTitle.BackgroundImage.Height
+        ostl.myAreaTitle.SetBounds(tPosX, tPosY, nWdth, nFtHgt)   ' top level
+        ostl.myAreaTitle.Anchor = LG.TopLeftRight
+        ostl.myAreaTitle.Dock = DockStyle.None
+        oCtl = ostl.myAreaToolBar
         mcAssignImage(oCtl, RibbonImage.Image3)
-        iClntHt = ostl.CE.BackgroundImage.Height
+        iClntHt = ostl.myAreaToolBar.BackgroundImage.Height
         ' For example, a client of 600 by 400 with a BE image 50 tall and a CE image 80 tall puts
         ' BE from Y 1 to 51, CE at Y 319 (400 - 1 - 80), and GE at Y 51 with height 268.
         tPosY = ostl.ClientSize.Height - 1 - iClntHt
-        ostl.CE.Anchor = LG.V
-        ostl.CE.Dock = DockStyle.None
-        ostl.CE.SetBounds(tPosX, tPosY, nWdth, iClntHt)  ' main level
+        ostl.myAreaToolBar.Anchor = LG.BottomLeftRight
+        ostl.myAreaToolBar.Dock = DockStyle.None
+        ostl.myAreaToolBar.SetBounds(tPosX, tPosY, nWdth, iClntHt)  ' main level
         ' mid FT
-        tPosY = ostl.BE.Bottom
+        tPosY = ostl.myAreaTitle.Bottom
         ' This has to run after both BE and CE have their final bounds, since the middle height is
         ' derived from BE.Bottom and CE.Top.
-        nMidHgt = ostl.CE.Top - ostl.BE.Bottom
-        ostl.GE.SetBounds(tPosX, tPosY, nWdth, nMidHgt)
+        nMidHgt = ostl.myAreaToolBar.Top - ostl.myAreaTitle.Bottom
+        ostl.myAreaMain.SetBounds(tPosX, tPosY, nWdth, nMidHgt)
 
-        Dim oPanel As Panel = ostl.GE
+        Dim oPanel As Panel = ostl.myAreaMain
         ' GE is sized before this call because the helpers place the pictures from the panel's
         ' current size. All offsets are zero, so the corners sit flush with the edges.
         mcAddImages(oPanel, RibbonImage.Image60, RibbonImage.Image62, RibbonImage.Image63, RibbonImage.Image11, _
             RibbonImage.Image14, RibbonImage.Image65, RibbonImage.Image16, RibbonImage.Image67, 0, 0, 0, 0)
-        oCtl = ostl.GE
+        oCtl = ostl.myAreaMain
         ' Raises the named pieces in slot order after they are added, so the corners (slots 4 to
         ' 7) end up above the borders and above any other child controls GE already had.
         mcBringCornersToFront(oCtl)
-        ostl.FE.BringToFront()
-        ostl.DE.BackColor = KG.E
+        ostl.myAreaSplitter.BringToFront()
+        ostl.myAreaMainL.BackColor = KG.PanelBlueGray
         ' Only the width is applied; the X, Y and height arguments are ignored because of
         ' BoundsSpecified.Width.
-        ostl.DE.SetBounds(0, 0, 250, 0, BoundsSpecified.Width)
+        ostl.myAreaMainL.SetBounds(0, 0, 250, 0, BoundsSpecified.Width)
 
     End Sub
 
@@ -418,57 +418,57 @@ Public Class RibbonLook
 
         ' The calls on OD, HE, PD, VD, WD and JE come before positioning, because each position
         ' below is computed from the control's Width as it stands at that point.
-        ostl.OD.V(EM.C(49996), EM.C(50043), EM.C(50086), EM.C(50129))
-        ostl.HE.V(NB.MB.A, EM.C(50420), EM.C(50473), EM.C(50522), EM.C(50571), EM.C(50628), EM.C(50687), EM.C(50742), EM.C(50797))
-        ostl.PD.V(EM.C(50860), EM.C(50913), EM.C(50962), EM.C(51011))
-        ostl.VD.V(EM.C(50180), EM.C(50225), EM.C(50266), EM.C(50307))
-        ostl.WD.V(EM.C(51068), EM.C(51113), EM.C(51154), EM.C(51195))
-        ostl.XD.Visible = False
-        ostl.IE.Visible = False
-        ostl.JE.V(EM.C(51244), EM.C(51244), EM.C(51293), EM.C(51338))
+        ostl.myBtnFrmClose.V(EM.C(49996), EM.C(50043), EM.C(50086), EM.C(50129))
+        ostl.myBtnFrmMaximize.V(NB.MB.A, EM.C(50420), EM.C(50473), EM.C(50522), EM.C(50571), EM.C(50628), EM.C(50687), EM.C(50742), EM.C(50797))
+        ostl.myBtnFrmMinimize.V(EM.C(50860), EM.C(50913), EM.C(50962), EM.C(51011))
+        ostl.myBtnTitleHelp.V(EM.C(50180), EM.C(50225), EM.C(50266), EM.C(50307))
+        ostl.myBtnTitleTools.V(EM.C(51068), EM.C(51113), EM.C(51154), EM.C(51195))
+        ostl.myBtnTitleFullScreen.Visible = False
+        ostl.myBtnTitleEdit.Visible = False
+        ostl.myBtnTitleRefresh.V(EM.C(51244), EM.C(51244), EM.C(51293), EM.C(51338))
 
         Dim itmpHgt, itmpWid As Integer
 
         ' Buttons run right to left from five pixels inside BE's right edge along Y 0. Within a
         ' group the gap is 2 pixels and between groups it is 10, giving the groups OD-HE-PD, VD-WD
         ' and JE, then KE.
-        itmpWid = ostl.BE.Width - 5
+        itmpWid = ostl.myAreaTitle.Width - 5
 
         itmpHgt = 0
-        itmpWid = itmpWid - ostl.OD.Width
-        ostl.OD.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
+        itmpWid = itmpWid - ostl.myBtnFrmClose.Width
+        ostl.myBtnFrmClose.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
 
-        itmpWid = itmpWid - 2 - ostl.HE.Width
-        ostl.HE.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
+        itmpWid = itmpWid - 2 - ostl.myBtnFrmMaximize.Width
+        ostl.myBtnFrmMaximize.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
 
-        itmpWid = itmpWid - 2 - ostl.PD.Width
-        ostl.PD.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
+        itmpWid = itmpWid - 2 - ostl.myBtnFrmMinimize.Width
+        ostl.myBtnFrmMinimize.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
 
         ' For example, a BE width of 800 with OD, HE and PD each 30 wide places OD at 765, HE at
         ' 733 and PD at 701; VD then ends ten pixels left of PD, at 691.
-        itmpWid = itmpWid - 10 - ostl.VD.Width
-        ostl.VD.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
+        itmpWid = itmpWid - 10 - ostl.myBtnTitleHelp.Width
+        ostl.myBtnTitleHelp.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
 
-        itmpWid = itmpWid - 2 - ostl.WD.Width
-        ostl.WD.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
+        itmpWid = itmpWid - 2 - ostl.myBtnTitleTools.Width
+        ostl.myBtnTitleTools.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
 
-        itmpWid = itmpWid - 10 - ostl.JE.Width
-        ostl.JE.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
+        itmpWid = itmpWid - 10 - ostl.myBtnTitleRefresh.Width
+        ostl.myBtnTitleRefresh.SetBounds(itmpWid, itmpHgt, 0, 0, BoundsSpecified.Location)
 
-        itmpWid = itmpWid - 2 - ostl.IE.Width
+        itmpWid = itmpWid - 2 - ostl.myBtnTitleEdit.Width
         ' Only KE's X is changed; its Y and size stay as they were.
-        ostl.KE.SetBounds(itmpWid, 0, 0, 0, BoundsSpecified.X)
+        ostl.myCtrlEditIsDirty.SetBounds(itmpWid, 0, 0, 0, BoundsSpecified.X)
 
         ' The hidden controls keep the positions computed above, so making them visible later
         ' shows them in place without another layout pass.
-        ostl.WD.Visible = False
-        ostl.JE.Visible = False
-        ostl.IE.Visible = False
-        ostl.KE.Visible = False
+        ostl.myBtnTitleTools.Visible = False
+        ostl.myBtnTitleRefresh.Visible = False
+        ostl.myBtnTitleEdit.Visible = False
+        ostl.myCtrlEditIsDirty.Visible = False
 
-        ostl.NE.Font = New Font(EM.C(6000), 12.0!, FontStyle.Regular, GraphicsUnit.World, CType(0, Byte))
-        ostl.NE.ForeColor = KG.D
-        Dim oCtl As Control = ostl.NE
+        ostl.myTitleTextLbl.Font = New Font(EM.C(6000), 12.0!, FontStyle.Regular, GraphicsUnit.World, CType(0, Byte))
+        ostl.myTitleTextLbl.ForeColor = KG.TitleNavy
+        Dim oCtl As Control = ostl.myTitleTextLbl
         ' NE gets the same Image1 background that mcSetup gives BE.
         mcAssignImage(oCtl, RibbonImage.Image1)
 
@@ -476,7 +476,7 @@ Public Class RibbonLook
 
 
     ''' <summary>
-    ''' Chooses the SD background from GF.GB(): NB.MB.C, unless that call returns True, in which
+    ''' Chooses the SD background from GF.GetIsDateStampPt(): NB.MB.C, unless that call returns True, in which
     ''' case it is NB.MB.A, the value passed for LE here and for HE in mcSetupButtons. It then
     ''' configures the search-area controls, lays them out with mcsetuptoolbar, and sets SD's
     ''' visibility from UG.S().
@@ -486,28 +486,28 @@ Public Class RibbonLook
         Dim imgTBBk As NB.MB
 
         Dim bToolBarChange As Boolean
-        bToolBarChange = GF.GB()
+        bToolBarChange = GF.GetIsDateStampPt()
 
         imgTBBk = NB.MB.C   ' default background
         If bToolBarChange Then
             imgTBBk = NB.MB.A
         End If
 
-        ostl.QD.V(EM.C(51391), EM.C(51391), EM.C(51391), EM.C(51440))
-        ostl.YD.V(EM.C(51493), EM.C(51530), EM.C(51563), EM.C(51596))
-        ostl.ZD.V(EM.C(51637), EM.C(51674), EM.C(51707), EM.C(51740))
-        ostl.RD.V(EM.C(51781), EM.C(51828), EM.C(51871), EM.C(51914))
-        ostl.UD.V(EM.C(51965), EM.C(52010), EM.C(52051), EM.C(52092))
-        ostl.TD.V(EM.C(52141), EM.C(52184), EM.C(52223), EM.C(52262))
-        ostl.SD.V(imgTBBk, EM.C(52309), EM.C(52354), EM.C(52395), EM.C(52436), EM.C(52485), EM.C(52532), EM.C(52575), EM.C(52618))
-        ostl.LE.V(NB.MB.A, EM.C(52669), EM.C(52724), EM.C(52775), EM.C(52826), EM.C(52885), EM.C(52942), EM.C(52995), EM.C(53048))
-        ostl.OE.O(EM.C(53109), EM.C(53144), EM.C(53181))
-        ostl.PE.O(EM.C(53224), EM.C(53263), "")
+        ostl.myBtnFrmResize.V(EM.C(51391), EM.C(51391), EM.C(51391), EM.C(51440))
+        ostl.myBtnToolbarPrev.V(EM.C(51493), EM.C(51530), EM.C(51563), EM.C(51596))
+        ostl.myBtnToolbarNext.V(EM.C(51637), EM.C(51674), EM.C(51707), EM.C(51740))
+        ostl.myBtnToolbarBookmark.V(EM.C(51781), EM.C(51828), EM.C(51871), EM.C(51914))
+        ostl.myBtnToolbarContents.V(EM.C(51965), EM.C(52010), EM.C(52051), EM.C(52092))
+        ostl.myBtnToolbarHistory.V(EM.C(52141), EM.C(52184), EM.C(52223), EM.C(52262))
+        ostl.myBtnToolbarVoice.V(imgTBBk, EM.C(52309), EM.C(52354), EM.C(52395), EM.C(52436), EM.C(52485), EM.C(52532), EM.C(52575), EM.C(52618))
+        ostl.myBtnToolbarFullScreen.V(NB.MB.A, EM.C(52669), EM.C(52724), EM.C(52775), EM.C(52826), EM.C(52885), EM.C(52942), EM.C(52995), EM.C(53048))
+        ostl.myCtrlFlagDetect3D.O(EM.C(53109), EM.C(53144), EM.C(53181))
+        ostl.myCtrlFlagInteractive.O(EM.C(53224), EM.C(53263), "")
 
         ' Passing True places QD, ZD and YD first; mcsetuptoolbar then lays everything else out
         ' from YD's position.
         mcsetuptoolbar(ostl, True)
-        ostl.SD.Visible = UG.S()
+        ostl.myBtnToolbarVoice.Visible = UG.S()
 
     End Sub
 
@@ -523,72 +523,72 @@ Public Class RibbonLook
 
         If bMoveButtonsRight Then
             ' buttons on right
-            ostl.AE.SetBounds(10, 18, 0, 0, BoundsSpecified.Location)
+            ostl.myBtnToolbarSearch.SetBounds(10, 18, 0, 0, BoundsSpecified.Location)
             ' QD is pinned to CE's bottom-right corner by subtracting its size from CE's size. ZD
             ' then sits ten pixels left of QD, and YD sits KButtonGap left of ZD, both at Y 0.
-            iPosX = ostl.CE.Width - ostl.QD.Width
-            iPosY = ostl.CE.Height - ostl.QD.Height
-            ostl.QD.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+            iPosX = ostl.myAreaToolBar.Width - ostl.myBtnFrmResize.Width
+            iPosY = ostl.myAreaToolBar.Height - ostl.myBtnFrmResize.Height
+            ostl.myBtnFrmResize.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
 
             iPosY = 0
-            iPosX = iPosX - 10 - ostl.ZD.Width
-            ostl.ZD.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+            iPosX = iPosX - 10 - ostl.myBtnToolbarNext.Width
+            ostl.myBtnToolbarNext.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
 
-            iPosX = iPosX - KButtonGap - ostl.YD.Width
-            ostl.YD.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+            iPosX = iPosX - KButtonGap - ostl.myBtnToolbarPrev.Width
+            ostl.myBtnToolbarPrev.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
         End If
 
-        iPosX = ostl.YD.Left
+        iPosX = ostl.myBtnToolbarPrev.Left
         iPosY = 0
         iCmdGap = KCmmdIndent
         iBtnGap = KButtonGap
         ' The width thresholds pick the gaps. A CE 900 wide gives a command gap of 30 and a button
         ' gap of 20; 850 gives 30 and 10; 800 gives 15 and 10; above 920 the defaults of 60 and 20
         ' hold.
-        If ostl.CE.Width <= 820 Then
+        If ostl.myAreaToolBar.Width <= 820 Then
             iCmdGap = 15
-        ElseIf ostl.CE.Width <= 920 Then
+        ElseIf ostl.myAreaToolBar.Width <= 920 Then
             iCmdGap = 30
         End If
-        If ostl.CE.Width <= 870 Then
+        If ostl.myAreaToolBar.Width <= 870 Then
             iBtnGap = 10
         End If
 
         ' *** 
         ' Cmd buttons
-        iPosX = iPosX - iCmdGap - ostl.UD.Width
+        iPosX = iPosX - iCmdGap - ostl.myBtnToolbarContents.Width
         ' Same right-to-left rule as elsewhere: the new X is the previous left edge minus the gap
         ' minus this control's width.
-        ostl.UD.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+        ostl.myBtnToolbarContents.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
 
-        iPosX = iPosX - iBtnGap - ostl.TD.Width
-        ostl.TD.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+        iPosX = iPosX - iBtnGap - ostl.myBtnToolbarHistory.Width
+        ostl.myBtnToolbarHistory.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
 
-        iPosX = iPosX - iBtnGap - ostl.RD.Width
-        ostl.RD.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+        iPosX = iPosX - iBtnGap - ostl.myBtnToolbarBookmark.Width
+        ostl.myBtnToolbarBookmark.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
 
-        iPosX = iPosX - iBtnGap - ostl.LE.Width
-        ostl.LE.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+        iPosX = iPosX - iBtnGap - ostl.myBtnToolbarFullScreen.Width
+        ostl.myBtnToolbarFullScreen.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
 
         ' *** 
         ' search bar
-        iPosX = iPosX - iBtnGap - ostl.SD.Width
-        ostl.SD.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+        iPosX = iPosX - iBtnGap - ostl.myBtnToolbarVoice.Width
+        ostl.myBtnToolbarVoice.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
 
         ' PE and OE are placed side by side, PE first, centred between AE's right edge and SD's
         ' left edge. If they do not fit, they are not moved at all.
-        iLeft = ostl.AE.Right
-        iRight = ostl.SD.Left
+        iLeft = ostl.myBtnToolbarSearch.Right
+        iRight = ostl.myBtnToolbarVoice.Left
         iSpace = iRight - iLeft
-        iNeeded = ostl.OE.Width + ostl.PE.Width
+        iNeeded = ostl.myCtrlFlagDetect3D.Width + ostl.myCtrlFlagInteractive.Width
         If iNeeded <= iSpace Then
             ' For example, AE ending at 200, SD starting at 600 and a combined width of 300 put PE
             ' at 250. The integer division rounds an odd leftover down, so a combined width of 301
             ' starts PE at 249 (200 + 99 \ 2).
             iPosX = iLeft + (iSpace - iNeeded) \ 2
-            ostl.PE.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
-            iPosX = iPosX + ostl.PE.Width
-            ostl.OE.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+            ostl.myCtrlFlagInteractive.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
+            iPosX = iPosX + ostl.myCtrlFlagInteractive.Width
+            ostl.myCtrlFlagDetect3D.SetBounds(iPosX, iPosY, 0, 0, BoundsSpecified.Location)
         End If
 
     End Sub
@@ -630,16 +630,16 @@ Public Class RibbonLook
         Select Case BorderNum
             Case 0
                 nidImageCode = Rng1
-                vDockStl = LG.U
+                vDockStl = LG.TopLeftRight
             Case 1
                 nidImageCode = Rng2
-                vDockStl = LG.Y
+                vDockStl = LG.RightTopBottom
             Case 2
                 nidImageCode = Rng3
-                vDockStl = LG.V
+                vDockStl = LG.BottomLeftRight
             Case 3
                 nidImageCode = Rng4
-                vDockStl = LG.W
+                vDockStl = LG.LeftTopBottom
         End Select
 
         If nidImageCode = RibbonImage.None Then Exit Sub
@@ -702,16 +702,16 @@ Public Class RibbonLook
         Select Case CornerNum
             Case 4
                 nidImageCode = Crnr1
-                vDockStl = LG.M
+                vDockStl = LG.TopLeft
             Case 5
                 nidImageCode = Crnr2
-                vDockStl = LG.N
+                vDockStl = LG.TopRight
             Case 6
                 nidImageCode = Crnr3
-                vDockStl = LG.I
+                vDockStl = LG.BottomLeft
             Case 7
                 nidImageCode = Crnr4
-                vDockStl = LG.J
+                vDockStl = LG.BottomRight
         End Select
 
         oImage = cmcgRes2.mcGetResourceImage(RibbonLook.mcGetResourceName(nidImageCode))
@@ -745,7 +745,7 @@ Public Class RibbonLook
         'sets anchor and docking properties
         imgCorner.Anchor = vDockStl
         ' Same region clipping as in the string-based corner routine.
-        imgCorner.Region = MG.C(CType(oImage, Bitmap), Color.Black)
+        imgCorner.Region = MG.RegionFromBitmap(CType(oImage, Bitmap), Color.Black)
 
         oPanel.Controls.Add(imgCorner)
 

@@ -8,7 +8,7 @@ Imports Telsavex.mc.mcStrings
 Partial Public Class SF
 
     'a delegate declaration for the event to be received when user selects a page in the list
-    Public Delegate Sub PageSelectedHandler(ByVal aDataItem As TC)
+    Public Delegate Sub PageSelectedHandler(ByVal aDataItem As DatasetItem)
 
     'an event to be received when user selects a page in the list
     Public Event PageSelected As PageSelectedHandler
@@ -19,8 +19,8 @@ Partial Public Class SF
     ''' <summary>
     ''' Lists the project's pages in a list view and raises PageSelected with the page the user
     ''' clicks. InitAppearance sets up the list once. ShowData later moves the selection to the
-    ''' index stored in XF.A.Y and sets g_IsSettingIndex around that programmatic change. A mouse-up
-    ''' on the list writes the clicked index back to XF.A.Y and raises the event while XF.C is True.
+    ''' index stored in XF.A.Index and sets g_IsSettingIndex around that programmatic change. A mouse-up
+    ''' on the list writes the clicked index back to XF.A.Index and raises the event while XF.C is True.
     ''' myShowEnabling disables the list whenever TE on FG.A returns True.
     ''' </summary>
     Public Sub New()
@@ -66,7 +66,7 @@ Partial Public Class SF
         'set the index programmatically
         g_IsSettingIndex = True
 
-        Dim aSelectedIndex As Int32 = XF.A.Y
+        Dim aSelectedIndex As Int32 = XF.A.Index
         Me.NF(myCtrlPagesList, aSelectedIndex)
 
         g_IsSettingIndex = False
@@ -103,15 +103,15 @@ Partial Public Class SF
         ' an item is selected
         If aListView.SelectedIndices.Count > 0 Then
 
-            Dim aPageInfo As TC
+            Dim aPageInfo As DatasetItem
             Dim aIndex As Int32
 
             'get the selected index and current page 
             aIndex = CType(aListView.SelectedIndices(0), Int32)
-            ' The list index is used directly as the index into XF.A.CB, so the list rows must
+            ' The list index is used directly as the index into XF.A.ItemT, so the list rows must
             ' follow that collection's order. A Nothing item ends the handler without raising the
             ' event.
-            aPageInfo = XF.A.CB(aIndex)
+            aPageInfo = XF.A.ItemT(aIndex)
             'if there is data, proceed
             If Not aPageInfo Is Nothing Then
 
@@ -120,7 +120,7 @@ Partial Public Class SF
                 XF.C = True
 
                 'current index is the listview index
-                XF.A.Y = aIndex
+                XF.A.Index = aIndex
 
                 'raise the event corresponding to the selection of a page - if anyone cares…
                 RaiseEvent PageSelected(aPageInfo)
@@ -136,14 +136,14 @@ Partial Public Class SF
     End Sub
 
     ''' <summary>
-    ''' Opens the help file named by the HelpNamespace of FG.A's DD at the topic path from JB, with
-    ''' this form as parent.
+    ''' Opens the help file named by the HelpNamespace of FG.A's myHelpProvider at the topic path from
+    ''' JB, with this form as parent.
     ''' </summary>
     Protected Overrides Sub TD()
         'when overriding the base class help, or viewing a help tag, this is the help service
         Dim aFG As FG = FG.A
         Dim aPath As String = Telsavex.mc.mcGlobals.cmcFiles.JB
-        System.Windows.Forms.Help.ShowHelp(Me, aFG.DD.HelpNamespace, HelpNavigator.Topic, aPath)
+        System.Windows.Forms.Help.ShowHelp(Me, aFG.myHelpProvider.HelpNamespace, HelpNavigator.Topic, aPath)
     End Sub
 
 End Class

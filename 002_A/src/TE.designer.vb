@@ -25,39 +25,39 @@ Partial Class TE
         Me.mcCtrlMediaInPanel = New System.Windows.Forms.ComboBox
         Me.myCtrlTabMedium = New System.Windows.Forms.TabControl
         Me.myCtrlTabM_Mol = New System.Windows.Forms.TabPage
-        Me.myCtrlTabM_Mol_File = New O
+        Me.myCtrlTabM_Mol_File = New ControlStringPosition
         Me.myCtrlTabM_Mol_Pos = New S
         Me.myCtrlTabM_Flash = New System.Windows.Forms.TabPage
-        Me.myCtrlTabM_Flash_File = New O
+        Me.myCtrlTabM_Flash_File = New ControlStringPosition
         Me.myCtrlTabM_Flash_Pos = New S
         Me.myCtrlTabM_Flash_Loop = New System.Windows.Forms.CheckBox
         Me.myCtrlTabM_Pic = New System.Windows.Forms.TabPage
-        Me.myCtrlTabM_Pic_File = New O
-        Me.myCtrlTabM_Pic_Align = New M
+        Me.myCtrlTabM_Pic_File = New ControlStringPosition
+        Me.myCtrlTabM_Pic_Align = New FindOrientation
         Me.myCtrlTabM_Pic_Pos = New S
         Me.myCtrlTabM_Browser = New System.Windows.Forms.TabPage
         Me.myCtrlTabM_2D3D = New System.Windows.Forms.TabPage
         Me.myCtrlTabM_2D3D_Pos = New S
         Me.myCtrlTabM_2D3D_Tab = New System.Windows.Forms.TabControl
         Me.myCtrlTabM_2D3D_Tab2D = New System.Windows.Forms.TabPage
-        Me.myCtrlTabM_2D3D_2D_File = New O
+        Me.myCtrlTabM_2D3D_2D_File = New ControlStringPosition
         Me.myCtrlTabM_2D3D_Tab3D = New System.Windows.Forms.TabPage
-        Me.myCtrlTabM_2D3D_3D_File = New O
+        Me.myCtrlTabM_2D3D_3D_File = New ControlStringPosition
         Me.myCtrlTabM_Movie = New System.Windows.Forms.TabPage
-        Me.myCtrlEditText = New U
-        Me.myCtrlEditTitle = New V
+        Me.myCtrlEditText = New UControlQueryToolComment
+        Me.myCtrlEditTitle = New ControlString
         Me.myCtrlButtonsInfo = New System.Windows.Forms.GroupBox
         Me.mcCtrlButtonsInPanel = New System.Windows.Forms.ComboBox
         Me.myCtrlTabButton = New System.Windows.Forms.TabControl
         Me.TabPage9 = New System.Windows.Forms.TabPage
-        Me.McCtrlEditTitle2 = New V
+        Me.McCtrlEditTitle2 = New ControlString
         Me.TabPage10 = New System.Windows.Forms.TabPage
-        Me.McCtrlEditTitle3 = New V
+        Me.McCtrlEditTitle3 = New ControlString
         Me.TabPage11 = New System.Windows.Forms.TabPage
-        Me.McCtrlEditTitle4 = New V
+        Me.McCtrlEditTitle4 = New ControlString
         Me.TabPage12 = New System.Windows.Forms.TabPage
         Me.myCtrlId = New System.Windows.Forms.Label
-        Me.myCtrlEditComments = New N
+        Me.myCtrlEditComments = New ControlStringComments
         Me.myCtrlXmlInfo = New System.Windows.Forms.GroupBox
         Me.myCtrlXmlFileName = New System.Windows.Forms.TextBox
         Me.btnXmlLoadFromFile = New System.Windows.Forms.Button
@@ -152,7 +152,7 @@ Partial Class TE
         'myCtrlTabM_Mol_File
         '
         Me.myCtrlTabM_Mol_File.Location = New System.Drawing.Point(8, 16)
-        Me.myCtrlTabM_Mol_File.M = "File"
+        Me.myCtrlTabM_Mol_File.StrFileName = "File"
         Me.myCtrlTabM_Mol_File.Name = "myCtrlTabM_Mol_File"
         Me.myCtrlTabM_Mol_File.Size = New System.Drawing.Size(250, 45)
         Me.myCtrlTabM_Mol_File.TabIndex = 6
@@ -183,7 +183,7 @@ Partial Class TE
         'myCtrlTabM_Flash_File
         '
         Me.myCtrlTabM_Flash_File.Location = New System.Drawing.Point(8, 24)
-        Me.myCtrlTabM_Flash_File.M = "File"
+        Me.myCtrlTabM_Flash_File.StrFileName = "File"
         Me.myCtrlTabM_Flash_File.Name = "myCtrlTabM_Flash_File"
         Me.myCtrlTabM_Flash_File.Size = New System.Drawing.Size(250, 40)
         Me.myCtrlTabM_Flash_File.TabIndex = 8
@@ -223,7 +223,7 @@ Partial Class TE
         'myCtrlTabM_Pic_File
         '
         Me.myCtrlTabM_Pic_File.Location = New System.Drawing.Point(8, 16)
-        Me.myCtrlTabM_Pic_File.M = "File"
+        Me.myCtrlTabM_Pic_File.StrFileName = "File"
         Me.myCtrlTabM_Pic_File.Name = "myCtrlTabM_Pic_File"
         Me.myCtrlTabM_Pic_File.Size = New System.Drawing.Size(250, 40)
         Me.myCtrlTabM_Pic_File.TabIndex = 8
@@ -302,7 +302,7 @@ Partial Class TE
         'myCtrlTabM_2D3D_2D_File
         '
         Me.myCtrlTabM_2D3D_2D_File.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.myCtrlTabM_2D3D_2D_File.M = "File"
+        Me.myCtrlTabM_2D3D_2D_File.StrFileName = "File"
         Me.myCtrlTabM_2D3D_2D_File.Name = "myCtrlTabM_2D3D_2D_File"
         Me.myCtrlTabM_2D3D_2D_File.Size = New System.Drawing.Size(240, 43)
         Me.myCtrlTabM_2D3D_2D_File.TabIndex = 0
@@ -319,7 +319,7 @@ Partial Class TE
         'myCtrlTabM_2D3D_3D_File
         '
         Me.myCtrlTabM_2D3D_3D_File.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.myCtrlTabM_2D3D_3D_File.M = "File"
+        Me.myCtrlTabM_2D3D_3D_File.StrFileName = "File"
         Me.myCtrlTabM_2D3D_3D_File.Name = "myCtrlTabM_2D3D_3D_File"
         Me.myCtrlTabM_2D3D_3D_File.Size = New System.Drawing.Size(240, 43)
         Me.myCtrlTabM_2D3D_3D_File.TabIndex = 1
@@ -337,7 +337,7 @@ Partial Class TE
         '
         Me.myCtrlEditText.AutoScroll = True
         Me.myCtrlEditText.Location = New System.Drawing.Point(8, 136)
-        Me.myCtrlEditText.M = Nothing
+        Me.myCtrlEditText.CommentOfTextNode = Nothing
         Me.myCtrlEditText.Name = "myCtrlEditText"
         Me.myCtrlEditText.Size = New System.Drawing.Size(728, 64)
         Me.myCtrlEditText.TabIndex = 5
@@ -345,7 +345,7 @@ Partial Class TE
         'myCtrlEditTitle
         '
         Me.myCtrlEditTitle.Location = New System.Drawing.Point(8, 40)
-        Me.myCtrlEditTitle.M = Nothing
+        Me.myCtrlEditTitle.Title = Nothing
         Me.myCtrlEditTitle.Name = "myCtrlEditTitle"
         Me.myCtrlEditTitle.Size = New System.Drawing.Size(728, 40)
         Me.myCtrlEditTitle.TabIndex = 6
@@ -394,7 +394,7 @@ Partial Class TE
         'McCtrlEditTitle2
         '
         Me.McCtrlEditTitle2.Location = New System.Drawing.Point(8, 24)
-        Me.McCtrlEditTitle2.M = Nothing
+        Me.McCtrlEditTitle2.Title = Nothing
         Me.McCtrlEditTitle2.Name = "McCtrlEditTitle2"
         Me.McCtrlEditTitle2.Size = New System.Drawing.Size(248, 40)
         Me.McCtrlEditTitle2.TabIndex = 7
@@ -413,7 +413,7 @@ Partial Class TE
         'McCtrlEditTitle3
         '
         Me.McCtrlEditTitle3.Location = New System.Drawing.Point(16, 40)
-        Me.McCtrlEditTitle3.M = Nothing
+        Me.McCtrlEditTitle3.Title = Nothing
         Me.McCtrlEditTitle3.Name = "McCtrlEditTitle3"
         Me.McCtrlEditTitle3.Size = New System.Drawing.Size(248, 40)
         Me.McCtrlEditTitle3.TabIndex = 8
@@ -432,7 +432,7 @@ Partial Class TE
         'McCtrlEditTitle4
         '
         Me.McCtrlEditTitle4.Location = New System.Drawing.Point(8, 32)
-        Me.McCtrlEditTitle4.M = Nothing
+        Me.McCtrlEditTitle4.Title = Nothing
         Me.McCtrlEditTitle4.Name = "McCtrlEditTitle4"
         Me.McCtrlEditTitle4.Size = New System.Drawing.Size(248, 40)
         Me.McCtrlEditTitle4.TabIndex = 8
@@ -460,7 +460,7 @@ Partial Class TE
         'myCtrlEditComments
         '
         Me.myCtrlEditComments.Location = New System.Drawing.Point(8, 80)
-        Me.myCtrlEditComments.M = "Comment:"
+        Me.myCtrlEditComments.StrComments = "Comment:"
         Me.myCtrlEditComments.Name = "myCtrlEditComments"
         Me.myCtrlEditComments.Size = New System.Drawing.Size(728, 56)
         Me.myCtrlEditComments.TabIndex = 9
@@ -552,30 +552,30 @@ Partial Class TE
     Friend WithEvents TabPage10 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage11 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage12 As System.Windows.Forms.TabPage
-    Friend WithEvents McCtrlEditTitle2 As V
-    Friend WithEvents McCtrlEditTitle3 As V
-    Friend WithEvents McCtrlEditTitle4 As V
+    Friend WithEvents McCtrlEditTitle2 As ControlString
+    Friend WithEvents McCtrlEditTitle3 As ControlString
+    Friend WithEvents McCtrlEditTitle4 As ControlString
     Friend WithEvents myCtrlPanelsInfo As System.Windows.Forms.GroupBox
-    Friend WithEvents myCtrlEditText As U
-    Friend WithEvents myCtrlEditTitle As V
+    Friend WithEvents myCtrlEditText As UControlQueryToolComment
+    Friend WithEvents myCtrlEditTitle As ControlString
     Friend WithEvents myCtrlId As System.Windows.Forms.Label
     Friend WithEvents mcCtrlButtonsInPanel As System.Windows.Forms.ComboBox
     Friend WithEvents mcCtrlMediaInPanel As System.Windows.Forms.ComboBox
     Friend WithEvents myCtrlMediaInfo As System.Windows.Forms.GroupBox
     Friend WithEvents myCtrlButtonsInfo As System.Windows.Forms.GroupBox
-    Friend WithEvents myCtrlEditComments As N
-    Friend WithEvents myCtrlTabM_Mol_File As O
+    Friend WithEvents myCtrlEditComments As ControlStringComments
+    Friend WithEvents myCtrlTabM_Mol_File As ControlStringPosition
     Friend WithEvents myCtrlTabM_Mol_Pos As S
-    Friend WithEvents myCtrlTabM_Flash_File As O
+    Friend WithEvents myCtrlTabM_Flash_File As ControlStringPosition
     Friend WithEvents myCtrlTabM_Flash_Pos As S
     Friend WithEvents myCtrlTabM_Flash_Loop As System.Windows.Forms.CheckBox
-    Friend WithEvents myCtrlTabM_Pic_File As O
+    Friend WithEvents myCtrlTabM_Pic_File As ControlStringPosition
     Friend WithEvents myCtrlTabM_Pic_Pos As S
-    Friend WithEvents myCtrlTabM_Pic_Align As M
+    Friend WithEvents myCtrlTabM_Pic_Align As FindOrientation
     Friend WithEvents myCtrlTabM_2D3D_Pos As S
-    Friend WithEvents myCtrlTabM_2D3D_2D_File As O
+    Friend WithEvents myCtrlTabM_2D3D_2D_File As ControlStringPosition
     Friend WithEvents myCtrlTabM_2D3D_Tab As System.Windows.Forms.TabControl
-    Friend WithEvents myCtrlTabM_2D3D_3D_File As O
+    Friend WithEvents myCtrlTabM_2D3D_3D_File As ControlStringPosition
     Friend WithEvents myCtrlTabM_2D3D_Tab2D As System.Windows.Forms.TabPage
     Friend WithEvents myCtrlTabM_2D3D_Tab3D As System.Windows.Forms.TabPage
     Friend WithEvents myCtrlTabMedium As System.Windows.Forms.TabControl

@@ -154,7 +154,7 @@ Public Class TE
         Dim y As Boolean = comments.Count > 0
 
 
-        myCtrlEditComments.M = x
+        myCtrlEditComments.StrComments = x
 
         myCtrlEditComments.Enabled = y
 
@@ -191,7 +191,7 @@ Public Class TE
 
         End If
 
-        myCtrlEditTitle.M = x
+        myCtrlEditTitle.Title = x
 
         myCtrlEditTitle.Enabled = enabled
 
@@ -229,7 +229,7 @@ Public Class TE
 
         End If
 
-        myCtrlEditText.M = x
+        myCtrlEditText.CommentOfTextNode = x
 
         myCtrlEditText.Enabled = enabled
 
@@ -542,7 +542,7 @@ Public Class TE
 
         x = OH.FI(attributes, OH.TD, "", False)
 
-        myCtrlTabM_Pic_File.M = x
+        myCtrlTabM_Pic_File.StrFileName = x
 
         myCtrlTabM_Pic_Pos.FD(node)
 
@@ -558,7 +558,7 @@ Public Class TE
 
         x = OH.FI(attributes, OH.TD, "", False)
 
-        myCtrlTabM_Mol_File.M = x
+        myCtrlTabM_Mol_File.StrFileName = x
 
         myCtrlTabM_Mol_Pos.FD(node)
 
@@ -580,7 +580,7 @@ Public Class TE
 
         x = OH.FI(attributes, OH.TD, "", False)
 
-        myCtrlTabM_Flash_File.M = x
+        myCtrlTabM_Flash_File.StrFileName = x
 
         myCtrlTabM_Flash_Pos.FD(node)
 

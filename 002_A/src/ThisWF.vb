@@ -709,20 +709,20 @@ End Class
 ' single instance
 Public Class XF
     '=====================================================================================================
-    Public Shared A As RC = Nothing
+    Public Shared A As DatasetItemCollection = Nothing
     Public Shared C As Boolean = False
 
     ''' <summary>
     ''' Does nothing while the shared flag C is True. Otherwise it creates the shared list on
     ''' first use and appends a record with empty text.
     ''' </summary>
-    Public Sub D(ByVal senderType As TC.SC, ByVal cell As DC, ByVal col As Integer, ByVal row As Integer)
+    Public Sub D(ByVal senderType As DatasetItem.ParentKind, ByVal cell As DC, ByVal col As Integer, ByVal row As Integer)
         If XF.C Then Exit Sub
         If XF.A Is Nothing Then
-            XF.A = New RC()
+            XF.A = New DatasetItemCollection()
         End If
-        Dim txr As New TC(senderType, cell, col, row, "")
-        XF.A.Z(txr)
+        Dim txr As New DatasetItem(senderType, cell, col, row, "")
+        XF.A.Add(txr)
     End Sub
 
     ''' <summary>
@@ -748,7 +748,7 @@ Public Class YF
     Public Shared J As Boolean
     Public Shared A As String = EM.C(39277)
     Public Shared C As String = EM.C(39310)
-    Public Shared D As RC = Nothing
+    Public Shared D As DatasetItemCollection = Nothing
     Public Shared E As String = ""
     ''' <summary>
     ''' Holds the path last opened through S. O preselects this path and U prefers it when
@@ -816,7 +816,7 @@ Public Class YF
     Public Sub S(ByVal path As String)
         If System.IO.File.Exists(path) Then
             N(path)
-            D.KB(path, TC.SC.D)
+            D.LoadXMLFile(path, DatasetItem.ParentKind.Results)
             J = True
         Else
             Dim ee As FG = FG.A
@@ -826,7 +826,7 @@ Public Class YF
 
     ''' <summary>
     ''' Picks a file from the MD() folder and opens it through S. With 0 files, a new one is
-    ''' created at ND() with content from RC.IB(A, C, False). With 1 file, that file is used.
+    ''' created at ND() with content from DatasetItemCollection.NewDataset(A, C, False). With 1 file, that file is used.
     ''' With more, M() is preferred if it is listed, otherwise the first file.
     ''' </summary>
     Public Sub U()
@@ -836,7 +836,7 @@ Public Class YF
 
         If System.IO.Directory.Exists(dir) Then
             If D Is Nothing Then
-                D = New RC
+                D = New DatasetItemCollection
             End If
             Dim paths() As String = System.IO.Directory.GetFiles(dir, EM.C(39142))
 
@@ -845,7 +845,7 @@ Public Class YF
             Select Case paths.Length
                 Case 0
                     pth = Telsavex.mc.mcGlobals.cmcFiles.ND()
-                    Dim xFile As Boolean = Telsavex.mc.mcGlobals.cmcFiles.PC(pth, RC.IB(A, C, False))
+                    Dim xFile As Boolean = Telsavex.mc.mcGlobals.cmcFiles.PC(pth, DatasetItemCollection.NewDataset(A, C, False))
                 Case 1
                     pth = paths(0)
                 Case Else
@@ -881,8 +881,8 @@ Public Class YF
     ''' beeps. D must already exist, so U or S has to have run first.
     ''' </summary>
     Public Sub V()
-        Dim senderType As TC.SC
-        Dim xtr As TC
+        Dim senderType As DatasetItem.ParentKind
+        Dim xtr As DatasetItem
         Dim ee As FG
         Dim xc As DC
         Dim text As String = ""
@@ -896,10 +896,10 @@ Public Class YF
             rw = ee.BK()
         End If
 
-        senderType = TC.SC.D
-        xtr = New TC(senderType, xc, cl, rw, text)
-        D.BB(xtr)
-        D.OB()
+        senderType = DatasetItem.ParentKind.Results
+        xtr = New DatasetItem(senderType, xc, cl, rw, text)
+        D.Insert(xtr)
+        D.SaveXMLToFile()
         Beep()
         If ee.QE() IsNot Nothing Then
             ' Only mode FH.EH.C passes the cell on to QE().EB with True.
@@ -917,16 +917,16 @@ Public Class YF
     ''' chosen. Y changes only when CB returns a record, which is then shown through NG.
     ''' </summary>
     Public Sub W()
-        Dim txdr As TC
-        Dim idx As Integer = D.Y
+        Dim txdr As DatasetItem
+        Dim idx As Integer = D.Index
         If idx > 0 Then
             idx -= 1
         Else
             idx = D.Count - 1
         End If
-        txdr = D.CB(idx)
+        txdr = D.ItemT(idx)
         If txdr IsNot Nothing Then
-            D.Y = idx
+            D.Index = idx
             Dim ee As FG = FG.A
             ee.NG(txdr)
         End If
@@ -937,16 +937,16 @@ Public Class YF
     ''' otherwise this behaves like W.
     ''' </summary>
     Public Sub Y()
-        Dim txdr As TC
-        Dim idx As Integer = D.Y
+        Dim txdr As DatasetItem
+        Dim idx As Integer = D.Index
         If idx < (D.Count - 1) Then
             idx += 1
         Else
             idx = 0
         End If
-        txdr = D.CB(idx)
+        txdr = D.ItemT(idx)
         If txdr IsNot Nothing Then
-            D.Y = idx
+            D.Index = idx
             Dim ee As FG = FG.A
             ee.NG(txdr)
         End If
@@ -958,7 +958,7 @@ Public Class YF
     ''' </summary>
     Public Sub Z()
         If D IsNot Nothing Then
-            D.SB()
+            D.RestoreXML()
             D = Nothing
         End If
     End Sub
@@ -968,7 +968,7 @@ End Class
 ' 2007 05 18
 '-----------------------------------------------------------------------------------------------------------------------------
 Public Class ZF
-    Public Shared A As RC = Nothing
+    Public Shared A As DatasetItemCollection = Nothing
     Public Shared C As String = ""
     ''' <summary>
     ''' Case rule for WF.Matches; the default True makes searches ignore case.
@@ -981,12 +981,12 @@ Public Class ZF
     ''' </summary>
     Public Sub E(ByVal cell As DC, ByVal col As Integer, ByVal row As Integer)
         If ZF.A Is Nothing Then
-            ZF.A = New RC()
+            ZF.A = New DatasetItemCollection()
         End If
-        Dim senderType As TC.SC
-        senderType = TC.SC.C
-        Dim xtr As New TC(senderType, cell, col, row, "")
-        ZF.A.Z(xtr)
+        Dim senderType As DatasetItem.ParentKind
+        senderType = DatasetItem.ParentKind.Info
+        Dim xtr As New DatasetItem(senderType, cell, col, row, "")
+        ZF.A.Add(xtr)
     End Sub
 
     '--------------------------------------------------------------------------------------------------------
@@ -994,7 +994,7 @@ Public Class ZF
         ' Starts a new search by creating or clearing the hit list and storing the text that
         ' Matches will read.
         If ZF.A Is Nothing Then
-            ZF.A = New RC()
+            ZF.A = New DatasetItemCollection()
         Else
             ZF.A.Clear()
         End If
@@ -1021,7 +1021,7 @@ Public Class AG
     Private Shared _loaded As Boolean
     Public Shared A As String = EM.C(39517)
     Public Shared C As String = EM.C(39538)
-    Public Shared D As RC = Nothing
+    Public Shared D As DatasetItemCollection = Nothing
     Private Shared _folder As String = ""
     ''' <summary>
     ''' Path last opened by OpenFile. It is set only when the file already exists.
@@ -1039,21 +1039,21 @@ Public Class AG
     End Property
 
     ''' <summary>
-    ''' An existing file is loaded into D. A missing file is reported, created from RC.IB(A, C,
+    ''' An existing file is loaded into D. A missing file is reported, created from DatasetItemCollection.NewDataset(A, C,
     ''' False), and then loaded anyway. Either way the loaded flag M is set back to False
     ''' afterwards.
     ''' </summary>
     Private Sub OpenFile(ByVal path As String)
-        Dim senderType As TC.SC
-        senderType = TC.SC.D
+        Dim senderType As DatasetItem.ParentKind
+        senderType = DatasetItem.ParentKind.Results
         If System.IO.File.Exists(path) Then
             _filePath = path
-            D.KB(path, senderType)
+            D.LoadXMLFile(path, senderType)
         Else
             Dim ee As FG = FG.A
             ee.HK(EM.C(39363) & path)
-            Dim xBool As Boolean = Telsavex.mc.mcGlobals.cmcFiles.PC(path, RC.IB(AG.A, C, False))
-            D.KB(path, senderType)
+            Dim xBool As Boolean = Telsavex.mc.mcGlobals.cmcFiles.PC(path, DatasetItemCollection.NewDataset(AG.A, C, False))
+            D.LoadXMLFile(path, senderType)
         End If
         M = False
     End Sub
@@ -1067,7 +1067,7 @@ Public Class AG
         If System.IO.Directory.Exists(folder) Then
             _folder = folder
             If D Is Nothing Then
-                D = New RC
+                D = New DatasetItemCollection
             End If
             Dim pth As String = folder & Telsavex.mc.mcGlobals.cmcFiles.Z
             Me.OpenFile(pth)
@@ -1082,16 +1082,16 @@ Public Class AG
     ''' Steps back through D with wraparound, as YF.W does, but shows the record through AH.
     ''' </summary>
     Public Sub S()
-        Dim txdr As TC
-        Dim idx As Integer = D.Y
+        Dim txdr As DatasetItem
+        Dim idx As Integer = D.Index
         If idx > 0 Then
             idx -= 1
         Else
             idx = D.Count - 1
         End If
-        txdr = D.CB(idx)
+        txdr = D.ItemT(idx)
         If txdr IsNot Nothing Then
-            D.Y = idx
+            D.Index = idx
             Dim ee As FG = FG.A
             ee.AH(txdr)
         End If
@@ -1102,16 +1102,16 @@ Public Class AG
     ''' returns a record.
     ''' </summary>
     Public Sub U()
-        Dim txdr As TC
-        Dim idx As Integer = D.Y
+        Dim txdr As DatasetItem
+        Dim idx As Integer = D.Index
         If idx < (D.Count - 1) Then
             idx += 1
         Else
             idx = 0
         End If
-        txdr = D.CB(idx)
+        txdr = D.ItemT(idx)
         If txdr IsNot Nothing Then
-            D.Y = idx
+            D.Index = idx
             Dim ee As FG = FG.A
             ee.AH(txdr)
         End If
@@ -1119,7 +1119,7 @@ Public Class AG
 
     Public Sub V()
         If D IsNot Nothing Then
-            D.SB()
+            D.RestoreXML()
             D = Nothing
         End If
     End Sub
@@ -1129,7 +1129,7 @@ End Class
 ' 2007 05 18
 '-----------------------------------------------------------------------------------------------------------------------------
 Public Class BG
-    Public Shared A As RC = Nothing
+    Public Shared A As DatasetItemCollection = Nothing
     Public Shared C As Boolean = True
 
     ''' <summary>
@@ -1137,20 +1137,20 @@ Public Class BG
     ''' creates either one.
     ''' </summary>
     Public Sub D(ByVal cell As DC, ByVal col As Integer, ByVal row As Integer)
-        Dim senderType As TC.SC
-        Dim xtr, xtr2 As TC
+        Dim senderType As DatasetItem.ParentKind
+        Dim xtr, xtr2 As DatasetItem
         Dim text As String = ""
         ' Looks up an earlier record by cell key, column and row, and copies its Y text, so
         ' the new entry keeps that text, or "" when there was no record.
-        xtr2 = AG.D.CB(cell.TB(), col, row)
+        xtr2 = AG.D.ItemT(cell.TB(), col, row)
         If xtr2 IsNot Nothing Then
-            text = xtr2.Y
+            text = xtr2.Text
         End If
-        senderType = TC.SC.A
+        senderType = DatasetItem.ParentKind.Table
 
-        xtr = New TC(senderType, cell, col, row, text)
+        xtr = New DatasetItem(senderType, cell, col, row, text)
 
-        BG.A.BB(xtr)
+        BG.A.Insert(xtr)
     End Sub
 
     ''' <summary>
@@ -1159,7 +1159,7 @@ Public Class BG
     ''' </summary>
     Public Sub E()
         If A IsNot Nothing Then
-            A.SB()
+            A.RestoreXML()
             A = Nothing
         End If
     End Sub

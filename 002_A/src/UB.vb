@@ -126,12 +126,12 @@ Public Class UB
 
         'load the splitter line image
         '--
-        Dim lineImage As Image = OG.U(OG.NG.GB)
+        Dim lineImage As Image = RibbonLook.mcImage(RibbonLook.RibbonImage.Image31)
         splitterLines(0).Image = lineImage
         splitterLines(0).SetBounds(0, 0, lineImage.Width, lineImage.Height)
         splitterLines(0).Anchor = AnchorStyles.Left Or AnchorStyles.Top
         '--
-        lineImage = OG.U(OG.NG.HB)
+        lineImage = RibbonLook.mcImage(RibbonLook.RibbonImage.Image32)
         splitterLines(1).Image = lineImage
         splitterLines(1).SetBounds(0, Me.Height - lineImage.Height, lineImage.Width, lineImage.Height)
         splitterLines(1).Anchor = AnchorStyles.Right Or AnchorStyles.Bottom

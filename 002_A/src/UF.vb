@@ -1,6 +1,6 @@
 Public Class UF
     ''' <summary>
-    ''' WF is raised from the MouseUp handler with the TC item found at the clicked list index.
+    ''' WF is raised from the MouseUp handler with the DatasetItem found at the clicked list index.
     ''' Handlers must match delegate k.
     ''' </summary>
     Public Event WF As k
@@ -44,7 +44,7 @@ Public Class UF
     End Sub
 
     Private Sub mcInitColors()
-        myCtrlSearchStringLbl.ForeColor = KG.TB
+        myCtrlSearchStringLbl.ForeColor = KG.SlateBlue
 
     End Sub
 
@@ -89,7 +89,7 @@ Public Class UF
         myCtrlPagesList.Enabled = aIsEnabled
     End Sub
 
-    Public Sub DG(ByVal aActiveTab As TC.SC, ByVal aDocInfo As DC, ByVal aDocNum As Integer)
+    Public Sub DG(ByVal aActiveTab As DatasetItem.ParentKind, ByVal aDocInfo As DC, ByVal aDocNum As Integer)
 
     End Sub
 #End Region
@@ -103,13 +103,13 @@ Public Class UF
         If aListView.SelectedIndices.Count > 0 Then
             ' reopen documents
             Dim aCurrIndex As Integer = aListView.SelectedIndices(0)
-            Dim aPagesListStrItem As TC = ZF.A.CB(aCurrIndex)
-            ' If CB gives Nothing for the index, the method returns before ZF.A.Y changes and
+            Dim aPagesListStrItem As DatasetItem = ZF.A.ItemT(aCurrIndex)
+            ' If ItemT gives Nothing for the index, the method returns before ZF.A.Index changes and
             ' before WF is raised.
             If aPagesListStrItem Is Nothing Then Return
             myIsSelecting = True
             ' Y is stored before the event is raised, so WF handlers already see the new index.
-            ZF.A.Y = aCurrIndex
+            ZF.A.Index = aCurrIndex
             RaiseEvent WF(aPagesListStrItem)
             myIsSelecting = False
         End If
@@ -126,7 +126,7 @@ Public Class UF
         Dim aMainFrame As FG = FG.A
 
         Dim aHelpFile As String = Telsavex.mc.mcGlobals.cmcFiles.KB
-        Help.ShowHelp(Me, aMainFrame.DD.HelpNamespace, HelpNavigator.Topic, aHelpFile)
+        Help.ShowHelp(Me, aMainFrame.myHelpProvider.HelpNamespace, HelpNavigator.Topic, aHelpFile)
     End Sub
 
     ' Release all other variables in finalize method, but don't reference
@@ -137,7 +137,7 @@ Public Class UF
 #End Region
 
 #Region "delegates"
-    Public Delegate Sub k(ByVal aDataItem As TC)
+    Public Delegate Sub k(ByVal aDataItem As DatasetItem)
 
 #End Region
 

@@ -28,7 +28,7 @@ Public Class WB
     Dim strTmp As String
 
     ' Set background
-    OG.S(Me, OG.NG.MB)
+    RibbonLook.mcAssignImage(Me, RibbonLook.RibbonImage.Image50)
 
     myButton.V(EM.C(7895) _
                       , EM.C(7960) _
@@ -36,12 +36,12 @@ Public Class WB
                       , EM.C(8082) _
                       )
 
-    OG.S(Me.myPicLabel, OG.NG.OB)
-    ' Requires the preceding OG.S call to have left a background image, since its width sets the
+    RibbonLook.mcAssignImage(Me.myPicLabel, RibbonLook.RibbonImage.Image52)
+    ' Requires the preceding RibbonLook.mcAssignImage call to have left a background image, since its width sets the
     ' picture's width.
     myPicLabel.SetBounds(0, 0, myPicLabel.BackgroundImage.Width, mHeight)
 
-    OG.S(Me.myPicLeft, OG.NG.QB)
+    RibbonLook.mcAssignImage(Me.myPicLeft, RibbonLook.RibbonImage.Image54)
     ' Placed right after myPicLabel, so the text box below starts where this picture ends.
     myPicLeft.SetBounds(myPicLabel.Right, 0, myPicLeft.BackgroundImage.Width, mHeight)
 
@@ -78,34 +78,34 @@ Public Class WB
   ''' text box colours switch with them.
   ''' </summary>
   Private Sub OnEnabledChange(ByVal Sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
-    Dim rse As OG.NG
+    Dim rse As RibbonLook.RibbonImage
     If Me.Enabled Then
-      rse = OG.NG.MB
+      rse = RibbonLook.RibbonImage.Image50
     Else
-      rse = OG.NG.NB
+      rse = RibbonLook.RibbonImage.Image51
     End If
-    OG.S(Me, rse)
+    RibbonLook.mcAssignImage(Me, rse)
 
     If Me.Enabled Then
-      rse = OG.NG.OB
+      rse = RibbonLook.RibbonImage.Image52
     Else
-      rse = OG.NG.PB
+      rse = RibbonLook.RibbonImage.Image53
     End If
-    OG.S(Me.myPicLabel, rse)
+    RibbonLook.mcAssignImage(Me.myPicLabel, rse)
 
     If Me.Enabled Then
-      rse = OG.NG.QB
+      rse = RibbonLook.RibbonImage.Image54
     Else
-      rse = OG.NG.RB
+      rse = RibbonLook.RibbonImage.Image55
     End If
-    OG.S(Me.myPicLeft, rse)
+    RibbonLook.mcAssignImage(Me.myPicLeft, rse)
 
     If Me.Enabled Then
       Me.myTextBox.BackColor = Color.White
       Me.myTextBox.ForeColor = Color.Black
     Else
-      Me.myTextBox.BackColor = KG.SB
-      Me.myTextBox.ForeColor = KG.RB
+      Me.myTextBox.BackColor = KG.ControlFaceColor
+      Me.myTextBox.ForeColor = KG.MidGray
     End If
   End Sub
 

@@ -540,13 +540,13 @@ Public Class YB
         ' The TOC entries are enabled when TE() returns False.
         bBookOrTocActive = Not MyParent.TE()
         Me.Enable_TocChapters(bBookOrTocActive)
-        ' Print chapter is enabled only while TJ() equals FH.EH.Chapter.
-        Me.mnuFilePrintChapter.Enabled = MyParent.TJ() = FH.EH.Chapter
+        ' Print chapter is enabled only while TJ() equals FH.EH.C.
+        Me.mnuFilePrintChapter.Enabled = MyParent.TJ() = FH.EH.C
         ' Print bookmarked is enabled only when YF.D holds at least one element.
         Me.mnuFilePrintBookmarked.Enabled = (YF.D.Count > 0)
         ' mapping of any engine state requiring changes:
         Select Case MyParent.TJ()
-            Case FH.EH.NoWorker, FH.EH.Chapter
+            Case FH.EH.A, FH.EH.C
                 ' no additional implementation required
         End Select
     End Sub
@@ -606,13 +606,13 @@ Public Class YB
     Private Sub ManageViewMenu()
         Dim MyParent As FG
         MyParent = CType(Me.TopLevelControl, FG)
-        ' Only NoWorker and Chapter are handled. For any other value of TJ(), the enabled states
+        ' Only A (no worker) and C (chapter) are handled. For any other value of TJ(), the enabled states
         ' stay as they were last set.
         Select Case MyParent.TJ()
-            Case FH.EH.NoWorker
+            Case FH.EH.A
                 ' disable all view menu entries:
                 Me.Enable_ViewItems(False)
-            Case FH.EH.Chapter
+            Case FH.EH.C
                 ' enable all view menu entries:
                 Me.Enable_ViewItems(True)
         End Select
@@ -629,8 +629,8 @@ Public Class YB
         Me.mnuViewPathChk.Checked = brViewOptionsMainWnd.Get(2)
         Me.mnuViewNodeChapterChk.Checked = brViewOptionsMainWnd.Get(3)
         ' forward page view options to menu items:
-        Me.mnuOptionsPageIdChk.Checked = MyParent.UJ().E
-        Me.mnuOptionsGlossaryChk.Checked = MyParent.UJ().O
+        Me.mnuOptionsPageIdChk.Checked = MyParent.UJ().Visible
+        Me.mnuOptionsGlossaryChk.Checked = MyParent.UJ().ShowPageDimensions
     End Sub
 
     ''' <summary>
@@ -645,17 +645,17 @@ Public Class YB
         sMenuBmText = "SMARTMenuText"
 
         Select Case CurrentBookmark.OB()
-            Case DC.f.File
+            Case DC.f.C
                 sMenuText = "Page"
                 sMenuBmText = "Page"
-            ' Chapter and Sce produce the same captions.
-            Case DC.f.Chapter
+            ' Kinds I and J produce the same captions.
+            Case DC.f.I
                 sMenuText = CurrentBookmark.RB()
                 sMenuBmText = "chapter:" & CurrentBookmark.RB()
-            Case DC.f.Sce
+            Case DC.f.J
                 sMenuText = CurrentBookmark.RB()
                 sMenuBmText = "chapter:" & CurrentBookmark.RB()
-            Case DC.f.Node
+            Case DC.f.M
                 Dim sNodeTitle As String = CurrentBookmark.RB()
                 ' The count is appended only when it is not 1. For example, with title "T" and a
                 ' count of 3, the text becomes "T", then MSG_SEL_FOLLOW1, then "3", then

@@ -109,7 +109,7 @@ Public Class YG
 
         ' The date and time parts are joined with no separator between them.
         StartTime = datePart + timePart
-        VersionInfo = MG.U()
+        VersionInfo = MG.CurrentVersion()
 
         Details = detailText
         Try

@@ -67,7 +67,7 @@ Public Class ZB
                 sErrMsg = sErrMsg & EM.C(9740)
                 sErrMsg = sErrMsg & EM.C(9745) & GG.J() & EM.C(9740)
                 errorDialog = New AF()
-                errorDialog.RE(EM.C(9762), sErrMsg)
+                errorDialog.ShowMessage(EM.C(9762), sErrMsg)
                 errorDialog.Width = 800
                 Dim dlr As DialogResult = errorDialog.ShowDialog()
                 errorDialog.Dispose()
@@ -294,7 +294,7 @@ Public Class ZB
     End Sub
 
     ''' <summary>
-    ''' A missing OH.SC attribute counts as enabled. A disabled view is added only when GF.QB()
+    ''' A missing OH.SC attribute counts as enabled. A disabled view is added only when GF.GetIsTextFrameTypeVisible()
     ''' returns True. The return value tells AddViews whether to consume the index.
     ''' </summary>
     Private Function AddView(ByVal viewXml As XmlNode, ByVal viewIndex As Integer, ByVal jsInTabID As String, ByRef AFTree As PC) As Boolean
@@ -303,7 +303,7 @@ Public Class ZB
         Dim isEnabled As Boolean = OH.EI(viewXml.Attributes, OH.SC, True)
         Dim allowed As Boolean = True
         If Not isEnabled Then
-            allowed = GF.QB()
+            allowed = GF.GetIsTextFrameTypeVisible()
         End If
 
         If Not allowed Then
@@ -353,7 +353,7 @@ Public Class ZB
         isEnabled = OH.EI(childXml.Attributes, OH.SC, True)
         Dim allowed As Boolean = True
         If Not isEnabled Then
-            allowed = GF.QB()
+            allowed = GF.GetIsTextFrameTypeVisible()
         End If
         If Not allowed Then
             Return addMe

@@ -44,8 +44,8 @@ Partial Public Class ZC
     ''' </summary>
     Private Sub InitializeMembers()
         Me.LoadImages()
-        Me.myCtrlButton.BackColor = KG.GB
-        Me.BackColor = KG.GB
+        Me.myCtrlButton.BackColor = KG.HeaderNavy
+        Me.BackColor = KG.HeaderNavy
         Me.myCtrlButton.Text = EM.C(12014)
 
 

@@ -68,7 +68,7 @@ Public Class ZD
         rootPath = ""
         wwwPath = ""
 
-        Me.BackColor = KG.HB
+        Me.BackColor = KG.ContrastWhite
 
         isLoaded = False
         firstAutomations = Nothing
@@ -199,7 +199,7 @@ Public Class ZD
 
         If System.IO.File.Exists(str) Then
             Dim sttc As New JD
-            sttc.LB(str, SettextNode)
+            sttc.PopulateMediaItem(str, SettextNode)
 
             'get the rectangle
             Dim r As Drawing.Rectangle = Me.GetControlRectangle(SettextNode)
@@ -257,14 +257,14 @@ Public Class ZD
             Try
                 nsttc = New GD
 
-                nsttc.XB(str, SettimeNode, playerSize)
+                nsttc.BuildMedia(str, SettimeNode, playerSize)
                 Dim r As Drawing.Rectangle = Me.GetControlRectangle(SettimeNode)
                 AddAutomationControl(nsttc, r, XmlProperties)
 
                 ' The change handler is wired only when UB is true, and KC makes the same check
                 ' before removing it.
-                If nsttc.UB Then
-                    AddHandler nsttc.QB, AddressOf OnPlayerChanged
+                If nsttc.HasEmbeddedScripts Then
+                    AddHandler nsttc.OnScriptableMessage, AddressOf OnPlayerChanged
                 End If
             Catch ex As Exception
 
@@ -319,11 +319,11 @@ Public Class ZD
         Sxg = GetDimensions(SetDrawNode.NextSibling, OH.OD)
 
         ' Creating this control can throw COM and access errors, and each kind gets its own
-        ' dialog. The control is placed only when IC returns without an exception.
+        ' dialog. The control is placed only when SetFromElement returns without an exception.
         Try
 
             Dim sttc As New HD
-            sttc.IC(str, Me.V(), SetDrawNode, Sxg)
+            sttc.SetFromElement(str, Me.V(), SetDrawNode, Sxg)
             'get the rectangle
             Dim r As Drawing.Rectangle = Me.GetControlRectangle(SetDrawNode)
             AddAutomationControl(sttc, r, XmlProperties)
@@ -342,7 +342,7 @@ Public Class ZD
             message += EM.C(20003) + Hex(ex.ErrorCode)
 
             Dim dialog As New AF
-            dialog.RE(Caption, message)
+            dialog.ShowMessage(Caption, message)
             Dim Result As DialogResult = dialog.ShowDialog()
             ' The dialog is modal, so the build of later entries waits until the user closes it.
             dialog.Dispose()
@@ -358,7 +358,7 @@ Public Class ZD
             message += EM.C(20071) + ex.Source
 
             Dim dialog As New AF
-            dialog.RE(caption, message)
+            dialog.ShowMessage(caption, message)
             Dim Result As DialogResult = dialog.ShowDialog()
             dialog.Dispose()
 
@@ -389,7 +389,7 @@ Public Class ZD
 
         Dim r As Drawing.Rectangle = Me.GetControlRectangle(SetSlideNode)
         AddAutomationControl(Sldr, r, XmlProperties)
-        Sldr.N(str)
+        Sldr.PopulateFlash(str)
     End Sub
 
 
@@ -436,8 +436,8 @@ Public Class ZD
             Dim cali As New AD
 
             ' The same node is passed twice, and JC later recomputes the bounds from the node this
-            ' control returns as I.
-            cali.N(str, rspageName, ZC.XC.A, CalibrationNode, CalibrationNode, dlog, dxvy)
+            ' control returns from GetHelp.
+            cali.Setup(str, rspageName, ZC.XC.Normal, CalibrationNode, CalibrationNode, dlog, dxvy)
 
             Dim r As Drawing.Rectangle = Me.GetControlRectangle(CalibrationNode)
             AddAutomationControl(cali, r, XmlProperties)
@@ -489,13 +489,13 @@ Public Class ZD
 
 
     ''' <summary>
-    ''' Takes the name held in point.JB, looks it up with MG.I against this panel, and casts the
+    ''' Takes the name held in point.JB, looks it up with MG.FindControl against this panel, and casts the
     ''' result to HD; DirectCast throws if the control found is some other type.
     ''' </summary>
     Private Function FindDrawControl(ByVal point As ED) As HD
         Dim str1 As String = point.JB
 
-        Dim controla As Control = MG.I(str1, Me)
+        Dim controla As Control = MG.FindControl(str1, Me)
         Dim drawControl As HD = DirectCast(controla, HD)
         Return drawControl
     End Function
@@ -509,11 +509,11 @@ Public Class ZD
         Dim value As Boolean
         Dim XmlN As Xml.XmlNode = box.Tag
         value = box.CheckState = CheckState.Checked
-        HMIElmType = point.HB.SelectedIndex
+        HMIElmType = point.CBoxStyle.SelectedIndex
 
         Dim drawControl As HD = FindDrawControl(point)
 
-        drawControl.al(value, XmlN, HMIElmType, point.NB)
+        drawControl.ApplyAtomCluster(value, XmlN, HMIElmType, point.NB)
         point.XB(drawControl)
     End Sub
 
@@ -521,14 +521,14 @@ Public Class ZD
         Dim elementType As OH.MH = point.LB
 
         Dim obt As HD = FindDrawControl(point)
-        obt.FD(elementType)
+        obt.ApplyFX(elementType)
         point.WB(obt)
     End Sub
 
     Private Sub OnPointStateChanged(ByVal point As ED)
         Dim str As OH.NH = point.MB
         Dim id As HD = FindDrawControl(point)
-        id.GD(point.KB, str)
+        id.ApplyCPK(point.KB, str)
     End Sub
 
 
@@ -706,14 +706,14 @@ Public Class ZD
         Dim Dup As Integer = 0
 
         ' When the entry names another control through OH.EE, the reference area becomes that
-        ' control's VB rectangle. All percentages are then taken of its size, and its left and top
+        ' control's GetMediaBounds rectangle. All percentages are then taken of its size, and its left and top
         ' are added at the end.
         If OH.CI(XmlProperties, OH.EE) Then
             Dim s As String = OH.FI(XmlProperties, OH.EE, "", False)
             If s.Length <> 0 Then
-                Dim c As Control = MG.I(s, Me.Parent)
+                Dim c As Control = MG.FindControl(s, Me.Parent)
                 Dim sne As GD = DirectCast(c, GD)
-                Dim r As Drawing.Rectangle = sne.VB
+                Dim r As Drawing.Rectangle = sne.GetMediaBounds
 
                 areaWidth = r.Width
                 areaHeight = r.Height
@@ -894,7 +894,7 @@ Public Class ZD
             Dim ctrl As Control = Me.Controls.Item(Index)
             If TypeOf ctrl Is KE Then
                 Dim slide As KE = DirectCast(ctrl, KE)
-                RemoveHandler slide.S, AddressOf Me.OnSlideChanged
+                RemoveHandler slide.SlideShowEvent, AddressOf Me.OnSlideChanged
                 Me.Controls.Remove(ctrl)
                 ctrl.Dispose()
                 ctrl = Nothing
@@ -907,14 +907,14 @@ Public Class ZD
     ''' </summary>
     Public Sub DC(ByVal Name As String, ByVal Items As String())
         Dim slide As New KE
-        slide.Y(Name, Items)
+        slide.LoadSlideShow(Name, Items)
         Me.Controls.Add(slide)
 
-        AddHandler slide.S, AddressOf OnSlideChanged
+        AddHandler slide.SlideShowEvent, AddressOf OnSlideChanged
         slide.Visible = False
-        slide.Z()
+        slide.OnSlideShowEvent()
     End Sub
-    Private Sub OnSlideChanged(ByVal Sender As KE, ByVal Args As KE.IE)
+    Private Sub OnSlideChanged(ByVal Sender As KE, ByVal Args As KE.SlideShowEventEnum)
         NE.QB(Sender, Args)
     End Sub
 
@@ -932,8 +932,8 @@ Public Class ZD
         For Each Ctrl In Me.Controls
             If TypeOf Ctrl Is GD Then
                 Dim Setttext As GD = DirectCast(Ctrl, GD)
-                If Setttext.TB Then
-                    NE.QB(Setttext.SB, -1, Me.Parent)
+                If Setttext.HasAssocScripts Then
+                    NE.QB(Setttext.GetAssocScripts, -1, Me.Parent)
                 End If
 
 
@@ -941,8 +941,8 @@ Public Class ZD
 
                 Dim sdrw As HD = DirectCast(Ctrl, HD)
                 im.IH(True)
-                If sdrw.GC Then
-                    NE.QB(sdrw.FC, -1, Me.Parent)
+                If sdrw.HasRelatedLinks Then
+                    NE.QB(sdrw.GetRelatedLinksHandler, -1, Me.Parent)
                 End If
             ElseIf TypeOf Ctrl Is JD Or _
                 TypeOf Ctrl Is KD Or _
@@ -967,13 +967,13 @@ Public Class ZD
 
         If TypeOf Ctrl Is GD Then
             Dim AxComNode As GD = DirectCast(Ctrl, GD)
-            XmlN = AxComNode.RB
+            XmlN = AxComNode.GetNodeMedia
         ElseIf TypeOf Ctrl Is HD Then
             Dim sdrw As HD = DirectCast(Ctrl, HD)
-            XmlN = sdrw.DC
+            XmlN = sdrw.GetNode
         ElseIf TypeOf Ctrl Is JD Then
             Dim textControl As JD = DirectCast(Ctrl, JD)
-            XmlN = textControl.JB
+            XmlN = textControl.objNode
         End If
 
         Return XmlN
@@ -995,13 +995,13 @@ Public Class ZD
     Public Shared Sub IC(ByVal Ctrl As Control, ByVal Alignment As System.Drawing.ContentAlignment)
         If TypeOf Ctrl Is GD Then
             Dim AxComNode As GD = DirectCast(Ctrl, GD)
-            AxComNode.AC(Alignment)
+            AxComNode.SetContentAlignment(Alignment)
         ElseIf TypeOf Ctrl Is HD Then
             Dim sdrw As HD = DirectCast(Ctrl, HD)
-            sdrw.JC(Alignment)
+            sdrw.SetAlignment(Alignment)
         ElseIf TypeOf Ctrl Is JD Then
             Dim textControl As JD = DirectCast(Ctrl, JD)
-            textControl.MB(Alignment)
+            textControl.PositionMediaItemWithinBox(Alignment)
         End If
     End Sub
 
@@ -1017,7 +1017,7 @@ Public Class ZD
                 Dim rsmTxt As GD = DirectCast(Ctrl, GD)
                 Dim n As Xml.XmlNode
 
-                n = rsmTxt.RB
+                n = rsmTxt.GetNodeMedia
                 Dim r As Drawing.Rectangle = Me.GetControlRectangle(n)
                 rsmTxt.SetBounds(r.X, r.Y, r.Width, r.Height)
 
@@ -1025,7 +1025,7 @@ Public Class ZD
                 Dim sdrw As HD = DirectCast(Ctrl, HD)
                 Dim n As Xml.XmlNode
 
-                n = sdrw.DC
+                n = sdrw.GetNode
                 Dim r As Drawing.Rectangle = Me.GetControlRectangle(n)
                 sdrw.SetBounds(r.X, r.Y, r.Width, r.Height)
 
@@ -1033,7 +1033,7 @@ Public Class ZD
                 Dim textControl As JD = DirectCast(Ctrl, JD)
                 Dim n As Xml.XmlNode
 
-                n = textControl.JB
+                n = textControl.objNode
                 Dim r As Drawing.Rectangle = Me.GetControlRectangle(n)
                 textControl.SetBounds(r.X, r.Y, r.Width, r.Height)
             ElseIf TypeOf Ctrl Is KD Then
@@ -1042,7 +1042,7 @@ Public Class ZD
             ElseIf TypeOf Ctrl Is AD Then
                 Dim cali As AD = DirectCast(Ctrl, AD)
                 Dim n As Xml.XmlNode
-                n = cali.I
+                n = cali.GetHelp
                 Dim r As Drawing.Rectangle = Me.GetControlRectangle(n)
                 cali.SetBounds(r.X, r.Y, r.Width, r.Height)
             ElseIf TypeOf Ctrl Is AxSHDocVw.AxWebBrowser Then
@@ -1073,7 +1073,7 @@ Public Class ZD
                 Dim sedit As HD = DirectCast(Ctrl, HD)
                 Dim n As Xml.XmlNode
 
-                n = sedit.DC
+                n = sedit.GetNode
                 If OH.CI(n.Attributes, OH.EE) Then
                     Dim r As Drawing.Rectangle = Me.GetControlRectangle(n)
                     sedit.SetBounds(r.X, r.Y, r.Width, r.Height)
@@ -1100,8 +1100,8 @@ Public Class ZD
 
             If TypeOf Ctrl Is GD Then
                 Dim rsmTxt As GD = DirectCast(Ctrl, GD)
-                If rsmTxt.UB Then
-                    RemoveHandler rsmTxt.QB, AddressOf OnPlayerChanged
+                If rsmTxt.HasEmbeddedScripts Then
+                    RemoveHandler rsmTxt.OnScriptableMessage, AddressOf OnPlayerChanged
                 End If
                 Me.Controls.Remove(Ctrl)
                 Ctrl.Dispose()
@@ -1127,7 +1127,7 @@ Public Class ZD
                 Ctrl = Nothing
             ElseIf TypeOf Ctrl Is KE Then
                 Dim slide As KE = DirectCast(Ctrl, KE)
-                RemoveHandler slide.S, AddressOf OnSlideChanged
+                RemoveHandler slide.SlideShowEvent, AddressOf OnSlideChanged
                 Me.Controls.Remove(Ctrl)
                 Ctrl.Dispose()
                 Ctrl = Nothing

@@ -61,11 +61,9 @@ Partial Class dlgSampleMultiple
     '
     'myCtrlColorCmbTextFg
     '
-    Me.myCtrlColorCmbTextFg.Color_Default = A.JB.ec_Default.DarkBlue
-    Me.myCtrlColorCmbTextFg.Color_Nothing = A.JB.ec_Nothing._Nothing
     Me.myCtrlColorCmbTextFg.Location = New System.Drawing.Point(160, 96)
     Me.myCtrlColorCmbTextFg.Name = "myCtrlColorCmbTextFg"
-    Me.myCtrlColorCmbTextFg.SelectedColor = System.Drawing.Color.Silver
+    Me.myCtrlColorCmbTextFg.AB = System.Drawing.Color.Silver
     Me.myCtrlColorCmbTextFg.Size = New System.Drawing.Size(150, 24)
     Me.myCtrlColorCmbTextFg.TabIndex = 6
     '
@@ -87,11 +85,9 @@ Partial Class dlgSampleMultiple
     '
     'myCtrlColorCmbTextBg
     '
-    Me.myCtrlColorCmbTextBg.Color_Default = A.JB.ec_Default.DarkBlue
-    Me.myCtrlColorCmbTextBg.Color_Nothing = A.JB.ec_Nothing._Nothing
     Me.myCtrlColorCmbTextBg.Location = New System.Drawing.Point(160, 120)
     Me.myCtrlColorCmbTextBg.Name = "myCtrlColorCmbTextBg"
-    Me.myCtrlColorCmbTextBg.SelectedColor = System.Drawing.Color.Brown
+    Me.myCtrlColorCmbTextBg.AB = System.Drawing.Color.Brown
     Me.myCtrlColorCmbTextBg.Size = New System.Drawing.Size(150, 24)
     Me.myCtrlColorCmbTextBg.TabIndex = 8
     '
@@ -105,11 +101,9 @@ Partial Class dlgSampleMultiple
     '
     'myCtrlColorCmbSearchBg
     '
-    Me.myCtrlColorCmbSearchBg.Color_Default = A.JB.ec_Default.DarkBlue
-    Me.myCtrlColorCmbSearchBg.Color_Nothing = A.JB.ec_Nothing._Nothing
     Me.myCtrlColorCmbSearchBg.Location = New System.Drawing.Point(160, 192)
     Me.myCtrlColorCmbSearchBg.Name = "myCtrlColorCmbSearchBg"
-    Me.myCtrlColorCmbSearchBg.SelectedColor = System.Drawing.Color.DarkKhaki
+    Me.myCtrlColorCmbSearchBg.AB = System.Drawing.Color.DarkKhaki
     Me.myCtrlColorCmbSearchBg.Size = New System.Drawing.Size(150, 24)
     Me.myCtrlColorCmbSearchBg.TabIndex = 10
     '
@@ -151,11 +145,9 @@ Partial Class dlgSampleMultiple
     '
     'myCtrlColorCmbSearchFg
     '
-    Me.myCtrlColorCmbSearchFg.Color_Default = A.JB.ec_Default.DarkBlue
-    Me.myCtrlColorCmbSearchFg.Color_Nothing = A.JB.ec_Nothing._Nothing
     Me.myCtrlColorCmbSearchFg.Location = New System.Drawing.Point(160, 168)
     Me.myCtrlColorCmbSearchFg.Name = "myCtrlColorCmbSearchFg"
-    Me.myCtrlColorCmbSearchFg.SelectedColor = System.Drawing.Color.Yellow
+    Me.myCtrlColorCmbSearchFg.AB = System.Drawing.Color.Yellow
     Me.myCtrlColorCmbSearchFg.Size = New System.Drawing.Size(150, 24)
     Me.myCtrlColorCmbSearchFg.TabIndex = 18
     '

@@ -148,11 +148,11 @@ Public Class dlgSampleMultiple
 
     Me.mvSettedByMulty = True
 
-    myCtrlColorCmbTextFg.SelectedColor = fSample.mcpFg_Text()
-    myCtrlColorCmbTextBg.SelectedColor = fSample.mcpBg_Text()
+    myCtrlColorCmbTextFg.AB = fSample.mcpFg_Text()
+    myCtrlColorCmbTextBg.AB = fSample.mcpBg_Text()
 
-    myCtrlColorCmbSearchFg.SelectedColor = fSample.mcpFg_Search()
-    myCtrlColorCmbSearchBg.SelectedColor = fSample.mcpBg_Search()
+    myCtrlColorCmbSearchFg.AB = fSample.mcpFg_Search()
+    myCtrlColorCmbSearchBg.AB = fSample.mcpBg_Search()
 
     myCtrlFontNameCmb.SelectedIndex = fSample.mcpNameId()
     myCtrlFontSizeCmb.SelectedIndex = fSample.mcpSizeId()
@@ -171,11 +171,11 @@ Public Class dlgSampleMultiple
   ''' </summary>
   Private Sub mDefaultInitialization()
 
-    myCtrlColorCmbTextFg.SelectedColor = Color.White
-    myCtrlColorCmbTextBg.SelectedColor = Color.Black
+    myCtrlColorCmbTextFg.AB = Color.White
+    myCtrlColorCmbTextBg.AB = Color.Black
 
-    myCtrlColorCmbSearchFg.SelectedColor = Color.Khaki
-    myCtrlColorCmbSearchBg.SelectedColor = Color.Black
+    myCtrlColorCmbSearchFg.AB = Color.Khaki
+    myCtrlColorCmbSearchBg.AB = Color.Black
 
     myCtrlFontNameCmb.SelectedIndex = 0
     myCtrlFontSizeCmb.SelectedIndex = 1
@@ -192,7 +192,7 @@ Public Class dlgSampleMultiple
   ''' The text foreground drives both normal samples, Sample1 and the underlined Sample3, while
   ''' Sample2 shows only the search colours.
   ''' </summary>
-  Private Sub mUser_SetColorFg(ByVal tcFg As Color) Handles myCtrlColorCmbTextFg.mOnColorChanged
+  Private Sub mUser_SetColorFg(ByVal tcFg As Color) Handles myCtrlColorCmbTextFg.V
 
     If Me.mvSettedByMulty = False Then
       Me.mvIsColorChangedByUser = True
@@ -207,7 +207,7 @@ Public Class dlgSampleMultiple
 
 #Region "Private Sub mUser_SetColorBg(ByVal tcBg As Color)"
 
-  Private Sub mUser_SetColorBg(ByVal tcBg As Color) Handles myCtrlColorCmbTextBg.mOnColorChanged
+  Private Sub mUser_SetColorBg(ByVal tcBg As Color) Handles myCtrlColorCmbTextBg.V
 
     If Me.mvSettedByMulty = False Then
       Me.mvIsColorChangedByUser = True
@@ -222,7 +222,7 @@ Public Class dlgSampleMultiple
 
 #Region "Private Sub mUser_SetColorSearchFg(ByVal tcFg As Color)"
 
-  Private Sub mUser_SetColorSearchFg(ByVal tcFg As Color) Handles myCtrlColorCmbSearchFg.mOnColorChanged
+  Private Sub mUser_SetColorSearchFg(ByVal tcFg As Color) Handles myCtrlColorCmbSearchFg.V
 
     If Me.mvSettedByMulty = False Then
       Me.mvIsColorChangedByUser = True
@@ -236,7 +236,7 @@ Public Class dlgSampleMultiple
 
 #Region "Private Sub mUser_SetColorSearchBg(ByVal tcBg As Color)"
 
-  Private Sub mUser_SetColorSearchBg(ByVal tcBg As Color) Handles myCtrlColorCmbSearchBg.mOnColorChanged
+  Private Sub mUser_SetColorSearchBg(ByVal tcBg As Color) Handles myCtrlColorCmbSearchBg.V
 
     If Me.mvSettedByMulty = False Then
       Me.mvIsColorChangedByUser = True
@@ -349,11 +349,11 @@ Public Class dlgSampleMultiple
     Dim myFgTextColor, myFgSearchColor As Color
     Dim myBgTextColor, myBgSearchColor As Color
 
-    myFgTextColor = Me.myCtrlColorCmbTextFg.SelectedColor()
-    myBgTextColor = Me.myCtrlColorCmbTextBg.SelectedColor()
+    myFgTextColor = Me.myCtrlColorCmbTextFg.AB()
+    myBgTextColor = Me.myCtrlColorCmbTextBg.AB()
 
-    myFgSearchColor = Me.myCtrlColorCmbSearchFg.SelectedColor()
-    myBgSearchColor = Me.myCtrlColorCmbSearchBg.SelectedColor()
+    myFgSearchColor = Me.myCtrlColorCmbSearchFg.AB()
+    myBgSearchColor = Me.myCtrlColorCmbSearchBg.AB()
 
     ' ToArgb compares the packed alpha and RGB values, so a named colour and an unnamed one with
     ' the same components count as equal.
@@ -397,7 +397,7 @@ Public Class dlgSampleMultiple
       Dim myMessage As String = fsVersion & " " & fsMessage & " " & fsMessage_03
 
       dlgMsg = New AF
-      dlgMsg.RE(myTitle, myMessage)
+      dlgMsg.ShowMessage(myTitle, myMessage)
 
       dlgMsg.ShowDialog()
       dlgMsg.Dispose()

@@ -40,9 +40,9 @@ Public Class frmAutoSized
   End Function
 
   Private Sub mCreate_F1_inBox()
-    ' The document folder and the file name are joined with no separator added, so any separator
-    ' must come from Fd_Docum.
-    Dim myFlashHostDir As String = mcGlobals.cmcFiles.Fd_Docum()
+    ' The document (dossiers) folder and the file name are joined with no separator added, so any
+    ' separator must come from LD.
+    Dim myFlashHostDir As String = mcGlobals.cmcFiles.LD()
     Dim myUrlMovie As String = myFlashHostDir & mcGlobals.cmcFiles.Fcs_Whole_ax_code
     If myF1_AxCode Is Nothing Then
       Dim myImplFile As String = ""

@@ -144,6 +144,88 @@ Namespace Global.Telsavex.mc
         Public ReadOnly Er53842 As String = A.EM.C(53842)
         Public ReadOnly Er53847 As String = A.EM.C(53847)
 
+
+        ' Menu captions of the menu bar YB. They are hidden strings whose table offsets the tree does
+        ' not give, so, like every hidden string here, they read as empty.
+        Public ReadOnly StrMenuItemFile2 As String = ""
+        Public ReadOnly StrMenuTextEdit As String = ""
+        Public ReadOnly StrMenuItemView As String = ""
+        Public ReadOnly StrMenuTextTools2 As String = ""
+        Public ReadOnly StrMenuItemHelp As String = ""
+        Public ReadOnly StrMenuTextChapter As String = ""
+        Public ReadOnly StrMenuItemHome As String = ""
+        Public ReadOnly StrMenuTextOpenChapterBook As String = ""
+        Public ReadOnly StrMenuTextPrintChapter As String = ""
+        Public ReadOnly StrMenuTextPrintBookmarked As String = ""
+        Public ReadOnly StrMenuItemExit As String = ""
+        Public ReadOnly StrMenuTextAddBookmark As String = ""
+        Public ReadOnly StrMenuTextOpenFolderBookmark As String = ""
+        Public ReadOnly StrMenuTextBookmark As String = ""
+        Public ReadOnly StrMenuTextContributeComment As String = ""
+        Public ReadOnly StrMenuTextHistory As String = ""
+        Public ReadOnly StrMenuTextBookmarks As String = ""
+        Public ReadOnly StrMenuTextPane As String = ""
+        Public ReadOnly StrMenuTextPath As String = ""
+        Public ReadOnly StrMenuTextNodeChapter As String = ""
+        Public ReadOnly StrMenuTextTitle As String = ""
+        Public ReadOnly StrMenuTextContent As String = ""
+        Public ReadOnly StrMenuTextBookmarkTour As String = ""
+        Public ReadOnly StrMenuTextFonts As String = ""
+        Public ReadOnly StrMenuTextPageID As String = ""
+        Public ReadOnly StrMenuTextGlossary As String = ""
+        Public ReadOnly StrMenuItemHelpTopics As String = ""
+        Public ReadOnly StrMenuTextSupport As String = ""
+        Public ReadOnly StrMenuTextVisitWebsite As String = ""
+        Public ReadOnly StrMenuTextSuggestTitles As String = ""
+        Public ReadOnly StrMenuItemAcknowledgement As String = ""
+        Public ReadOnly StrMenuItemAbout As String = ""
+        Public ReadOnly StrMenuTextBuy As String = ""
+        Public ReadOnly StrMenuTextNewLicence As String = ""
+        Public ReadOnly StrMenuItemLicence As String = ""
+
+        ' Labels, formats and the navigation id prefix of the info texts (PF, QF) and the article
+        ' pane (ME). They are hidden strings too and read as empty.
+        Public ReadOnly CONST_ERROR_SUFFIX As String = ""
+        Public ReadOnly CONST_INFO_PROJECT As String = ""
+        Public ReadOnly CONST_C_HERM_NB As String = ""
+        Public ReadOnly CONST_INFILEGEN_INFO_BUNDLENAME As String = ""
+        Public ReadOnly CONST_INFILEGEN_INFO_PAGEBUFTITLE As String = ""
+        Public ReadOnly CONST_INFO_ABOUTFILE_INFO_FULLNAME As String = ""
+        Public ReadOnly CONST_INFO_ABOUTFILE_INFO_CREATION As String = ""
+        Public ReadOnly CONST_INFO_ABOUTFILE_INFO_LASTMODIF As String = ""
+        Public ReadOnly CONST_INFO_ABOUTFILE_INFO_SIZE As String = ""
+        Public ReadOnly CONST_C_CHAR_FILE As String = ""
+        Public ReadOnly CONST_NETFMT_DATETIME As String = ""
+        Public ReadOnly CONST_CUSTOM_ACTION_NAVIGATION As String = ""
+        Public ReadOnly cHTML_NAV_BACK As String = ""
+        Public ReadOnly cHTML_NAV_FWD As String = ""
+
+        ''' <summary>
+        ''' Line breaks of the info texts that PF and QF build.
+        ''' </summary>
+        Public ReadOnly CONST_C_LINE_BREAK As String = vbCrLf
+        Public ReadOnly CONST_CRLF As String = vbCrLf
+        ''' <summary>
+        ''' An ampersand in URL-encoded form; ME looks for it in an encoded image name.
+        ''' </summary>
+        Public ReadOnly CONST_STRING_ENCODED_AMPERSAND As String = "%26"
+
+        ''' <summary>
+        ''' Help topics of the history dialog SF (hidden strings: they read as empty).
+        ''' </summary>
+        Public NotInheritable Class CRInfina
+            Public Shared ReadOnly LBPageSelectionHelp As String = ""
+        End Class
+
+        ''' <summary>
+        ''' Help topics of the page writer PF and the page info dialog QF (hidden strings: they
+        ''' read as empty).
+        ''' </summary>
+        Public NotInheritable Class CRFileDirNew
+            Public Shared ReadOnly LBTextWriterHelp As String = ""
+            Public Shared ReadOnly LBPageInfoHelp As String = ""
+        End Class
+
     End Module
 
 End Namespace

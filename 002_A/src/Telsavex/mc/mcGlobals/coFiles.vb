@@ -59,6 +59,16 @@ Namespace Global.Telsavex.mc.mcGlobals
 
         Public Shared Y As String = EM.C(46389)
         ''' <summary>
+        ''' File name of the text pane's stylesheet that [ME].LoadSourceDocument joins to its folder
+        ''' (a hidden string: it reads as empty).
+        ''' </summary>
+        Public Shared cXSL_SOURCE_FILE As String = ""
+        ''' <summary>
+        ''' File name of the movie frmAutoSized joins to the dossiers folder (a hidden string: it
+        ''' reads as empty).
+        ''' </summary>
+        Public Shared Fcs_Whole_ax_code As String = ""
+        ''' <summary>
         ''' Z is appended to the dossiers path in mcInitPaths to name a default file that must exist
         ''' before start-up completes.
         ''' </summary>
@@ -310,14 +320,14 @@ Namespace Global.Telsavex.mc.mcGlobals
                             ' ND's path is used as a file name here. PC leaves an existing file
                             ' untouched and returns True, so only a missing file gets the content
                             ' from Global.A.RC.IB.
-                            bOk = cmcFiles.PC(oPathTerminal, Global.A.RC.IB(Global.A.YF.A, Global.A.YF.C, False))
+                            bOk = cmcFiles.PC(oPathTerminal, Global.A.DatasetItemCollection.NewDataset(Global.A.YF.A, Global.A.YF.C, False))
                         End If
                     End If
                     If bOk = True Then
                         oPathTerminal = msPathDossiers & cmcFiles.Z
                         ' The same rule applies: the file at dossiers & Z is created once and is
                         ' not rewritten on later start-ups.
-                        bOk = cmcFiles.PC(oPathTerminal, Global.A.RC.IB(Global.A.AG.A, Global.A.AG.C, False))
+                        bOk = cmcFiles.PC(oPathTerminal, Global.A.DatasetItemCollection.NewDataset(Global.A.AG.A, Global.A.AG.C, False))
                     End If
 
                     If bOk = True Then
@@ -1373,6 +1383,28 @@ Namespace Global.Telsavex.mc.mcGlobals
 
             Return cmcFiles.msPathRoot & cmcFiles.msFolderStagesStudio & cmcFiles.msFolderStudioShare
 
+        End Function
+
+        ''' <summary>
+        ''' The project folder whose media folder holds the articles' voice files: the shared
+        ''' system folder that also holds the modules.
+        ''' </summary>
+        Public Shared Function EoProjDir() As String
+            Return KD()
+        End Function
+
+        ''' <summary>
+        ''' Media folder of the project below EoProjDir; none, so voice files sit in EoProjDir.
+        ''' </summary>
+        Public Shared ReportMediaDir As String = ""
+
+        ''' <summary>
+        ''' Path of a voice file: the name in the folder, numbered when the media has several
+        ''' files (name2.ogg for file 2).
+        ''' </summary>
+        Public Shared Function internalOggSoundcardPath(ByVal sDir As String, ByVal sName As String, ByVal iFileNumber As Integer, ByVal bMultiFile As Boolean) As String
+            If bMultiFile Then sName = sName & iFileNumber.ToString()
+            Return IO.Path.Combine(sDir, sName & ".ogg")
         End Function
 
 #Region "Private Shared Function mcGetAppSetting"

@@ -1,0 +1,15 @@
+''' <summary>
+''' A group whose items are the files of one piece of media, played as numbered files.
+''' </summary>
+Public Class multiMediaItem
+    Inherits groupMediaItem
+
+    Public Sub New(ByVal files As IEnumerable(Of abstractMediaItem))
+        MyBase.New(files)
+    End Sub
+
+    Public Function GetFileCount() As Integer
+        Return items.Count
+    End Function
+
+End Class

@@ -1,0 +1,63 @@
+' Stand-in for the licence and usage-report server that the licence code posts to (AI.RI, used
+' by NJ's usage log; YG's reports). No such server is reachable here, so this one listens on the
+' address it is given (the LicenceServer setting points the program at this machine) and
+' refuses every request with 403 Forbidden.
+Namespace LicenceServer
+
+    Public NotInheritable Class StandIn
+        Implements IDisposable
+
+        Private ReadOnly listener As System.Net.HttpListener
+        Private m_requests As Integer
+
+        ''' <summary>
+        ''' prefix: the address to answer on, such as http://localhost:PORT/.
+        ''' </summary>
+        Public Sub New(ByVal prefix As String)
+            listener = New System.Net.HttpListener()
+            listener.Prefixes.Add(prefix)
+            listener.Start()
+            listener.BeginGetContext(AddressOf Answer, Nothing)
+        End Sub
+
+        ''' <summary>
+        ''' Number of requests refused so far.
+        ''' </summary>
+        Public ReadOnly Property Requests As Integer
+            Get
+                Return System.Threading.Interlocked.CompareExchange(m_requests, 0, 0)
+            End Get
+        End Property
+
+        Private Sub Answer(ByVal result As IAsyncResult)
+            Dim context As System.Net.HttpListenerContext
+            Try
+                context = listener.EndGetContext(result)
+            Catch
+                Return
+            End Try
+            Try
+                listener.BeginGetContext(AddressOf Answer, Nothing)
+            Catch
+            End Try
+            System.Threading.Interlocked.Increment(m_requests)
+            Try
+                context.Request.InputStream.CopyTo(System.IO.Stream.Null)
+                context.Response.StatusCode = 403
+                context.Response.ContentLength64 = 0
+                context.Response.Close()
+            Catch
+            End Try
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Try
+                listener.Stop()
+                listener.Close()
+            Catch
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
