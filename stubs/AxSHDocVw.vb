@@ -42,13 +42,6 @@ Namespace Global.AxSHDocVw
             End Get
         End Property
 
-        ''' <summary>The text the control shows for the current page.</summary>
-        Public ReadOnly Property PageText As String
-            Get
-                Return myText.Text
-            End Get
-        End Property
-
         Public Sub Navigate(ByVal URL As String, Optional ByRef Flags As Object = Nothing, Optional ByRef TargetFrameName As Object = Nothing, Optional ByRef PostData As Object = Nothing, Optional ByRef Headers As Object = Nothing)
             myLocation = If(URL, "")
             myDocument = Nothing

@@ -8,7 +8,6 @@ Namespace LicenceServer
         Implements IDisposable
 
         Private ReadOnly listener As System.Net.HttpListener
-        Private m_requests As Integer
 
         ''' <summary>
         ''' prefix: the address to answer on, such as http://localhost:PORT/.
@@ -19,15 +18,6 @@ Namespace LicenceServer
             listener.Start()
             listener.BeginGetContext(AddressOf Answer, Nothing)
         End Sub
-
-        ''' <summary>
-        ''' Number of requests refused so far.
-        ''' </summary>
-        Public ReadOnly Property Requests As Integer
-            Get
-                Return System.Threading.Interlocked.CompareExchange(m_requests, 0, 0)
-            End Get
-        End Property
 
         Private Sub Answer(ByVal result As IAsyncResult)
             Dim context As System.Net.HttpListenerContext
@@ -40,7 +30,6 @@ Namespace LicenceServer
                 listener.BeginGetContext(AddressOf Answer, Nothing)
             Catch
             End Try
-            System.Threading.Interlocked.Increment(m_requests)
             Try
                 context.Request.InputStream.CopyTo(System.IO.Stream.Null)
                 context.Response.StatusCode = 403

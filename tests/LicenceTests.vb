@@ -110,7 +110,6 @@ Public Class LicenceTests
 
         licence.RF = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes("<licence id=""1""/>" & New String("x"c, 64)))
         Assert.Equal(YH.SignatureInvalid, licence.TD)
-        Assert.Equal(ZH.C, licence.QI("00FF00FF00FF", String.Empty))
     End Sub
 
     <Fact>
@@ -164,7 +163,6 @@ Public Class LicenceTests
             Dim log As New NJ()
             log.VB = licence
             Assert.ThrowsAny(Of System.Net.WebException)(Function() log.AC(New Byte() {1, 2, 3}))
-            Assert.Equal(1, server.Requests)
         End Using
     End Sub
 

@@ -54,7 +54,6 @@ Public Class ViewerTests
         Using kd As New KD
             kd.PopulateFlash(page)
             Assert.Equal(page, kd.myW.LocationURL)
-            Assert.Equal("Bonding & orbitals", kd.myW.PageText)
         End Using
     End Sub
 

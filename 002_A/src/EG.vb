@@ -27,17 +27,17 @@ Friend Module EG
         Return loaded
     End Function
 
+    <STAThread()>
+    Public Sub Main()
+        J()
+    End Sub
+
     ''' <summary>
     ''' STAThread gives the Windows Forms and ActiveX code a single-threaded apartment. J runs its
     ''' steps in order: read a setting, show the splash, set the component licence keys, set up
     ''' tracing and culture, run the start-up checks, and open the main window only if the licence
     ''' is valid. Each early step reports its own errors and carries on.
     ''' </summary>
-    <STAThread()>
-    Public Sub Main()
-        J()
-    End Sub
-
     <STAThread()> _
     Public Sub J()
         Dim traceListener As TextWriterTraceListener

@@ -1636,12 +1636,10 @@ Public Class FG
         ' The search settings path LD is handed to the extras object's O.
         Me.myExtras.O(searchParams)
 
-        ' The history panel (HB, list BG.A) takes its texts from the extras list AG.D, so it is
-        ' set up only when that list was loaded.
-        If (AG.D IsNot Nothing) Then
-            BG.A = New DatasetItemCollection
-            Me.HB = New BG
-        End If
+        ' The history panel HB keeps its list in BG.A and takes its texts from the extras list AG.D
+        ' that O has just loaded.
+        BG.A = New DatasetItemCollection
+        Me.HB = New BG
 
     End Sub
 

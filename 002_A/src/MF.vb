@@ -57,9 +57,6 @@ Public Class MF
         Me.ND.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.OD.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
         Me.OD.Cursor = Cursors.SizeNWSE
-        ' The heights the strips keep when their image names read empty.
-        Me.QD.Height = 30
-        Me.RD.Height = 20
 
         Me.FormBorderStyle = FormBorderStyle.None
         Me.StartPosition = FormStartPosition.CenterParent

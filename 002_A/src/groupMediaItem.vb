@@ -6,10 +6,6 @@ Public Class groupMediaItem
 
     Protected items As New List(Of abstractMediaItem)
 
-    Public Sub New(ByVal groupItems As IEnumerable(Of abstractMediaItem))
-        items.AddRange(groupItems)
-    End Sub
-
     Public Overrides Function GetMediaType() As enMediaType
         Return enMediaType.Multi
     End Function

@@ -4,10 +4,6 @@
 Public Class multiMediaItem
     Inherits groupMediaItem
 
-    Public Sub New(ByVal files As IEnumerable(Of abstractMediaItem))
-        MyBase.New(files)
-    End Sub
-
     Public Function GetFileCount() As Integer
         Return items.Count
     End Function
