@@ -10,7 +10,6 @@ Namespace Global.AxSHDocVw
         Implements System.ComponentModel.ISupportInitialize
 
         Private myLocation As String = ""
-        Private myDocument As mshtml.HTMLDocumentClass
         Private ReadOnly myText As New System.Windows.Forms.TextBox
 
         Public OcxState As System.Windows.Forms.AxHost.State
@@ -36,21 +35,13 @@ Namespace Global.AxSHDocVw
             End Get
         End Property
 
-        Public ReadOnly Property Document As Object
-            Get
-                Return myDocument
-            End Get
-        End Property
-
         Public Sub Navigate(ByVal URL As String, Optional ByRef Flags As Object = Nothing, Optional ByRef TargetFrameName As Object = Nothing, Optional ByRef PostData As Object = Nothing, Optional ByRef Headers As Object = Nothing)
             myLocation = If(URL, "")
-            myDocument = Nothing
             Dim path As String = myLocation
             Dim uri As System.Uri = Nothing
             If System.Uri.TryCreate(myLocation, System.UriKind.Absolute, uri) AndAlso uri.IsFile Then path = uri.LocalPath
             If path.Length > 0 AndAlso System.IO.File.Exists(path) Then
-                myDocument = New mshtml.HTMLDocumentClass(System.IO.File.ReadAllText(path))
-                myText.Text = myDocument.body.innerText
+                myText.Text = New mshtml.HTMLDocumentClass(System.IO.File.ReadAllText(path)).body.innerText
             Else
                 myText.Text = myLocation
             End If

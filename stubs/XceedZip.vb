@@ -10,10 +10,7 @@ Namespace Xceed.Compression
     End Enum
 
     Public Enum CompressionLevel
-        None = 0
-        Lowest = 1
         Normal = 6
-        Highest = 9
     End Enum
 
 End Namespace
@@ -24,20 +21,51 @@ Namespace Xceed.FileSystem
     Public Class FileSystemEvents
     End Class
 
-    Public MustInherit Class FileSystemItem
-        Public MustOverride ReadOnly Property Name As String
-        Public MustOverride ReadOnly Property Exists As Boolean
+    ''' <summary>A file whose bytes can be read as a stream.</summary>
+    Public MustInherit Class AbstractFile
+        Public MustOverride Function OpenRead() As System.IO.Stream
     End Class
 
-    ''' <summary>A file whose bytes can be read and written as a stream.</summary>
-    Public MustInherit Class AbstractFile
-        Inherits FileSystemItem
+    ''' <summary>A folder that can receive copied files.</summary>
+    Public MustInherit Class AbstractFolder
+        Protected Friend MustOverride Sub ReceiveFile(ByVal name As String, ByVal data() As Byte, ByVal replaceExisting As Boolean)
+    End Class
 
-        Public MustOverride ReadOnly Property Size As Long
-        Public MustOverride Function OpenRead() As System.IO.Stream
+    ''' <summary>A file on disk.</summary>
+    Public Class DiskFile
+        Inherits AbstractFile
 
-        Public Overridable Function OpenWrite(ByVal overwrite As Boolean) As System.IO.Stream
-            Throw New System.NotSupportedException()
+        Private ReadOnly m_Path As String
+
+        Public Sub New(ByVal fullName As String)
+            m_Path = fullName
+        End Sub
+
+        Public ReadOnly Property Name As String
+            Get
+                Return System.IO.Path.GetFileName(m_Path)
+            End Get
+        End Property
+
+        Public ReadOnly Property Exists As Boolean
+            Get
+                Return System.IO.File.Exists(m_Path)
+            End Get
+        End Property
+
+        Public ReadOnly Property Size As Long
+            Get
+                Return New System.IO.FileInfo(m_Path).Length
+            End Get
+        End Property
+
+        Public Overrides Function OpenRead() As System.IO.Stream
+            Return New System.IO.FileStream(m_Path, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
+        End Function
+
+        Public Function OpenWrite(ByVal overwrite As Boolean) As System.IO.Stream
+            Dim mode As System.IO.FileMode = If(overwrite, System.IO.FileMode.Create, System.IO.FileMode.CreateNew)
+            Return New System.IO.FileStream(m_Path, mode, System.IO.FileAccess.Write)
         End Function
 
         ''' <summary>
@@ -54,57 +82,6 @@ Namespace Xceed.FileSystem
             End Using
             destinationFolder.ReceiveFile(Name, data, replaceExistingFiles)
         End Sub
-    End Class
-
-    ''' <summary>A folder that can receive copied files.</summary>
-    Public MustInherit Class AbstractFolder
-        Inherits FileSystemItem
-
-        Protected Friend MustOverride Sub ReceiveFile(ByVal name As String, ByVal data() As Byte, ByVal replaceExisting As Boolean)
-    End Class
-
-    ''' <summary>A file on disk.</summary>
-    Public Class DiskFile
-        Inherits AbstractFile
-
-        Private ReadOnly m_Path As String
-
-        Public Sub New(ByVal fullName As String)
-            m_Path = fullName
-        End Sub
-
-        Public ReadOnly Property FullName As String
-            Get
-                Return m_Path
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property Name As String
-            Get
-                Return System.IO.Path.GetFileName(m_Path)
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property Exists As Boolean
-            Get
-                Return System.IO.File.Exists(m_Path)
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property Size As Long
-            Get
-                Return New System.IO.FileInfo(m_Path).Length
-            End Get
-        End Property
-
-        Public Overrides Function OpenRead() As System.IO.Stream
-            Return New System.IO.FileStream(m_Path, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
-        End Function
-
-        Public Overrides Function OpenWrite(ByVal overwrite As Boolean) As System.IO.Stream
-            Dim mode As System.IO.FileMode = If(overwrite, System.IO.FileMode.Create, System.IO.FileMode.CreateNew)
-            Return New System.IO.FileStream(m_Path, mode, System.IO.FileAccess.Write)
-        End Function
 
         Public Sub Create()
             OpenWrite(True).Close()
@@ -125,24 +102,6 @@ Namespace Xceed.FileSystem
             m_Stream = stream
         End Sub
 
-        Public Overrides ReadOnly Property Name As String
-            Get
-                Return ""
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property Exists As Boolean
-            Get
-                Return m_Stream IsNot Nothing
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property Size As Long
-            Get
-                Return m_Stream.Length
-            End Get
-        End Property
-
         Public Overrides Function OpenRead() As System.IO.Stream
             m_Stream.Position = 0
             Return New System.IO.MemoryStream(ReadAll(m_Stream))
@@ -155,27 +114,8 @@ Namespace Xceed.FileSystem
         End Function
     End Class
 
-    ''' <summary>A folder held in memory, used as the archive's temporary space.</summary>
+    ''' <summary>The archive's temporary space in memory; this archive needs none.</summary>
     Public Class MemoryFolder
-        Inherits AbstractFolder
-
-        Private ReadOnly m_Files As New System.Collections.Generic.Dictionary(Of String, Byte())
-
-        Public Overrides ReadOnly Property Name As String
-            Get
-                Return ""
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property Exists As Boolean
-            Get
-                Return True
-            End Get
-        End Property
-
-        Protected Friend Overrides Sub ReceiveFile(ByVal name As String, ByVal data() As Byte, ByVal replaceExisting As Boolean)
-            m_Files(name) = data
-        End Sub
     End Class
 
 End Namespace
@@ -194,11 +134,11 @@ Namespace Xceed.Zip
     Public Class ZipArchive
         Inherits Xceed.FileSystem.AbstractFolder
 
-        Private ReadOnly m_File As Xceed.FileSystem.AbstractFile
+        Private ReadOnly m_File As Xceed.FileSystem.DiskFile
         Private m_UpdateDepth As Integer = 0
         Private ReadOnly m_Pending As New System.Collections.Generic.List(Of PendingEntry)
 
-        Public Property TempFolder As Xceed.FileSystem.AbstractFolder
+        Public Property TempFolder As Xceed.FileSystem.MemoryFolder
         Public Property DefaultCompressionLevel As Xceed.Compression.CompressionLevel = Xceed.Compression.CompressionLevel.Normal
         Public Property DefaultCompressionMethod As Xceed.Compression.CompressionMethod = Xceed.Compression.CompressionMethod.Deflated
         Public Property AllowSpanning As Boolean
@@ -212,21 +152,9 @@ Namespace Xceed.Zip
             Public Method As Xceed.Compression.CompressionMethod
         End Class
 
-        Public Sub New(ByVal zipFile As Xceed.FileSystem.AbstractFile)
+        Public Sub New(ByVal zipFile As Xceed.FileSystem.DiskFile)
             m_File = zipFile
         End Sub
-
-        Public Overrides ReadOnly Property Name As String
-            Get
-                Return m_File.Name
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property Exists As Boolean
-            Get
-                Return m_File.Exists
-            End Get
-        End Property
 
         Public Sub BeginUpdate(ByVal events As Xceed.FileSystem.FileSystemEvents, ByVal userData As Object)
             m_UpdateDepth += 1
@@ -298,7 +226,6 @@ Namespace Xceed.Zip
 
     ''' <summary>One entry of an archive, found by name.</summary>
     Public Class ZippedFile
-        Inherits Xceed.FileSystem.AbstractFile
 
         Private ReadOnly m_Archive As Xceed.FileSystem.AbstractFile
         Private ReadOnly m_Name As String
@@ -308,22 +235,8 @@ Namespace Xceed.Zip
             m_Name = fullName
         End Sub
 
-        Public Overrides ReadOnly Property Name As String
-            Get
-                Return m_Name
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property Exists As Boolean
-            Get
-                Using zip As Ionic.Zip.ZipFile = OpenArchive()
-                    Return zip.ContainsEntry(m_Name)
-                End Using
-            End Get
-        End Property
-
         ''' <summary>Uncompressed size of the entry.</summary>
-        Public Overrides ReadOnly Property Size As Long
+        Public ReadOnly Property Size As Long
             Get
                 Using zip As Ionic.Zip.ZipFile = OpenArchive()
                     Return FindEntry(zip).UncompressedSize
@@ -331,11 +244,7 @@ Namespace Xceed.Zip
             End Get
         End Property
 
-        Public Overrides Function OpenRead() As System.IO.Stream
-            Return OpenRead(System.IO.FileShare.Read, Nothing)
-        End Function
-
-        Public Overloads Function OpenRead(ByVal share As System.IO.FileShare) As System.IO.Stream
+        Public Function OpenRead(ByVal share As System.IO.FileShare) As System.IO.Stream
             Return OpenRead(share, Nothing)
         End Function
 
@@ -343,7 +252,7 @@ Namespace Xceed.Zip
         ''' Decrypts and decompresses the entry into memory. A wrong password raises
         ''' Ionic.Zip.BadPasswordException.
         ''' </summary>
-        Public Overloads Function OpenRead(ByVal share As System.IO.FileShare, ByVal password As String) As System.IO.Stream
+        Public Function OpenRead(ByVal share As System.IO.FileShare, ByVal password As String) As System.IO.Stream
             Using zip As Ionic.Zip.ZipFile = OpenArchive()
                 Dim entry As Ionic.Zip.ZipEntry = FindEntry(zip)
                 Dim output As New System.IO.MemoryStream()

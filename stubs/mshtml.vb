@@ -22,14 +22,13 @@ Namespace Global.mshtml
     End Interface
 
     Public Interface IHTMLElement
-        Property id As String
-        Property className As String
+        ReadOnly Property id As String
+        ReadOnly Property className As String
         ReadOnly Property tagName As String
         ReadOnly Property outerHTML As String
         Property innerHTML As String
-        Property innerText As String
+        ReadOnly Property innerText As String
         ReadOnly Property style As IHTMLStyle
-        ReadOnly Property parentElement As IHTMLElement
     End Interface
 
     Public Interface IHTMLElement2
@@ -47,7 +46,7 @@ Namespace Global.mshtml
 
     Public Interface IHTMLTxtRange
         ReadOnly Property htmlText As String
-        Property text As String
+        ReadOnly Property text As String
         Sub moveToElementText(ByVal element As IHTMLElement)
         Function findText(ByVal [String] As String, Optional ByVal count As Integer = 0, Optional ByVal Flags As Integer = 0) As Boolean
         Function execCommand(ByVal cmdID As String, Optional ByVal showUI As Boolean = False, Optional ByVal value As Object = Nothing) As Boolean
@@ -349,22 +348,16 @@ Namespace Global.mshtml
             Next
         End Sub
 
-        Public Property id As String Implements IHTMLElement.id
+        Public ReadOnly Property id As String Implements IHTMLElement.id
             Get
                 Return If(GetAttr("id"), "")
             End Get
-            Set(ByVal value As String)
-                SetAttr("id", value)
-            End Set
         End Property
 
-        Public Property className As String Implements IHTMLElement.className
+        Public ReadOnly Property className As String Implements IHTMLElement.className
             Get
                 Return If(GetAttr("class"), "")
             End Get
-            Set(ByVal value As String)
-                SetAttr("class", value)
-            End Set
         End Property
 
         Public ReadOnly Property tagName As String Implements IHTMLElement.tagName
@@ -394,7 +387,7 @@ Namespace Global.mshtml
             End Set
         End Property
 
-        Public Property innerText As String Implements IHTMLElement.innerText
+        Public ReadOnly Property innerText As String Implements IHTMLElement.innerText
             Get
                 Dim sb As New System.Text.StringBuilder
                 For Each n As HTMLDOMNode In Children
@@ -402,20 +395,11 @@ Namespace Global.mshtml
                 Next
                 Return sb.ToString
             End Get
-            Set(ByVal value As String)
-                ReplaceChildren(New HTMLDOMNode() {New HTMLDOMTextNode(If(value, ""), False)})
-            End Set
         End Property
 
         Public ReadOnly Property style As IHTMLStyle Implements IHTMLElement.style
             Get
                 Return InlineStyle
-            End Get
-        End Property
-
-        Public ReadOnly Property parentElement As IHTMLElement Implements IHTMLElement.parentElement
-            Get
-                Return ParentNode
             End Get
         End Property
 
@@ -595,19 +579,10 @@ Namespace Global.mshtml
             If Start Then myEnd = myStart Else myStart = myEnd
         End Sub
 
-        Public Property text As String Implements IHTMLTxtRange.text
+        Public ReadOnly Property text As String Implements IHTMLTxtRange.text
             Get
                 Return AllText().Substring(myStart, myEnd - myStart)
             End Get
-            Set(ByVal value As String)
-                Dim pieces As List(Of HTMLDOMTextNode) = SplitToRange()
-                If pieces.Count = 0 Then Return
-                pieces(0).Data = If(value, "")
-                For i As Integer = 1 To pieces.Count - 1
-                    pieces(i).ParentNode.Children.Remove(pieces(i))
-                Next
-                myEnd = myStart + pieces(0).Data.Length
-            End Set
         End Property
 
         Public ReadOnly Property htmlText As String Implements IHTMLTxtRange.htmlText

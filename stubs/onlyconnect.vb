@@ -8,7 +8,6 @@ Option Strict On
 Namespace Global.onlyconnect
 
     Public Enum EncodingType
-        WindowsCurrent
         UTF8
         Unicode
     End Enum
@@ -188,7 +187,7 @@ Namespace Global.onlyconnect
         End Sub
 
         ''' <summary>The element whose text run is under the point; the body elsewhere.</summary>
-        Public Function ElementFromPoint(ByVal x As Integer, ByVal y As Integer) As mshtml.IHTMLElement
+        Private Function ElementFromPoint(ByVal x As Integer, ByVal y As Integer) As mshtml.IHTMLElement
             For Each run As KeyValuePair(Of System.Drawing.Rectangle, mshtml.HTMLElementClass) In myRuns
                 If run.Key.Contains(x, y) Then Return run.Value
             Next

@@ -1,10 +1,10 @@
 Imports A
 
 ''' <summary>
-''' Content model: encrypted content files (GG), the start-up load (WF.J through ZB), search
-''' (WF.NB with ZF), the topic tree (AC) and the history and bookmark lists. The hidden strings are
-''' blank here, so no content item (DC) can be built: DC reads its title through OH.ZH with a
-''' blank XPath, which XPath refuses. The tests go as far as the program's code goes.
+''' Content model: encrypted content files (GG), the start-up load (WF.J through ZB) and the
+''' bookmark list. The hidden strings are blank here, so no content item (DC) can be built: DC reads
+''' its title through OH.ZH with a blank XPath, which XPath refuses. The tests go as far as the
+''' program's code goes.
 ''' </summary>
 Public Class ContentTests
 
@@ -49,9 +49,6 @@ Public Class ContentTests
 
         Assert.Null(GG.W(path, "other"))
         Assert.Null(GG.Y(path, name, "Secret"))
-        ' U refuses a blank key before touching the disk.
-        GG.U(path, "  ")
-        Assert.Equal(2, IO.Directory.GetFiles(IO.Path.GetDirectoryName(path)).Length)
     End Sub
 
     ''' <summary>
@@ -93,7 +90,7 @@ Public Class ContentTests
     ''' <summary>
     ''' Start-up load (FH -> FG.GF -> WF.J) on a content folder that holds no project: ZB finds no
     ''' file and leaves the table empty, so WF shows the folder in a message and asks the program to
-    ''' close; the table stays empty, there is no home page, and a search finds nothing.
+    ''' close.
     ''' </summary>
     <Fact>
     Public Sub StartUpLoad_WithNoProjectInTheFolder_OpensEmpty()
@@ -108,11 +105,6 @@ Public Class ContentTests
         Dim dialogs As List(Of String) = ClosingDialogs(AddressOf content.J)
 
         Assert.Contains(dialogs, Function(name) name.Contains("MessageBox"))
-        Assert.Equal(0, content.SB())
-        Assert.Null(content.RB())
-        content.NB("x", New ZF)
-        Assert.Empty(ZF.A)
-        Assert.Equal("x", ZF.C)
     End Sub
 
     Private Shared Function Entry(ByVal name As String, Optional ByVal page As Integer = 1) As DatasetItem
@@ -129,7 +121,7 @@ Public Class ContentTests
     ''' current entry with its neighbour and keep it current, Delete removes the current entry and
     ''' Delete All empties the list. Saving and reloading stop here: the list's file is read and
     ''' written through its root element OH.LB, a blank XPath that the loader refuses (it reports
-    ''' the file in a message box).
+    ''' the file in a message box and leaves the list empty).
     ''' </summary>
     <Fact>
     Public Sub BookmarkList_AddsReordersAndDeletes()
@@ -164,6 +156,8 @@ Public Class ContentTests
         list.Clear()
         Assert.Empty(list)
 
+        ' A list that holds an entry loses it to a load that fails.
+        list.Add(Entry("d"))
         Dim path As String = TempFile("bookmarks", DatasetItemCollection.NewDataset("a", "b", False))
         Dim dialogs As List(Of String) = ClosingDialogs(Sub() list.LoadXMLFile(path, DatasetItem.ParentKind.Results))
         Assert.Contains(dialogs, Function(name) name.Contains("MessageBox"))

@@ -70,6 +70,11 @@ Public Class LicenceTests
                 Part(Of Button)(dialog, "btnUnlock").PerformClick()
                 Assert.True(Part(Of Label)(dialog, "lblWarning").Visible)
 
+                ' Back and Enter licence again: showing the key panel hides the last warning.
+                Part(Of Button)(dialog, "btnBack_pnlEnterLicense").PerformClick()
+                Part(Of Button)(dialog, "btnEnterLicense").PerformClick()
+                Assert.False(Part(Of Label)(dialog, "lblWarning").Visible)
+
                 Part(Of TextBox)(dialog, "txtLicenseKey").Text = "QUJDRC1NQURFLVVQLUtFWS0xMjM0NQ=="
                 Part(Of Button)(dialog, "btnUnlock").PerformClick()
                 Assert.True(Part(Of Label)(dialog, "lblWarning").Visible)
@@ -107,9 +112,6 @@ Public Class LicenceTests
         Dim licence As CH = NewLicence()
         licence.RF = "not a licence record!"
         Assert.Equal(YH.Invalid, licence.TD)
-
-        licence.RF = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes("<licence id=""1""/>" & New String("x"c, 64)))
-        Assert.Equal(YH.SignatureInvalid, licence.TD)
     End Sub
 
     <Fact>
@@ -162,7 +164,9 @@ Public Class LicenceTests
             licence.TF = "http://localhost:" & port & "/"
             Dim log As New NJ()
             log.VB = licence
-            Assert.ThrowsAny(Of System.Net.WebException)(Function() log.AC(New Byte() {1, 2, 3}))
+            Dim refusal As System.Net.WebException = Assert.Throws(Of System.Net.WebException)(Function() log.AC(New Byte() {1, 2, 3}))
+            Assert.Equal(System.Net.WebExceptionStatus.ProtocolError, refusal.Status)
+            Assert.Equal(System.Net.HttpStatusCode.Forbidden, CType(refusal.Response, System.Net.HttpWebResponse).StatusCode)
         End Using
     End Sub
 

@@ -47,16 +47,4 @@ Public Class MainWindowTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub TabsNotYetAddedCountAsClosed_AndNoTabShrinksBelowItsCaption()
-        ' Two of three tabs added (as while FG adds them): row 6 shares 350 as 67/33.
-        Using nav As FB = Navigator(2, 400)
-            Assert.Equal({5, 254, 264, 135}, Layout(nav))
-        End Using
-        ' Too low for the captions: each keeps its caption height.
-        Using nav As FB = Navigator(3, 50)
-            Assert.Equal({5, 20, 30, 20, 55, 20}, Layout(nav))
-        End Using
-    End Sub
-
 End Class

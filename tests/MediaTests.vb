@@ -13,15 +13,16 @@ Public Class MediaTests
     Public Sub ModulePanel_StripLaysOutItsRows_AndPanelsFollowTheModuleSize()
         Dim modulePanel As New AE With {.Size = New Size(600, 500)}
         Dim strip As New HE With {.Width = 600}
-        ' As HE.O places them: position 1 at Top 5, position 2 at Top 40, each brought to front.
-        For Each top As Integer In {5, 5, 40}
-            Dim separator As New TD With {.Top = top}
+        ' As HE's separator loader S places them: Top 5 + (position - 1) x 50, each brought to front.
+        For Each position As Integer In {1, 1, 2}
+            Dim separator As New TD With {.Top = 5 + (position - 1) * 50}
             strip.Controls.Add(separator)
             separator.BringToFront()
         Next
         strip.HB()
         strip.NB()
-        Assert.Equal(80, strip.Height)
+        ' The lowest row (Top 55) plus a button height of 35 and the top margin of 5.
+        Assert.Equal(95, strip.Height)
         Dim lefts = strip.Controls.Cast(Of Control)().OrderBy(Function(c) c.Top).ThenBy(Function(c) c.Left).Select(Function(c) c.Left).ToArray()
         ' Row 1: two 2-pixel separators share 600 - 4 in three gaps of 198; row 2: one in the middle.
         Assert.Equal({198, 398, 299}, lefts)

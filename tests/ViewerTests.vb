@@ -40,7 +40,7 @@ Public Class ViewerTests
             AddHandler pane.TextEdited, Sub(index As Integer, id As String) raised.Add(index)
             pane.ClickFirst("<span id=""nvx"">Back</span> <span id=""txiActualIndex"">2</span>")
             Assert.Empty(raised)
-            pane.ClickFirst("<span id=""nv4"">Next</span> <span id=""txiActualIndex"">4</span>")
+            pane.ClickFirst("<span id=""nv7"">Next</span> <span id=""txiActualIndex"">4</span>")
             Assert.Equal(New Integer() {4}, raised.ToArray())
             Assert.Equal(4, pane.GetTxiActualIndex())
         End Using

@@ -224,7 +224,7 @@ Public Class LD
             Exit Sub
         End If
 
-        soundOn = UG.S()
+        soundOn = mcSoundEnabled()
         isPlayable = isPlayableType(x)
 
         Dim vorbisPath As String
@@ -284,6 +284,13 @@ Public Class LD
             If isPlayableType(item) Then Return True
         Next
         Return False
+    End Function
+
+    ''' <summary>
+    ''' Narration is on while the voice button's setting (GF's IsDateStampPt) is on.
+    ''' </summary>
+    Private Function mcSoundEnabled() As Boolean
+        Return GF.GetIsDateStampPt()
     End Function
 
     ''' <summary>

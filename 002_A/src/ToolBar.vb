@@ -27,6 +27,15 @@ Inherits System.Windows.Forms.UserControl
     C
   End Enum
 
+  ''  The default and empty colours the designer sets
+  Public Enum ec_Default
+    DarkBlue
+  End Enum
+
+  Public Enum ec_Nothing
+    _Nothing
+  End Enum
+
   ''  New instance of web safe color array
   Private Shared webColorNames() As String = Split(EM.C(2636), EM.C(5364))
 
@@ -116,6 +125,10 @@ Inherits System.Windows.Forms.UserControl
       Me.S.SelectedIndex = index
     End Set
   End Property
+
+  <Category("Display"), Description("Gets and sets the default color.")> Public Property Color_Default() As ec_Default
+
+  <Category("Display"), Description("Gets and sets the color that stands for none.")> Public Property Color_Nothing() As ec_Nothing
 
   <Category("Display"), Description("Gets and sets the focus style.")> Public Property BB() As d
     Get

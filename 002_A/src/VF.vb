@@ -29,10 +29,10 @@ Public Class VF
         InitializeComponent()
 
         mcInitSelfAppearance()
-        ' Mouse move and mouse down on the title label go to the title-drag handlers. The MouseUp
-        ' handler further down ends the move.
-        AddHandler myCtrlTitleLbl.MouseMove, AddressOf myCtrlTitleLbl_MouseMove
-        AddHandler myCtrlTitleLbl.MouseDown, AddressOf myCtrlTitleLbl_MouseDown
+        ' Mouse move and mouse down on the title label go to NB and LB. The MouseUp handler
+        ' further down ends the move.
+        AddHandler myCtrlTitleLbl.MouseMove, AddressOf NB
+        AddHandler myCtrlTitleLbl.MouseDown, AddressOf LB
     End Sub
 
 #End Region
@@ -149,7 +149,7 @@ Public Class VF
     ''' <summary>
     ''' Starts a title drag at the form's bounds and draws the first outline.
     ''' </summary>
-    Private Sub myCtrlTitleLbl_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub LB(ByVal sender As Object, ByVal e As MouseEventArgs)
         myIsMoving = True
         myMoveStartPoint = New System.Drawing.Point(e.X, e.Y)
         myMoveRect = Bounds
@@ -159,7 +159,7 @@ Public Class VF
     ''' <summary>
     ''' Erases the last outline and draws it again at the cursor's offset from the press point.
     ''' </summary>
-    Private Sub myCtrlTitleLbl_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub NB(ByVal sender As Object, ByVal e As MouseEventArgs)
         If myIsMoving Then
             ControlPaint.DrawReversibleFrame(myMoveRect, BackColor, FrameStyle.Thick)
             myMoveRect = New Rectangle((e.X - myMoveStartPoint.X) + Left, (e.Y - myMoveStartPoint.Y) + Top, Width, Height)

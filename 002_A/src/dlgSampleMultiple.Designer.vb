@@ -61,6 +61,8 @@ Partial Class dlgSampleMultiple
     '
     'myCtrlColorCmbTextFg
     '
+    Me.myCtrlColorCmbTextFg.Color_Default = A.JB.ec_Default.DarkBlue
+    Me.myCtrlColorCmbTextFg.Color_Nothing = A.JB.ec_Nothing._Nothing
     Me.myCtrlColorCmbTextFg.Location = New System.Drawing.Point(160, 96)
     Me.myCtrlColorCmbTextFg.Name = "myCtrlColorCmbTextFg"
     Me.myCtrlColorCmbTextFg.AB = System.Drawing.Color.Silver
@@ -85,6 +87,8 @@ Partial Class dlgSampleMultiple
     '
     'myCtrlColorCmbTextBg
     '
+    Me.myCtrlColorCmbTextBg.Color_Default = A.JB.ec_Default.DarkBlue
+    Me.myCtrlColorCmbTextBg.Color_Nothing = A.JB.ec_Nothing._Nothing
     Me.myCtrlColorCmbTextBg.Location = New System.Drawing.Point(160, 120)
     Me.myCtrlColorCmbTextBg.Name = "myCtrlColorCmbTextBg"
     Me.myCtrlColorCmbTextBg.AB = System.Drawing.Color.Brown
@@ -101,6 +105,8 @@ Partial Class dlgSampleMultiple
     '
     'myCtrlColorCmbSearchBg
     '
+    Me.myCtrlColorCmbSearchBg.Color_Default = A.JB.ec_Default.DarkBlue
+    Me.myCtrlColorCmbSearchBg.Color_Nothing = A.JB.ec_Nothing._Nothing
     Me.myCtrlColorCmbSearchBg.Location = New System.Drawing.Point(160, 192)
     Me.myCtrlColorCmbSearchBg.Name = "myCtrlColorCmbSearchBg"
     Me.myCtrlColorCmbSearchBg.AB = System.Drawing.Color.DarkKhaki
@@ -145,6 +151,8 @@ Partial Class dlgSampleMultiple
     '
     'myCtrlColorCmbSearchFg
     '
+    Me.myCtrlColorCmbSearchFg.Color_Default = A.JB.ec_Default.DarkBlue
+    Me.myCtrlColorCmbSearchFg.Color_Nothing = A.JB.ec_Nothing._Nothing
     Me.myCtrlColorCmbSearchFg.Location = New System.Drawing.Point(160, 168)
     Me.myCtrlColorCmbSearchFg.Name = "myCtrlColorCmbSearchFg"
     Me.myCtrlColorCmbSearchFg.AB = System.Drawing.Color.Yellow
