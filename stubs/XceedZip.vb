@@ -74,13 +74,7 @@ Namespace Xceed.FileSystem
         ''' </summary>
         Public Sub CopyTo(ByVal events As FileSystemEvents, ByVal userData As Object, ByVal destinationFolder As AbstractFolder, ByVal replaceExistingFiles As Boolean)
             If Not Exists Then Throw New System.IO.FileNotFoundException(Name)
-            Dim data() As Byte
-            Using source As System.IO.Stream = OpenRead()
-                Dim buffer As New System.IO.MemoryStream()
-                source.CopyTo(buffer)
-                data = buffer.ToArray()
-            End Using
-            destinationFolder.ReceiveFile(Name, data, replaceExistingFiles)
+            destinationFolder.ReceiveFile(Name, System.IO.File.ReadAllBytes(m_Path), replaceExistingFiles)
         End Sub
 
         Public Sub Create()
