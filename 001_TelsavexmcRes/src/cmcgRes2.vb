@@ -36,7 +36,9 @@ Public Class cmcgRes2
         ' Built the same way as image names.
         imageName = myProjectRootNameSpace + "." + fileNameWithExt
         resStream = Assembly.GetExecutingAssembly().GetManifestResourceStream(imageName)
-        Return New System.Drawing.Icon(resStream)
+        Using resStream
+            Return New System.Drawing.Icon(resStream)
+        End Using
     End Function
 
     ' this can be used in any class if properly Referenced to this DLL
