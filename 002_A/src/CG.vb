@@ -228,6 +228,9 @@ Public Class CG
         Dim wordEnd As Integer
         Dim restLength As Integer
 
+        If oldWord.Length = 0 Then
+            Return text
+        End If
         Do
             found = text.IndexOf(oldWord, startIndex)
             If found = -1 Then
@@ -327,7 +330,7 @@ Public Class CG
                     ' already turned it into a marker, so the later one finds nothing.
                     titleWord = caseInfo.ToTitleCase(word)
                     lowerWord = caseInfo.ToLower(word)
-                    upperFirstWord = caseInfo.ToUpper(word.Substring(0, 1)) + word.Substring(1)
+                    upperFirstWord = caseInfo.ToUpper(word.Substring(0, Math.Min(1, word.Length))) + word.Substring(Math.Min(1, word.Length))
                     ' Each marker is the zero-padded item index between two copies of one prefix,
                     ' with a separate EM.C id per case form. For index 3 the padded part is
                     ' "0003", which ties the marker back to its item in the swap pass.
@@ -354,7 +357,7 @@ Public Class CG
             code = entry.Value.ToString
             titleWord = caseInfo.ToTitleCase(word)
             lowerWord = caseInfo.ToLower(word)
-            upperFirstWord = caseInfo.ToUpper(word.Substring(0, 1)) + word.Substring(1)
+            upperFirstWord = caseInfo.ToUpper(word.Substring(0, Math.Min(1, word.Length))) + word.Substring(Math.Min(1, word.Length))
             marker = EM.C(40321) + mapIndex.ToString.PadLeft(4, "0"c) + EM.C(40321)
             titleMarker = EM.C(40338) + mapIndex.ToString.PadLeft(4, "0"c) + EM.C(40338)
             lowerMarker = EM.C(40351) + mapIndex.ToString.PadLeft(4, "0"c) + EM.C(40351)
@@ -375,7 +378,7 @@ Public Class CG
                 code = OH.ZH(itemNode, codeAttribute, "")
                 titleWord = caseInfo.ToTitleCase(word)
                 lowerWord = caseInfo.ToLower(word)
-                upperFirstWord = caseInfo.ToUpper(word.Substring(0, 1)) + word.Substring(1)
+                upperFirstWord = caseInfo.ToUpper(word.Substring(0, Math.Min(1, word.Length))) + word.Substring(Math.Min(1, word.Length))
                 marker = EM.C(40265) + itemIndex.ToString.PadLeft(4, "0"c) + EM.C(40265)
                 titleMarker = EM.C(40282) + itemIndex.ToString.PadLeft(4, "0"c) + EM.C(40282)
                 lowerMarker = EM.C(40295) + itemIndex.ToString.PadLeft(4, "0"c) + EM.C(40295)
@@ -403,7 +406,7 @@ Public Class CG
             code = entry.Value.ToString
             titleWord = caseInfo.ToTitleCase(word)
             lowerWord = caseInfo.ToLower(word)
-            upperFirstWord = caseInfo.ToUpper(word.Substring(0, 1)) + word.Substring(1)
+            upperFirstWord = caseInfo.ToUpper(word.Substring(0, Math.Min(1, word.Length))) + word.Substring(Math.Min(1, word.Length))
             marker = EM.C(40321) + mapIndex.ToString.PadLeft(4, "0"c) + EM.C(40321)
             titleMarker = EM.C(40338) + mapIndex.ToString.PadLeft(4, "0"c) + EM.C(40338)
             lowerMarker = EM.C(40351) + mapIndex.ToString.PadLeft(4, "0"c) + EM.C(40351)
@@ -485,14 +488,14 @@ Public Class CG
                     msgForm.ShowMessage(msgTitle, msgText)
                     msgForm.ShowDialog()
                     msgForm.Dispose()
+                Else
+                    ' Drops the last two characters, so the separator written after the final word
+                    ' does not end the list when that separator is two characters long.
+                    wordList = wordList.Substring(0, wordsLength - 2)
+                    ' Only the first character is raised, using the current culture; the rest keeps
+                    ' its trimmed source casing.
+                    wordList = wordList.Substring(0, 1).ToUpper + wordList.Substring(1)
                 End If
-
-                ' Drops the last two characters, so the separator written after the final word
-                ' does not end the list when that separator is two characters long.
-                wordList = wordList.Substring(0, wordsLength - 2)
-                ' Only the first character is raised, using the current culture; the rest keeps
-                ' its trimmed source casing.
-                wordList = wordList.Substring(0, 1).ToUpper + wordList.Substring(1)
                 words(index) = wordList
                 titles(index) = title
             Next
