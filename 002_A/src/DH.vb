@@ -69,7 +69,7 @@ Public Class DH
 
         Dim xml As String = document.OuterXml
 
-        Dim writer As StreamWriter
+        Dim writer As StreamWriter = Nothing
         Dim errorCaption As String
         Dim message, details As String
 
@@ -94,6 +94,10 @@ Public Class DH
             result = False
             Dim answer As DialogResult = MessageBox.Show(message, errorCaption)
 
+        Finally
+            If writer IsNot Nothing Then
+                writer.Close()
+            End If
         End Try
 
         Return result
