@@ -343,8 +343,8 @@ Public Class ED
 		' use style None, so their colour never shows.
 		ControlPaint.DrawBorder(e.Graphics, rect, Color.Red, borderWidth, ButtonBorderStyle.None, _
 		Color.Red, borderWidth, ButtonBorderStyle.None, _
-		borderColor, borderWidth, ButtonBorderStyle.Solid, _
-		Color.Red, borderWidth, ButtonBorderStyle.None)
+		Color.Red, borderWidth, ButtonBorderStyle.None, _
+		borderColor, borderWidth, ButtonBorderStyle.Solid)
 	End Sub
 
 	Private Sub ED_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
