@@ -197,7 +197,7 @@ Friend Class FJ
             position += halfLength
 
             Dim privateExponent As Byte() = New Byte(keyLength - 1) {}
-            If (position + keyLength + offset <= blob.Length) Then
+            If (position + keyLength <= blob.Length) Then
                 Buffer.BlockCopy(blob, position, privateExponent, 0, keyLength)
                 Array.Reverse(privateExponent)
             End If
