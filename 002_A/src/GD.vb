@@ -162,7 +162,7 @@ Public Class GD : Inherits UserControl
         If _codeRef Is Nothing Then
             Dim strErr As String
             Dim strDat As String = ""
-            Dim fs As System.IO.FileStream
+            Dim fs As System.IO.FileStream = Nothing
             Try
                 strDat = cmcFiles.DD()
                 fs = New System.IO.FileStream(strDat, IO.FileMode.Open, IO.FileAccess.Read)
@@ -173,6 +173,10 @@ Public Class GD : Inherits UserControl
             Catch ex As Exception
                 strErr = EM.C(12382) & strDat & EM.C(12415) & ex.ToString
                 Dim dr As DialogResult = MessageBox.Show(strErr, EM.C(6409))
+            Finally
+                If fs IsNot Nothing Then
+                    fs.Close()
+                End If
             End Try
         End If
 
