@@ -66,11 +66,12 @@ Public Class GG
     ''' exception from this method.
     ''' </summary>
     Private Shared Sub fileRename(ByVal lname As String, ByVal sname As String, ByVal chr0 As Char, ByVal chr1 As Char)
+        Dim F1 As FileStream = Nothing
+        Dim F2 As FileStream = Nothing
         Try
             Dim bArr() As Byte
-            Dim F2 As FileStream
             Dim last As Integer
-            Dim F1 As New FileStream(lname, FileMode.Open, FileAccess.Read)
+            F1 = New FileStream(lname, FileMode.Open, FileAccess.Read)
             F2 = New FileStream(sname, FileMode.Create, FileAccess.Write)
             last = CInt(F1.Length - 1)
             ReDim bArr(last)
@@ -82,6 +83,11 @@ Public Class GG
             F2.Close()
             SetError(lname & EM.C(44011) & sname & EM.C(44024))
         Catch ex As Exception
+            Try
+                If F1 IsNot Nothing Then F1.Close()
+                If F2 IsNot Nothing Then F2.Close()
+            Catch
+            End Try
             SetError(EM.C(44083) & ex.Message & EM.C(9740) & ex.StackTrace)
         End Try
     End Sub
@@ -254,12 +260,12 @@ Public Class GG
         Dim n2 As Integer = 0
         Dim ms As MemoryStream
         Dim num As Integer
-        Dim nfs As FileStream
+        Dim nfs As FileStream = Nothing
         Try
             ms = OpenZipStream(A, D, C, n2)
             ' n2 is the archive length minus one. A Nothing result below the threshold makes
             ' ms.Length throw, so that case ends in the Catch with C cleared.
-            If ms Is Nothing And n2 > lSizeChunk Then 'WHERE N2 = SIZE OF THE ARCHIVE
+            If ms Is Nothing And n2 >= lSizeChunk Then 'WHERE N2 = SIZE OF THE ARCHIVE
                 SetError(C & EM.C(44236))
                 Exit Sub
             End If
@@ -275,6 +281,10 @@ Public Class GG
             ms = Nothing
             SetError(C & EM.C(44265))
         Catch ex As Exception
+            Try
+                If nfs IsNot Nothing Then nfs.Close()
+            Catch
+            End Try
             SetError(EM.C(44083) & ex.Message & EM.C(9740) & ex.StackTrace)
             C = ""
         End Try
@@ -318,8 +328,12 @@ Public Class GG
         Dim n2 As Integer = 0
         Try
             Dim ms As MemoryStream = OpenZipStream(A, D, C, n2)
-            If ms Is Nothing And n2 > lSizeChunk Then
+            If ms Is Nothing And n2 >= lSizeChunk Then
                 SetError(C & EM.C(44236))
+                Y = ms
+                Exit Function
+            End If
+            If ms Is Nothing Then
                 Y = ms
                 Exit Function
             End If
@@ -356,7 +370,7 @@ Public Class GG
         Dim kk, i As Integer
         Dim bZpr, bZip, bZipper, bZpo As Boolean
         Dim l As Integer
-        Dim fs As FileStream
+        Dim fs As FileStream = Nothing
         Dim sZipName As String
         Dim sf As StreamFile
         Dim af As Xceed.Zip.ZippedFile
@@ -365,7 +379,7 @@ Public Class GG
         Dim cCapA, ll, j As Integer
         Dim ms As MemoryStream
         Dim thisChar As Char
-        Dim stm2 As Stream
+        Dim stm2 As Stream = Nothing
         Dim charPwd, Ppassword As String
         Dim chr0, chr1 As Char
 
@@ -396,7 +410,7 @@ Public Class GG
             kk = CInt(fs.Length - 1)
             E = kk
 
-            If bZpr And kk > lSizeChunk Then
+            If bZpr And kk >= lSizeChunk Then
                 fs.Close()
                 D = sZipName
                 SetError(sZipName & EM.C(44236))
@@ -404,7 +418,7 @@ Public Class GG
                 Exit Function
             End If
 
-            If bZipper And kk > lSizeChunk Then
+            If bZipper And kk >= lSizeChunk Then
                 fs.Close()
                 D = sZipName
                 SetError(sZipName & EM.C(44236))
@@ -480,6 +494,8 @@ Public Class GG
             B = ms
         Catch ex As Exception
             ' D is cleared so that V and Y return an empty name after a failure here.
+            If stm2 IsNot Nothing Then stm2.Close()
+            If fs IsNot Nothing Then fs.Close()
             SetError(EM.C(44481) & ex.Message & EM.C(9740) & ex.StackTrace)
             D = ""
             B = Nothing
