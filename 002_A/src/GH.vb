@@ -129,10 +129,12 @@ Public Class GH
         ' LoadSettings has to run before BuildHtml, because FormatInfo, EmptyInfo, EmptyCell,
         ' BoxHtml and SideInfo all read m_Prefix, m_Suffix, m_Width and m_Height. The
         ' StreamWriter path constructor creates the file or overwrites an existing one.
-        writer.WriteLine(BuildHtml())
-        ' Close flushes the buffered HTML to disk. Without it, the file could be left
-        ' incomplete.
-        writer.Close()
+        Try
+            writer.WriteLine(BuildHtml())
+        Finally
+            ' Close flushes the buffered HTML to disk, also when building the page throws.
+            writer.Close()
+        End Try
 
     End Sub
 
