@@ -477,13 +477,13 @@ Partial Public Class HD
 
                             ElseIf (myItem.Trim().ToLower.StartsWith("rgb")) Then
 
-                                ' After upper-casing, the characters at positions 2 to 7 are
+                                ' After upper-casing, the characters at positions 3 to 8 are
                                 ' read two at a time as hexadecimal red, green and blue bytes.
                                 myItem = myItem.Trim.ToUpper()
 
-                                myR = CInt(Val("&H" & myItem.Substring(2, 2)))
-                                myG = CInt(Val("&H" & myItem.Substring(4, 2)))
-                                myB = CInt(Val("&H" & myItem.Substring(6, 2)))
+                                myR = CInt(Val("&H" & myItem.Substring(3, 2)))
+                                myG = CInt(Val("&H" & myItem.Substring(5, 2)))
+                                myB = CInt(Val("&H" & myItem.Substring(7, 2)))
 
                                 ' ToOle packs the colour as red plus green times 256 plus blue
                                 ' times 65536. For example, pure red (255, 0, 0) becomes 255.
