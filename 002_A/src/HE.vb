@@ -167,11 +167,11 @@ Public Class HE
 #Region " Y( ) : A PUBLIC CONTROL. "
     Public Sub Y(ByVal attributeCollection As XmlAttributeCollection)
 
-        ' A name longer than one character is activated directly. An empty or one-character
-        ' value instead activates each distinct XD panel name in turn. Every activation that
-        ' raises J makes AE show that panel, so the last one raised stays visible.
+        ' A non-empty name is activated directly. An empty value instead activates each
+        ' distinct XD panel name in turn. Every activation that raises J makes AE show that
+        ' panel, so the last one raised stays visible.
         Dim panelName As String = OH.FI(attributeCollection, OH.WF, "", False)
-        If panelName.Length > 1 Then
+        If panelName.Length > 0 Then
             Dim id As String = panelName
             DB(id)
         Else
