@@ -104,9 +104,10 @@ Public Class JD
             myAlignment = tmpAlignment
         End If
 
-        Dim tmpFileStream As New FileStream(fullImagePath, FileMode.Open, FileAccess.Read)
-        Me.myP.Image = System.Drawing.Bitmap.FromStream(tmpFileStream)
-        tmpFileStream.Close()
+        ' The image keeps its in-memory stream for its lifetime, and the file is not held open.
+        Dim tmpOldImage As System.Drawing.Image = Me.myP.Image
+        Me.myP.Image = System.Drawing.Bitmap.FromStream(New MemoryStream(File.ReadAllBytes(fullImagePath)))
+        If tmpOldImage IsNot Nothing Then tmpOldImage.Dispose()
 
         myImagePath = fullImagePath
         myIsAutoSize = tmpIsAutoSize
@@ -176,7 +177,9 @@ Public Class JD
         m += vbCrLf
         m += "Picture Box:" & vbCrLf
         m = m + "    SizeMode:" + Me.myP.SizeMode.ToString
-        m = m + "    location/size: " + Me.myP.Image.Size.ToString
+        If Me.myP.Image IsNot Nothing Then
+            m = m + "    location/size: " + Me.myP.Image.Size.ToString
+        End If
 
         Dim tmp As MsgBoxResult = MsgBox(m, MsgBoxStyle.OkOnly, "INFO")
     End Sub
