@@ -125,6 +125,11 @@ Public Class KE
 		End Select
 
 
+		If (strSlideShow = "") Then
+			m_ip = Nothing
+			Return
+		End If
+
 		Dim _xmlDoc As Xml.XmlDocument
 
 		_xmlDoc = New Xml.XmlDocument

@@ -313,7 +313,8 @@ Public Class NE
             seq.SlideShowEventHandler(childNode)
             Dim curActionIndex As Integer = seq.GetCurrentSlideShowSlide()
             Dim curActionList As OE = seq.GetSlideOEContext()
-            NE.QB(curActionList, curActionIndex, seq.Parent)
+            ' A slide show loaded with no slide data has no action list to run.
+            If curActionList IsNot Nothing Then NE.QB(curActionList, curActionIndex, seq.Parent)
             isExecuting = False
         End If
     End Sub
