@@ -157,7 +157,7 @@ Public Class KG
 
             custom_argb = CurrentSentenceColor.ToArgb
             color_str = GetSetting("nf_chromeColor_CURRSENT", "#" + custom_argb.ToString("X").Substring(2))
-            CurrentSentenceColor = OH.OI(color_str, ChromeTextColor)
+            CurrentSentenceColor = OH.OI(color_str, CurrentSentenceColor)
 
 
         End If
