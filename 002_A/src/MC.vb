@@ -56,6 +56,9 @@ Public Class MC
     ''' </summary>
     Public Overloads Sub MB(ByVal node As XmlNode)
         MyBase.MB(node)
+        If Me.LB IsNot Nothing Then
+            DisposeItems()
+        End If
         Me.LB = Nothing
         ReadNode(node)
     End Sub
