@@ -201,7 +201,7 @@ Imports System.Web
 	End Sub
 
 	Private Sub DoInit(ByVal newVirtualIndex As Integer, ByVal txiActualIndex As Integer)
-		Me.DoHtmlInit(newVirtualIndex, txiActualIndex)
+		Me.DoHtmlInit(txiActualIndex, newVirtualIndex)
 	End Sub
 
 	Public Function GetTxyHeight() As Integer
