@@ -98,8 +98,10 @@ Inherits LB
       ' This mirrors LB.OnPaint using N. The placeholder text appends EM.C(6011) to the name, so
       ' it differs from the one LB draws.
       If Me.N(state) Is Nothing Then
-        e.Graphics.FillRectangle(New SolidBrush(Color.Blue), 0, 0, Me.Width, Me.Height)
-        e.Graphics.DrawString(Me.Name + EM.C(6011), New Font(EM.C(6000), 10), New SolidBrush(Color.Beige), 10, 10)
+        Using fillBrush As New SolidBrush(Color.Blue), textFont As New Font(EM.C(6000), 10), textBrush As New SolidBrush(Color.Beige)
+          e.Graphics.FillRectangle(fillBrush, 0, 0, Me.Width, Me.Height)
+          e.Graphics.DrawString(Me.Name + EM.C(6011), textFont, textBrush, 10, 10)
+        End Using
       Else
         e.Graphics.DrawImage(Me.N(state), 0, 0)
       End If
