@@ -51,6 +51,7 @@ Namespace Global.mshtml
         Function findText(ByVal [String] As String, Optional ByVal count As Integer = 0, Optional ByVal Flags As Integer = 0) As Boolean
         Function execCommand(ByVal cmdID As String, Optional ByVal showUI As Boolean = False, Optional ByVal value As Object = Nothing) As Boolean
         Sub collapse(Optional ByVal Start As Boolean = True)
+        Function inRange(ByVal Range As IHTMLTxtRange) As Boolean
     End Interface
 
     Public Interface IHTMLSelectionObject
@@ -578,6 +579,11 @@ Namespace Global.mshtml
         Public Sub collapse(Optional ByVal Start As Boolean = True) Implements IHTMLTxtRange.collapse
             If Start Then myEnd = myStart Else myStart = myEnd
         End Sub
+
+        Public Function inRange(ByVal Range As IHTMLTxtRange) As Boolean Implements IHTMLTxtRange.inRange
+            Dim other As HTMLTxtRangeClass = DirectCast(Range, HTMLTxtRangeClass)
+            Return other.myStart >= myStart AndAlso other.myEnd <= myEnd
+        End Function
 
         Public ReadOnly Property text As String Implements IHTMLTxtRange.text
             Get

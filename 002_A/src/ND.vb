@@ -131,7 +131,11 @@ Public Class ND
             xrXslReader = System.Xml.XmlReader.Create(strXsltFilePath, m_xrsSettings)
             ' Load compiles the whole stylesheet here. Compile errors surface as
             ' XsltException, which is caught by the general handler.
-            m_objTransform.Load(xrXslReader)
+            Try
+                m_objTransform.Load(xrXslReader)
+            Finally
+                xrXslReader.Close()
+            End Try
         Catch ex1 As System.ArgumentException
             Dim strMessage As String
             Dim strCaption As String = EM.C(6409)
@@ -218,15 +222,10 @@ Public Class ND
             ' "X".
             Do While objParentData IsNot Nothing
                 Select Case objParentData.OB()
-                    Case DC.f.C
-                        ' Kind C always adds the separator, even when the chain is still
-                        ' empty. A kind-C node visited first therefore leaves a separator at
-                        ' the end of the chain.
-                        strChain = objParentData.UB() & strSeparator & strChain
                     ' Kind E nodes, and any kind not listed, add nothing, but the walk still
                     ' goes on past them.
                     Case DC.f.E
-                    Case DC.f.D, DC.f.I, DC.f.J, DC.f.M
+                    Case DC.f.C, DC.f.D, DC.f.I, DC.f.J, DC.f.M
                         If (strChain.Length = 0) Then
                             strChain = objParentData.UB()
                         Else
@@ -484,8 +483,8 @@ Public Class ND
         xsltArgs.AddParam(EM.C(16972), "", sX.ToString)
         xsltArgs.AddParam(EM.C(17007), "", sY.ToString)
 
-        ' A failed transform is reported but not rethrown. The code below still runs on
-        ' whatever sb holds.
+        ' A failed transform is reported but not rethrown. The method then returns without
+        ' patching the page.
         Try
             'This will prepare the result of the item sent in above.
             m_objTransform.Transform(objXmlDocument, xsltArgs, objXmlWriter)
@@ -494,6 +493,7 @@ Public Class ND
             Dim strCaption As String = EM.C(6409)
             strMessage = ex.ToString
             MessageBox.Show(strMessage, strCaption)
+            Return
         End Try
 
         Dim strMargins As String = ""
@@ -697,58 +697,61 @@ Public Class ND
         Static bDisplayingDocumentRightNow As Boolean
         If (Not bDisplayingDocumentRightNow) Then
             bDisplayingDocumentRightNow = True
-            ' Records the cut-off height and the item id so that ResetBasedOnDefaults and
-            ' EstablishStyleSheetModels2 can find this item again.
-            m_intVisibleTreeNodeCriterionIdStructuralCounter = intCuttoffHeight
-            m_strJustInjectedNodeCriterionId = objNwsMemData.TB()
-            ' Kind C uses the routine that loads a whole page on its first call. Kinds I, J
-            ' and M use DirectCast to GC, which throws InvalidCastException for any other
-            ' object. Other kinds load nothing but still go through the wait.
-            Select Case objNwsMemData.OB()
-                Case DC.f.C
-                    Me.LoadDocumentViaXsltFromTheDoorInLofNo(objNwsMemData, intCuttoffHeight)
-                Case DC.f.I
-                    LoadDocumentViaXslt(DirectCast(objNwsMemData, GC), intCuttoffHeight)
-                Case DC.f.J
-                    LoadDocumentViaXslt(DirectCast(objNwsMemData, GC), intCuttoffHeight)
-                Case DC.f.M
-                    LoadDocumentViaXslt(DirectCast(objNwsMemData, GC), intCuttoffHeight)
-            End Select
+            Try
+                ' Records the cut-off height and the item id so that ResetBasedOnDefaults and
+                ' EstablishStyleSheetModels2 can find this item again.
+                m_intVisibleTreeNodeCriterionIdStructuralCounter = intCuttoffHeight
+                m_strJustInjectedNodeCriterionId = objNwsMemData.TB()
+                ' Kind C uses the routine that loads a whole page on its first call. Kinds I, J
+                ' and M use DirectCast to GC, which throws InvalidCastException for any other
+                ' object. Other kinds load nothing but still go through the wait.
+                Select Case objNwsMemData.OB()
+                    Case DC.f.C
+                        Me.LoadDocumentViaXsltFromTheDoorInLofNo(objNwsMemData, intCuttoffHeight)
+                    Case DC.f.I
+                        LoadDocumentViaXslt(DirectCast(objNwsMemData, GC), intCuttoffHeight)
+                    Case DC.f.J
+                        LoadDocumentViaXslt(DirectCast(objNwsMemData, GC), intCuttoffHeight)
+                    Case DC.f.M
+                        LoadDocumentViaXslt(DirectCast(objNwsMemData, GC), intCuttoffHeight)
+                End Select
 
-            'This while loop prevents all dom processing until everthing is loaded into memory.
-            Dim iLoopCounter As Integer = 0
-            Dim iLoopMax As Integer = 1000000
-            Dim bDocumentSanity As Boolean = True
-            ' The loop waits until ReadyState equals EM.C(17341). After 1,000,000 passes it
-            ' also checks, on every pass, for a missing document, element collection, body or
-            ' body text. It exits early only when one of those checks fails.
-            Do While Not (Me.ReadyState = EM.C(17341)) And bDocumentSanity
-                If (m_bInterceptPopup) Then
-                Else
-                    ' Pumping messages lets the browser finish loading. While
-                    ' m_bInterceptPopup is set the loop only spins.
-                    Application.DoEvents()
-                End If
-                iLoopCounter += 1
-                If iLoopCounter > iLoopMax Then
-                    Dim htmlTextRange As HTMLDocument = Me.Document
-                    If (htmlTextRange Is Nothing) Then
-                        bDocumentSanity = False
-                    ElseIf (htmlTextRange.all Is Nothing) Then
-                        bDocumentSanity = False
-                    ElseIf (htmlTextRange.all.length = 0) Then
-                        bDocumentSanity = False
-                    ElseIf (htmlTextRange.body Is Nothing) Then
-                        bDocumentSanity = False
-                    ElseIf (htmlTextRange.body.innerText Is Nothing) Then
-                        bDocumentSanity = False
+                'This while loop prevents all dom processing until everthing is loaded into memory.
+                Dim iLoopCounter As Integer = 0
+                Dim iLoopMax As Integer = 1000000
+                Dim bDocumentSanity As Boolean = True
+                ' The loop waits until ReadyState equals EM.C(17341). After 1,000,000 passes it
+                ' also checks, on every pass, for a missing document, element collection, body or
+                ' body text. It exits early only when one of those checks fails.
+                Do While Not (Me.ReadyState = EM.C(17341)) And bDocumentSanity
+                    If (m_bInterceptPopup) Then
+                    Else
+                        ' Pumping messages lets the browser finish loading. While
+                        ' m_bInterceptPopup is set the loop only spins.
+                        Application.DoEvents()
                     End If
-                End If
-            Loop
+                    iLoopCounter += 1
+                    If iLoopCounter > iLoopMax Then
+                        Dim htmlTextRange As HTMLDocument = Me.Document
+                        If (htmlTextRange Is Nothing) Then
+                            bDocumentSanity = False
+                        ElseIf (htmlTextRange.all Is Nothing) Then
+                            bDocumentSanity = False
+                        ElseIf (htmlTextRange.all.length = 0) Then
+                            bDocumentSanity = False
+                        ElseIf (htmlTextRange.body Is Nothing) Then
+                            bDocumentSanity = False
+                        ElseIf (htmlTextRange.body.innerText Is Nothing) Then
+                            bDocumentSanity = False
+                        End If
+                    End If
+                Loop
 
-            ' The guard is cleared only here, after the load and the wait have returned
-            ' normally.
-            bDisplayingDocumentRightNow = False
+            Finally
+                ' The guard is cleared here whether the load and the wait returned normally
+                ' or threw.
+                bDisplayingDocumentRightNow = False
+            End Try
         End If
     End Sub
 
@@ -1142,9 +1145,11 @@ Public Class ND
         Dim strStrong As String
         Dim strBold As String = KG.GetHtmlColorText(KG.LINK_COLOR())
         strStrong = KG.GetHtmlColorText(KG.MIDLINE_Color())
+        Dim objBoundRange As IHTMLTxtRange = bodyTextRange.createTextRange
+        objBoundRange.moveToElementText(objHeads)
         objTextRange = bodyTextRange.createTextRange
         objTextRange.moveToElementText(objHeads)
-        Do Until objTextRange.findText(strFind) = False
+        Do Until objTextRange.findText(strFind) = False OrElse Not objBoundRange.inRange(objTextRange)
             Dim bBoldDone As Boolean = objTextRange.execCommand(EM.C(18552), False, strBold)
             Dim bStrongDone As Boolean = objTextRange.execCommand(EM.C(18571), False, strStrong)
             ' Collapsing to the end of the match moves the range past it. Each findText call
