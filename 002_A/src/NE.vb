@@ -217,6 +217,7 @@ Public Class NE
                     Do While replaceIndex > -1
                         findIndex = replaceIndex
                         replaceLength = actionValues.IndexOf(EM.C(9740), findIndex + 1)
+                        If replaceLength = -1 Then replaceLength = actionValues.Length
                         findText = actionValues.Substring(findIndex, replaceLength - findIndex)
                         Dim unsplit() As String = SplitCondensr(findText)
                         ' Element 0 is the call's own command word, so arguments start at 1. A
@@ -310,12 +311,15 @@ Public Class NE
         Static isExecuting As Boolean
         If Not isExecuting Then
             isExecuting = True
-            seq.SlideShowEventHandler(childNode)
-            Dim curActionIndex As Integer = seq.GetCurrentSlideShowSlide()
-            Dim curActionList As OE = seq.GetSlideOEContext()
-            ' A slide show loaded with no slide data has no action list to run.
-            If curActionList IsNot Nothing Then NE.QB(curActionList, curActionIndex, seq.Parent)
-            isExecuting = False
+            Try
+                seq.SlideShowEventHandler(childNode)
+                Dim curActionIndex As Integer = seq.GetCurrentSlideShowSlide()
+                Dim curActionList As OE = seq.GetSlideOEContext()
+                ' A slide show loaded with no slide data has no action list to run.
+                If curActionList IsNot Nothing Then NE.QB(curActionList, curActionIndex, seq.Parent)
+            Finally
+                isExecuting = False
+            End Try
         End If
     End Sub
 
@@ -328,68 +332,71 @@ Public Class NE
         Static isExecuting As Boolean
         If Not isExecuting Then
             isExecuting = True
-            Dim child As System.Windows.Forms.Control
-            Dim numActions As Integer = actionList.E()
-            For index As Integer = numActions - 1 To 0 Step -1
-                Dim action As NE = actionList.D(index)
-                ' An index of -1 is resolved from the current action's OH.PF attribute, or
-                ' else from OH.MI starting at 1 with the parent control. Once resolved it is
-                ' no longer -1, so the remaining actions in this loop reuse it.
-                If actionIndex = -1 Then
-                    ' not supplied as parameter; look for visiting or control = -1
-                    Dim xmlAttributes As XmlAttributeCollection = action.action.Attributes
-                    actionIndex = OH.DI(xmlAttributes, OH.PF, -1)
+            Try
+                Dim child As System.Windows.Forms.Control
+                Dim numActions As Integer = actionList.E()
+                For index As Integer = numActions - 1 To 0 Step -1
+                    Dim action As NE = actionList.D(index)
+                    ' An index of -1 is resolved from the current action's OH.PF attribute, or
+                    ' else from OH.MI starting at 1 with the parent control. Once resolved it is
+                    ' no longer -1, so the remaining actions in this loop reuse it.
                     If actionIndex = -1 Then
-                        ' not found; use index counter for visiting or control
-                        actionIndex = OH.MI(xmlAttributes, OH.PF, 1, parentControl)
+                        ' not supplied as parameter; look for visiting or control = -1
+                        Dim xmlAttributes As XmlAttributeCollection = action.action.Attributes
+                        actionIndex = OH.DI(xmlAttributes, OH.PF, -1)
+                        If actionIndex = -1 Then
+                            ' not found; use index counter for visiting or control
+                            actionIndex = OH.MI(xmlAttributes, OH.PF, 1, parentControl)
+                        End If
                     End If
-                End If
-                Dim name As String = action.Z
-                Dim actType As String = action.AB
-                ' Command-kind actions whose control is not found reach ExecO with Nothing,
-                ' which reports the command instead of running it.
-                child = MG.FindControl(name, parentControl)
-                ' Command, defined and return actions pass the index minus one, while object
-                ' and process actions pass it unchanged. For a command action, index 1 selects
-                ' references(0), meaning the lines before the first loop line.
-                If (actType = OH.TF) Then
-                    ' command
-                    ExecuteSingle(actionIndex - 1, action, child)
-                ElseIf (actType = OH.QF) Then
-                    ' object
-                    Dim objCreate As String = action.BB
-                    ' CType throws InvalidCastException when the named control is not an HD;
-                    ' the same holds for the defined and process branches.
-                    Dim objTarget As HD = CType(child, HD)
-                    ' Only the pre and post commands run here, around the creation call; the
-                    ' main commands are not used by this kind.
-                    ExecuteSingle(action.preCommands, -1, child)
-                    objTarget.AddMonomerLabel(actionIndex, objCreate)
-                    ExecuteSingle(action.postCommands, -1, child)
-                ElseIf (actType = OH.RF) Then
-                    ' defined
-                    Dim varCreate As String = action.CB
-                    Dim varTarget As HD = CType(child, HD)
-                    ExecuteSingle(action.preCommands, -1, child)
-                    varTarget.AddChainLabel(actionIndex - 1, varCreate)
-                    ExecuteSingle(action.postCommands, -1, child)
-                ElseIf (actType = OH.SF) Then
-                    ' process
-                    Dim processCreate As String = action.DB
-                    Dim defaultValue As Integer = action.EB
-                    Dim processTarget As HD = CType(child, HD)
-                    ExecuteSingle(action.preCommands, -1, child)
-                    processTarget.AddResidueLabel(actionIndex, processCreate, defaultValue)
-                    ExecuteSingle(action.postCommands, -1, child)
-                ElseIf (actType = OH.UF) Then
-                    ' return
-                    Dim retVal As GD = CType(child, GD)
-                    If Not retVal Is Nothing Then
-                        retVal.JumpToFrame(actionIndex - 1)
+                    Dim name As String = action.Z
+                    Dim actType As String = action.AB
+                    ' Command-kind actions whose control is not found reach ExecO with Nothing,
+                    ' which reports the command instead of running it.
+                    child = MG.FindControl(name, parentControl)
+                    ' Command, defined and return actions pass the index minus one, while object
+                    ' and process actions pass it unchanged. For a command action, index 1 selects
+                    ' references(0), meaning the lines before the first loop line.
+                    If (actType = OH.TF) Then
+                        ' command
+                        ExecuteSingle(actionIndex - 1, action, child)
+                    ElseIf (actType = OH.QF) Then
+                        ' object
+                        Dim objCreate As String = action.BB
+                        ' CType throws InvalidCastException when the named control is not an HD;
+                        ' the same holds for the defined and process branches.
+                        Dim objTarget As HD = CType(child, HD)
+                        ' Only the pre and post commands run here, around the creation call; the
+                        ' main commands are not used by this kind.
+                        ExecuteSingle(action.preCommands, -1, child)
+                        objTarget.AddMonomerLabel(actionIndex, objCreate)
+                        ExecuteSingle(action.postCommands, -1, child)
+                    ElseIf (actType = OH.RF) Then
+                        ' defined
+                        Dim varCreate As String = action.CB
+                        Dim varTarget As HD = CType(child, HD)
+                        ExecuteSingle(action.preCommands, -1, child)
+                        varTarget.AddChainLabel(actionIndex - 1, varCreate)
+                        ExecuteSingle(action.postCommands, -1, child)
+                    ElseIf (actType = OH.SF) Then
+                        ' process
+                        Dim processCreate As String = action.DB
+                        Dim defaultValue As Integer = action.EB
+                        Dim processTarget As HD = CType(child, HD)
+                        ExecuteSingle(action.preCommands, -1, child)
+                        processTarget.AddResidueLabel(actionIndex, processCreate, defaultValue)
+                        ExecuteSingle(action.postCommands, -1, child)
+                    ElseIf (actType = OH.UF) Then
+                        ' return
+                        Dim retVal As GD = CType(child, GD)
+                        If Not retVal Is Nothing Then
+                            retVal.JumpToFrame(actionIndex - 1)
+                        End If
                     End If
-                End If
-            Next
-            isExecuting = False
+                Next
+            Finally
+                isExecuting = False
+            End Try
         End If
     End Sub
 
@@ -417,7 +424,7 @@ Public Class NE
     ''' </summary>
     Private Shared Sub ExecuteSingle(ByVal lc As Integer, ByVal act As NE, ByVal target As System.Windows.Forms.Control)
         ExecuteSingle(act.preCommands, -1, target)
-        If lc < act.references.Count Then
+        If Not act.references Is Nothing AndAlso lc < act.references.Count Then
 
             Dim start As Integer = CInt(act.references.Item(lc))
             ExecuteSingle(act.commands, start, target)
