@@ -384,7 +384,7 @@ Public Class UG
 
     ''' <summary>
     ''' Labels the surviving groups by position with Chr(65 + index), so index 0 gets "A" and index
-    ''' 25 gets "Z". The test index &lt; 27 lets index 26 take Chr(91), and groups from 27 onward
+    ''' 25 gets "Z". The test index &lt; 26 stops at "Z", and groups from 26 onward
     ''' share er10188. Items get their group's label plus a 1-based position, so the second item of
     ''' the first group is "A2".
     ''' </summary>
@@ -398,7 +398,7 @@ Public Class UG
         For index = 0 To A.Count - 1
             node = A.Item(index)
             element = node
-            If index < 27 Then
+            If index < 26 Then
                 slot = Chr(64 + index + 1)
             Else : slot = er10188
             End If
