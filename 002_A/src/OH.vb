@@ -527,7 +527,7 @@ Public Class OH
         ElseIf key = MG Then
             result = NH.A
         Else
-            result = NH.A
+            result = defaultValue
         End If
         Return result
     End Function
