@@ -108,8 +108,10 @@ Inherits System.Windows.Forms.Button
     ' Base OnPaint is skipped, and a missing image shows the blue placeholder with the control's
     ' Name.
     If Me.D(state) Is Nothing Then
-      e.Graphics.FillRectangle(New SolidBrush(Color.Blue), 0, 0, Me.Width, Me.Height)
-      e.Graphics.DrawString(Me.Name, New Font(EM.C(6000), 10), New SolidBrush(Color.Beige), 10, 10)
+      Using fillBrush As New SolidBrush(Color.Blue), textFont As New Font(EM.C(6000), 10), textBrush As New SolidBrush(Color.Beige)
+        e.Graphics.FillRectangle(fillBrush, 0, 0, Me.Width, Me.Height)
+        e.Graphics.DrawString(Me.Name, textFont, textBrush, 10, 10)
+      End Using
     Else
       e.Graphics.DrawImage(Me.D(state), 0, 0)
     End If
