@@ -51,7 +51,7 @@ Friend Class PJ
     ''' or Enter (through AcceptButton) gives OK, while btnCancel or Escape gives Cancel.
     ''' </summary>
     Public Function O(ByVal owner As IWin32Window) As Boolean
-        Dim result As DialogResult = ShowDialog()
+        Dim result As DialogResult = ShowDialog(owner)
         Return Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Function
 
