@@ -99,9 +99,8 @@ Public Class PaddingBorderPanel
     End Sub
 
     ''' <summary>
-    ''' Copies margin attributes straight into the spin boxes without touching the backing fields,
-    ''' so BorderAll and the other properties keep their earlier values after parsing; xmlNode must
-    ''' not be Nothing.
+    ''' Copies margin attributes into the spin boxes and then into the backing fields, so BorderAll
+    ''' and the other properties return the parsed values; xmlNode must not be Nothing.
     ''' </summary>
     Public Sub ParseSettings(ByVal xmlNode As System.Xml.XmlNode)
         'read attributes from the node
@@ -115,22 +114,27 @@ Public Class PaddingBorderPanel
         ' by the control.
         If stringTemp.Length > 0 Then
             myCtrlBorderAll.Value = CType(stringTemp, Int32)
+            mBorderAll = CType(stringTemp, Int32)
         End If
         stringTemp = OH.FI(xmlAttributes, OH.GE, "", False)
         If stringTemp.Length > 0 Then
             myCtrlBorderL.Value = CType(stringTemp, Int32)
+            mBorderLeft = CType(stringTemp, Int32)
         End If
         stringTemp = OH.FI(xmlAttributes, OH.HE, "", False)
         If stringTemp.Length > 0 Then
             myCtrlBorderT.Value = CType(stringTemp, Int32)
+            mBorderTop = CType(stringTemp, Int32)
         End If
         stringTemp = OH.FI(xmlAttributes, OH.IE, "", False)
         If stringTemp.Length > 0 Then
             myCtrlBorderR.Value = CType(stringTemp, Int32)
+            mBorderRight = CType(stringTemp, Int32)
         End If
         stringTemp = OH.FI(xmlAttributes, OH.JE, "", False)
         If stringTemp.Length > 0 Then
             myCtrlBorderB.Value = CType(stringTemp, Int32)
+            mBorderBottom = CType(stringTemp, Int32)
         End If
 
 
