@@ -118,10 +118,10 @@ Public Class ContentTests
     ''' <summary>
     ''' The bookmark list (YF.D) as the bookmark dialog drives it: Add keeps one of two identical
     ''' entries in a row, Insert places an entry after the current one, Move Up / Move Down swap the
-    ''' current entry with its neighbour and keep it current, Delete removes the current entry and
-    ''' Delete All empties the list. Saving and reloading stop here: the list's file is read and
-    ''' written through its root element OH.LB, a blank XPath that the loader refuses (it reports
-    ''' the file in a message box and leaves the list empty).
+    ''' current entry with its neighbour and keep it current (with none current they do nothing),
+    ''' Delete removes the current entry and Delete All empties the list. Saving and reloading stop
+    ''' here: the list's file is read and written through its root element OH.LB, a blank XPath that
+    ''' the loader refuses (it reports the file in a message box and leaves the list empty).
     ''' </summary>
     <Fact>
     Public Sub BookmarkList_AddsReordersAndDeletes()
@@ -152,6 +152,8 @@ Public Class ContentTests
         list.RemoveCurrentItem()
         Assert.Equal("a,b", Names(list))
         Assert.Equal(-1, list.Index)
+        list.MovePrevious()
+        Assert.Equal("a,b", Names(list))
         Assert.Throws(Of IndexOutOfRangeException)(Sub() list.RemoveCurrentItem())
         list.Clear()
         Assert.Empty(list)

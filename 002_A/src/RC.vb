@@ -151,6 +151,7 @@ Public Class DatasetItemCollection
         End If
 
         MyBase.RemoveAt(position)
+        If position <= _index Then _index = _index - 1
 
     End Sub
     ''' <summary>
@@ -237,7 +238,7 @@ Public Class DatasetItemCollection
     ''' </summary>
     Public Shadows Sub MovePrevious()
 
-        If _index < Me.Count - 1 Then
+        If _index >= 0 And _index < Me.Count - 1 Then
             MyBase.Reverse(_index, 2)
             _index = _index + 1
         End If
@@ -409,8 +410,12 @@ Public Class DatasetItemCollection
             ' each save.
             CType(root, System.Xml.XmlElement).SetAttribute(OH.QC, stamp)
             Dim oldNodes As System.Xml.XmlNodeList = root.SelectNodes(OH.MB)
+            Dim oldArray(oldNodes.Count - 1) As System.Xml.XmlNode
+            For k As Integer = 0 To oldArray.Length - 1
+                oldArray(k) = oldNodes(k)
+            Next k
             ' All old item nodes are removed first, so the saved order is exactly the list order.
-            For Each oldNode As System.Xml.XmlNode In oldNodes
+            For Each oldNode As System.Xml.XmlNode In oldArray
                 Dim Helper As System.Xml.XmlNode = root.RemoveChild(oldNode)
             Next oldNode
             For Each item As DatasetItem In Me
@@ -517,6 +522,7 @@ Public Class DatasetItemCollection
     ''' </summary>
     Public Sub RestoreXML()
         MyBase.Clear()
+        _index = -1
         If _document IsNot Nothing Then
             Me._document.RemoveAll()
             Me._document = Nothing
