@@ -25,17 +25,17 @@ Public Class S
     Private _Left As Integer
 
     ''' <summary>
-    ''' Each of these four properties stores its value in a backing field and then pushes all four
-    ''' fields into the area spin boxes through SetData. The getter returns the stored field rather
-    ''' than the spin box, so a value typed by the user is not seen here.
+    ''' Each of these four properties stores its value in a backing field and then writes it into
+    ''' its own area spin box. The getter returns the spin box value, so a value typed by the user
+    ''' or loaded by FD is seen here.
     ''' </summary>
     Public Property YC() As Integer
         Get
-            Return Me._Left
+            Return CInt(Me.myCtrlAreaX.Value)
         End Get
         Set(ByVal value As Integer)
             Me._Left = value
-            Me.SetData()
+            Me.myCtrlAreaX.Value = value
         End Set
     End Property
 
@@ -43,11 +43,11 @@ Public Class S
 
     Public Property ZC() As Integer
         Get
-            Return Me._Top
+            Return CInt(Me.myCtrlAreaY.Value)
         End Get
         Set(ByVal value As Integer)
             Me._Top = value
-            Me.SetData()
+            Me.myCtrlAreaY.Value = value
         End Set
     End Property
 
@@ -55,11 +55,11 @@ Public Class S
 
     Public Property AD() As Integer
         Get
-            Return Me._Width
+            Return CInt(Me.myCtrlAreaW.Value)
         End Get
         Set(ByVal value As Integer)
             Me._Width = value
-            Me.SetData()
+            Me.myCtrlAreaW.Value = value
         End Set
     End Property
 
@@ -67,11 +67,11 @@ Public Class S
 
     Public Property BD() As Integer
         Get
-            Return Me._Height
+            Return CInt(Me.myCtrlAreaH.Value)
         End Get
         Set(ByVal value As Integer)
             Me._Height = value
-            Me.SetData()
+            Me.myCtrlAreaH.Value = value
         End Set
     End Property
 
@@ -93,7 +93,7 @@ Public Class S
     Private Sub SetData()
 
         ' Setting Value outside a spin box's range raises ArgumentOutOfRangeException. The area
-        ' boxes keep the default range of 0 to 100, so assigning 150 to YC throws here.
+        ' boxes keep the default range of 0 to 100, so assigning 150 to YC throws.
         Me.myCtrlAreaX.Value = Me._Left
         Me.myCtrlAreaY.Value = Me._Top
         Me.myCtrlAreaw.Value = Me._Width
