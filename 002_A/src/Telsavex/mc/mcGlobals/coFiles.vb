@@ -425,11 +425,11 @@ Namespace Global.Telsavex.mc.mcGlobals
 
                 ' AppendText creates the file when it is absent. The parent folder must already
                 ' exist, otherwise the exception lands in the Catch below.
-                Dim oWriter As System.IO.StreamWriter = System.IO.File.AppendText(sPathName)
+                Using oWriter As System.IO.StreamWriter = System.IO.File.AppendText(sPathName)
 
-                oWriter.WriteLine(sContent)
-                oWriter.Flush()
-                oWriter.Close()
+                    oWriter.WriteLine(sContent)
+                    oWriter.Flush()
+                End Using
 
                 PC = True
 
@@ -479,11 +479,11 @@ Namespace Global.Telsavex.mc.mcGlobals
 
                 ' A StreamWriter opened on a path creates the file or overwrites an existing one,
                 ' so the test still succeeds when a probe file from an earlier run is present.
-                Dim oWriter As StreamWriter = New StreamWriter(sPathName)
+                Using oWriter As StreamWriter = New StreamWriter(sPathName)
 
-                oWriter.WriteLine(sContent)
-                oWriter.Flush()
-                oWriter.Close()
+                    oWriter.WriteLine(sContent)
+                    oWriter.Flush()
+                End Using
 
                 oReturn = True
 
@@ -607,9 +607,9 @@ Namespace Global.Telsavex.mc.mcGlobals
             Dim oRT As DialogResult
 
             Dim strPathToLaunch As String
-            ' MD triggers path initialisation on first use, so this can be the call that shows the
+            ' ED triggers path initialisation on first use, so this can be the call that shows the
             ' folder dialog.
-            strPathToLaunch = cmcFiles.MD
+            strPathToLaunch = cmcFiles.ED
 
             Try
 
@@ -681,8 +681,8 @@ Namespace Global.Telsavex.mc.mcGlobals
                 ' Only names ending with EM.C(44933) combined with this error code get the
                 ' explanation and have their containing folder opened through WC; every other
                 ' Win32Exception gets the detailed diagnostic message instead.
-                If sPathName.ToLower.EndsWith(EM.C(44933)) And oEx32.ErrorCode = -2147467259 Then
-                    'Example error code:  -2147467259
+                If sPathName.ToLower.EndsWith(EM.C(44933)) And oEx32.NativeErrorCode = 1155 Then
+                    'Example native error code:  1155
                     'Explanation:
                     'Windows failed to find a program or file to open. This error occurs when a file type is not associated with an application or program.
                     Dim sCaption As String = EM.C(6409)
