@@ -542,7 +542,8 @@ Public Class WF
     Public Function VB(ByVal cell As IC) As JC
         Dim ret As JC = Nothing
         Dim idy As Integer = _cells.IndexOfValue(cell)
-        Dim obj As Object = _cells.GetByIndex(idy + 1)
+        Dim obj As Object = Nothing
+        If idy + 1 < _cells.Count Then obj = _cells.GetByIndex(idy + 1)
         If TypeOf obj Is JC Then
             ret = CType(obj, JC)
         End If
