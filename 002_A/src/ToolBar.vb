@@ -235,7 +235,9 @@ Inherits System.Windows.Forms.UserControl
     If highlighted = False Then
       ' Unhighlighted items get the window color over the whole bounds, erasing any earlier
       ' highlight.
-      g.FillRectangle(New SolidBrush(SystemColors.Window), bounds.Left, bounds.Top, bounds.Width, bounds.Height)
+      Using windowBrush As New SolidBrush(SystemColors.Window)
+        g.FillRectangle(windowBrush, bounds.Left, bounds.Top, bounds.Width, bounds.Height)
+      End Using
     Else
       Dim framePen As New Pen(Color.FromKnownColor(KnownColor.Highlight))
       Dim fillBrush As New SolidBrush(Color.FromKnownColor(KnownColor.Highlight))
@@ -428,8 +430,10 @@ Inherits System.Windows.Forms.Button
     ' MyBase.OnPaint is not called, so the standard button face is never drawn. A missing image
     ' for the current state shows a blue block with the control's Name instead.
     If Me.D(state) Is Nothing Then
-      e.Graphics.FillRectangle(New SolidBrush(Color.Blue), 0, 0, Me.Width, Me.Height)
-      e.Graphics.DrawString(Me.Name, New Font(EM.C(6000), 10), New SolidBrush(Color.Beige), 10, 10)
+      Using blueBrush As New SolidBrush(Color.Blue), nameFont As New Font(EM.C(6000), 10), nameBrush As New SolidBrush(Color.Beige)
+        e.Graphics.FillRectangle(blueBrush, 0, 0, Me.Width, Me.Height)
+        e.Graphics.DrawString(Me.Name, nameFont, nameBrush, 10, 10)
+      End Using
     Else
       e.Graphics.DrawImage(Me.D(state), 0, 0)
     End If
