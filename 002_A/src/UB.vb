@@ -319,24 +319,24 @@ Public Class UB
                 If target.Visible Then
                     If mouseOver Then
                         If shownImage <> 1 Then
-                            Me.U.BackgroundImage = Me.V.Images(1)
+                            Me.ShowButtonImage(1)
                             shownImage = 1
                         End If
                     Else
                         If shownImage <> 0 Then
-                            Me.U.BackgroundImage = Me.V.Images(0)
+                            Me.ShowButtonImage(0)
                             shownImage = 0
                         End If
                     End If
                 Else
                     If mouseOver Then
                         If shownImage <> 5 Then
-                            Me.U.BackgroundImage = Me.V.Images(5)
+                            Me.ShowButtonImage(5)
                             shownImage = 5
                         End If
                     Else
                         If shownImage <> 4 Then
-                            Me.U.BackgroundImage = Me.V.Images(4)
+                            Me.ShowButtonImage(4)
                             shownImage = 4
                         End If
                     End If
@@ -344,9 +344,21 @@ Public Class UB
             End If
         Else
             If shownImage <> 3 Then
-                Me.U.BackgroundImage = Me.V.Images(3)     'disabled
+                Me.ShowButtonImage(3)     'disabled
                 shownImage = 3
             End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the given button image and disposes the one it replaces
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub ShowButtonImage(ByVal index As Integer)
+        Dim oldImage As Image = Me.U.BackgroundImage
+        Me.U.BackgroundImage = Me.V.Images(index)
+        If oldImage IsNot Nothing Then
+            oldImage.Dispose()
         End If
     End Sub
 
