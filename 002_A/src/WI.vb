@@ -43,12 +43,13 @@ Friend Class WI
         Dim hash() As Byte = Nothing
 
         If algorithm = 32772UI Then
-            Dim hasher As System.Security.Cryptography.HashAlgorithm = System.Security.Cryptography.SHA1.Create()
-            For Each block In blocks
-                Dim written = hasher.TransformBlock(block, 0, block.Length, block, 0)
-            Next
-            Dim finalBlock = hasher.TransformFinalBlock(blocks(0), 0, 0)
-            hash = hasher.Hash()
+            Using hasher As System.Security.Cryptography.HashAlgorithm = System.Security.Cryptography.SHA1.Create()
+                For Each block In blocks
+                    Dim written = hasher.TransformBlock(block, 0, block.Length, block, 0)
+                Next
+                Dim finalBlock = hasher.TransformFinalBlock(blocks(0), 0, 0)
+                hash = hasher.Hash()
+            End Using
         Else
             Dim md5 As New XI
             hash = New Byte(15) {}
@@ -133,8 +134,9 @@ Friend Class WI
     ''' <remarks></remarks>
     Friend Shared Function D(ByVal length As Integer) As Byte()
         Dim key() As Byte = New Byte(length - 1) {}
-        Dim rng As New RNGCryptoServiceProvider()
-        rng.GetNonZeroBytes(key)
+        Using rng As New RNGCryptoServiceProvider()
+            rng.GetNonZeroBytes(key)
+        End Using
         Return key
     End Function
 
