@@ -48,8 +48,8 @@ Public Class MenuTests
                       "cmdHelpPurchase=", "cmdHelpEnterLicense=", "cmdHelpAbout=", "cmdViewPageTitleChk=False"},
                      raised.ToArray())
         ' Disposing the bar walks its chapter entries from the first one, which the blank table
-        ' never lets AddChapterMenu add: the disposal stops in YB.Detach_Handle_MenuItem.
-        Assert.Throws(Of ArgumentOutOfRangeException)(Sub() form.Dispose())
+        ' never lets AddChapterMenu add: YB.Detach_Handle_MenuItem finds none and the disposal ends.
+        form.Dispose()
     End Sub
 
     <Fact>

@@ -221,7 +221,7 @@ Public Class YB
                         ' attribute for the caption and now holds the XPath-derived value that
                         ' goes into the tag.
                         sTocSubCategoryHyperlink = mccXmlParser.GetXmlAttributeValueByXPath(ndTocSubCategory2)
-                        itemTocSubCategory.Enabled = bIsTocSubCategoryDisabled
+                        itemTocSubCategory.Enabled = Not bIsTocSubCategoryDisabled
                         sTocCategoryTitle = bIsTocSubCategoryDisabled.ToString
                         ' The tag has the form of the flag text, then C_TOC_NODE_PATH_SEPARATOR,
                         ' then the hyperlink value. Do_FileChapter keeps only the part after the
@@ -347,7 +347,9 @@ Public Class YB
         Dim itemTocCategoryParent As SmartItem
         Dim itemTocCategory As PopupMenuItem
 
-        itemTocCategoryParent = mnuFileChapter.Items(nItemIndex)
+        If nItemIndex < mnuFileChapter.Items.Count Then
+            itemTocCategoryParent = mnuFileChapter.Items(nItemIndex)
+        End If
         ' The walk stops at the first item that is not a popup, or when the index passes the end
         ' of the collection.
         While TypeOf itemTocCategoryParent Is PopupMenuItem
@@ -560,7 +562,10 @@ Public Class YB
         Dim nItemIndex As Integer = 2
         Dim itemTocCategory As PopupMenuItem
 
-        Dim itemTocSub As SmartItem = mnuFileChapter.Items(nItemIndex)
+        Dim itemTocSub As SmartItem = Nothing
+        If nItemIndex < mnuFileChapter.Items.Count Then
+            itemTocSub = mnuFileChapter.Items(nItemIndex)
+        End If
         While TypeOf itemTocSub Is PopupMenuItem
             itemTocCategory = CType(itemTocSub, PopupMenuItem)
             nItemIndex = nItemIndex + 1
@@ -570,9 +575,9 @@ Public Class YB
                 If Not ndTocSub.Tag Is Nothing Then
                     Dim sTag As String = CType(ndTocSub.Tag, String)
                     ' The comparison ignores case, because the tag is lowered first. For example,
-                    ' a tag "FILE:a" becomes "file:a" and qualifies. An entry is enabled only when
-                    ' both this test and bEnable are true.
-                    Dim bEnableMenuEntry As Boolean = sTag.ToLower.StartsWith("file:")
+                    ' a tag that starts with the flag text "False" (entry not disabled) qualifies.
+                    ' An entry is enabled only when both this test and bEnable are true.
+                    Dim bEnableMenuEntry As Boolean = sTag.ToLower.StartsWith(Boolean.FalseString.ToLower)
                     ndTocSub.Enabled = bEnable And bEnableMenuEntry
                 End If
             Next
