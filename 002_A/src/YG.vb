@@ -160,26 +160,27 @@ Public Class YG
 
             Dim report As String = FB()
 
-            Dim client As New System.Net.WebClient
+            Using client As New System.Net.WebClient
 
-            Dim separator As Integer
-            ' Everything before the first separator is the upload address, and everything
-            ' after it is parsed as a query string. Without a separator, IndexOf gives -1 and
-            ' Substring(0, -1) throws, which the catch swallows.
-            separator = report.IndexOf(EM.C(10070))
+                Dim separator As Integer
+                ' Everything before the first separator is the upload address, and everything
+                ' after it is parsed as a query string. Without a separator, IndexOf gives -1 and
+                ' Substring(0, -1) throws, which the catch swallows.
+                separator = report.IndexOf(EM.C(10070))
 
-            Dim query As String
-            query = report.Substring(separator + 1)
+                Dim query As String
+                query = report.Substring(separator + 1)
 
-            Dim address As String
-            address = report.Substring(0, separator)
+                Dim address As String
+                address = report.Substring(0, separator)
 
-            Dim values As System.Collections.Specialized.NameValueCollection
-            values = System.Web.HttpUtility.ParseQueryString(query)
+                Dim values As System.Collections.Specialized.NameValueCollection
+                values = System.Web.HttpUtility.ParseQueryString(query)
 
-            ' Posts the parsed values and blocks until the server answers; the response bytes
-            ' are not used.
-            Dim response As Byte() = client.UploadValues(address, EM.C(54753), values)
+                ' Posts the parsed values and blocks until the server answers; the response bytes
+                ' are not used.
+                Dim response As Byte() = client.UploadValues(address, EM.C(54753), values)
+            End Using
 
         Catch ex As Exception
         End Try
@@ -197,21 +198,22 @@ Public Class YG
 
             Dim report As String = GB()
 
-            Dim client As New System.Net.WebClient
+            Using client As New System.Net.WebClient
 
-            Dim separator As Integer
-            separator = report.IndexOf(EM.C(10070))
+                Dim separator As Integer
+                separator = report.IndexOf(EM.C(10070))
 
-            Dim query As String
-            query = report.Substring(separator + 1)
+                Dim query As String
+                query = report.Substring(separator + 1)
 
-            Dim address As String
-            address = report.Substring(0, separator)
+                Dim address As String
+                address = report.Substring(0, separator)
 
-            Dim values As System.Collections.Specialized.NameValueCollection
-            values = System.Web.HttpUtility.ParseQueryString(query)
+                Dim values As System.Collections.Specialized.NameValueCollection
+                values = System.Web.HttpUtility.ParseQueryString(query)
 
-            Dim response As Byte() = client.UploadValues(address, EM.C(54753), values)
+                Dim response As Byte() = client.UploadValues(address, EM.C(54753), values)
+            End Using
 
         Catch ex As Exception
         End Try
