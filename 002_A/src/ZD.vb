@@ -665,7 +665,7 @@ Public Class ZD
 
         Dim rectHeight As Integer
 
-        Dim rectWidth As Integer = 100 \ count
+        Dim rectWidth As Integer = 100 \ Math.Max(count, 1)
         rectHeight = 100
         Dim rectLeft As Integer = (rectWidth * index)
         Dim rectTop As Integer = 0
@@ -1092,6 +1092,7 @@ Public Class ZD
         Me.CC()
         firstAutomations = Nothing
         secondAutomations = Nothing
+        isLoaded = False
         Dim Ctrl As Control
         Dim Index As Integer
 
