@@ -28,6 +28,8 @@ Public Class DialogTests
         Assert.True(d.mdlgFs_FontChanged())
         Assert.Equal(New Font("Verdana", 9).FontFamily.Name, d.myCtrlSample1.Font.FontFamily.Name)
         d.myCtrlColorCmbSearchBg.AB = Color.Green
+        ' Enter (the form's AcceptButton) confirms like OK.
+        d.AcceptButton.PerformClick()
         d.myCtrlBtnOk.PerformClick()
 
         Assert.Equal(DialogResult.OK, d.DialogResult)

@@ -218,7 +218,7 @@ Partial Class dlgSampleMultiple
     '
     'dlgSampleMultiple
     '
-    Me.AcceptButton = Me.myCtrlBtnDefaults
+    Me.AcceptButton = Me.myCtrlBtnOk
     Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
     Me.CancelButton = Me.myCtrlBtnCancel
     Me.ClientSize = New System.Drawing.Size(330, 408)

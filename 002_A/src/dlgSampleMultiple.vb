@@ -305,8 +305,7 @@ Public Class dlgSampleMultiple
 #Region "Private Sub mUser_RecoverDefaults(ByVal sender As Object, ByVal e As System.EventArgs)"
 
   ''' <summary>
-  ''' The Defaults button is also the form's AcceptButton, so pressing Enter restores the defaults
-  ''' instead of confirming.
+  ''' The Defaults button restores the defaults; Enter goes to the OK button, the form's AcceptButton.
   ''' </summary>
   Private Sub mUser_RecoverDefaults( _
         ByVal sender As Object, ByVal e As System.EventArgs) Handles myCtrlBtnDefaults.Click
