@@ -48,8 +48,9 @@ Public Class frmAutoSized
       Dim myImplFile As String = ""
       Try
         myImplFile = mcGlobals.cmcFiles.DD()
-        Dim mvImplFileStream As New FileStream(myImplFile, FileMode.Open, FileAccess.Read)
-        myF1_AxCode = New f_in_box__lib.AxCode(mvImplFileStream)
+        Using mvImplFileStream As New FileStream(myImplFile, FileMode.Open, FileAccess.Read)
+          myF1_AxCode = New f_in_box__lib.AxCode(mvImplFileStream)
+        End Using
       Catch ex As Exception
         Dim myTitle As String = "!X107! Выявлена ошибка."
         Dim myText As String = "Окно [frmAutoSized.mCreate_F1_inBox]: попытка открытия сборки реализации интерфейса [" & myImplFile & "] вызвала ошибку: " & ex.ToString()
