@@ -980,13 +980,13 @@ Public Class ZF
     ''' Appends a search hit with sender kind C and empty text, creating the shared list on
     ''' first use.
     ''' </summary>
-    Public Sub E(ByVal cell As DC, ByVal col As Integer, ByVal row As Integer)
+    Public Sub E(ByVal cell As DC, ByVal row As Integer, ByVal col As Integer)
         If ZF.A Is Nothing Then
             ZF.A = New DatasetItemCollection()
         End If
         Dim senderType As DatasetItem.ParentKind
         senderType = DatasetItem.ParentKind.Info
-        Dim xtr As New DatasetItem(senderType, cell, col, row, "")
+        Dim xtr As New DatasetItem(senderType, cell, row, col, "")
         ZF.A.Add(xtr)
     End Sub
 
