@@ -825,16 +825,16 @@ Namespace Global.Telsavex.mc.mcGlobals
         '::kind:: shared Function
         '::access:: public
         '::results:: 
-        '::parameters:: ByVal INPathAndNameOfThingToLaunch As String, ByVal INProgToLaunch As String
+        '::parameters:: ByVal INProgToLaunch As String, ByVal INPathAndNameOfThingToLaunch As String
         '::history::  Wednesday, December 14, 2005
         '=========================================================
 
-        Public Shared Sub XC(ByVal INPathAndNameOfThingToLaunch As String, ByVal INProgToLaunch As String)
+        Public Shared Sub XC(ByVal INProgToLaunch As String, ByVal INPathAndNameOfThingToLaunch As String)
             '============================================================
             Try
-                ' INPathAndNameOfThingToLaunch is what gets started, and INProgToLaunch is passed
+                ' INProgToLaunch is what gets started, and INPathAndNameOfThingToLaunch is passed
                 ' to it as its argument string; each is wrapped in EM.C(22634).
-                System.Diagnostics.Process.Start(EM.C(22634) & INPathAndNameOfThingToLaunch & EM.C(22634), EM.C(22634) & INProgToLaunch & EM.C(22634))
+                System.Diagnostics.Process.Start(EM.C(22634) & INProgToLaunch & EM.C(22634), EM.C(22634) & INPathAndNameOfThingToLaunch & EM.C(22634))
 
             Catch objException As System.Exception
                 Dim sCaption As String
@@ -843,9 +843,9 @@ Namespace Global.Telsavex.mc.mcGlobals
                 Dim exc As String
 
                 sCaption = EM.C(6409)
-                ' The message lists INProgToLaunch first and INPathAndNameOfThingToLaunch second.
-                sBmMessage = EM.C(45194) & INProgToLaunch & EM.C(19989)
-                sFName = EM.C(45766) & INPathAndNameOfThingToLaunch & EM.C(19989)
+                ' The message lists INPathAndNameOfThingToLaunch first and INProgToLaunch second.
+                sBmMessage = EM.C(45194) & INPathAndNameOfThingToLaunch & EM.C(19989)
+                sFName = EM.C(45766) & INProgToLaunch & EM.C(19989)
                 exc = objException.ToString
 
                 MessageBox.Show(sBmMessage & sFName & exc, sCaption)
