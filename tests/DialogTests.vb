@@ -2,7 +2,7 @@ Imports A
 Imports Telsavex.mc.mcDlgs
 
 ''' <summary>
-''' The dialogs of issue 6 that can be built here: Tools > Fonts (dlgSampleMultiple) and text frame
+''' The dialogs that can be built here: Tools > Fonts (dlgSampleMultiple) and text frame
 ''' settings BF. The forms on the base form MF (error dialog AF, history SF, search results UF,
 ''' page facts QF, create PF) can't be built while the hidden string table is blank: MF's layout,
 ''' RibbonLook.mcSetup, loads its strip image under a blank name and stops on its Height.

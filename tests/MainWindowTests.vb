@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports A
 
 ''' <summary>
-''' Issue 4: the main window's parts that can be built without FG. With the hidden string table
+''' The main window's parts that can be built without FG. With the hidden string table
 ''' blank, New FG stops in its colour load and its splitter's button images; VF, JG and JH need the
 ''' FG instance (FG.A), and the tool pane RB needs an article (DC), which can't be built: those jobs
 ''' have no test here.

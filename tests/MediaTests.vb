@@ -2,7 +2,7 @@ Imports System.Xml
 Imports A
 
 ''' <summary>
-''' Issue 7, jobs 3 and 4: the module panel's strip and panels and the media boxes (picture, Flash,
+''' The module panel's strip and panels and the media boxes (picture, Flash,
 ''' molecule viewer, slide show). The hidden strings are blank, so every XPath and attribute key
 ''' the module XML needs is empty: the tests drive each part from the point where that XML has been
 ''' read. Without an FG instance (FG.A), the captions of JD and HD and the voice (LD) can't run.
