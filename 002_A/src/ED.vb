@@ -322,12 +322,10 @@ Public Class ED
 	End Sub
 
 	Private Sub CBoxStyle_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBoxStyle.SelectedIndexChanged
-		Dim box As ComboBox = sender
 		RaiseEvent OB(Me)
 	End Sub
 
 	Private Sub CBoxColor_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBoxColor.SelectedIndexChanged
-		Dim box As ComboBox = sender
 		RaiseEvent PB(Me)
 	End Sub
 #End Region

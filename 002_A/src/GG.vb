@@ -75,7 +75,7 @@ Public Class GG
             F2 = New FileStream(sname, FileMode.Create, FileAccess.Write)
             last = CInt(F1.Length - 1)
             ReDim bArr(last)
-            Dim nRead As Integer = F1.Read(bArr, 0, bArr.Length)
+            F1.Read(bArr, 0, bArr.Length)
             bArr(0) = Convert.ToByte(chr0)
             bArr(1) = Convert.ToByte(chr1)
             F2.Write(bArr, 0, bArr.Length)

@@ -190,10 +190,9 @@ Imports System.Web
 
 		End Try
 		If (bConvertedString) Then
-			Dim b As System.Text.StringBuilder
 			' StringBuilder.Replace changes sbHtml in place, so the reload below sees the
 			' unescaped text.
-			b = sbHtml.Replace("&amp;", "&")
+			sbHtml.Replace("&amp;", "&")
 		End If
 
 		LoadDocument(sbHtml.ToString)

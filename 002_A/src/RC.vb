@@ -416,7 +416,7 @@ Public Class DatasetItemCollection
             Next k
             ' All old item nodes are removed first, so the saved order is exactly the list order.
             For Each oldNode As System.Xml.XmlNode In oldArray
-                Dim Helper As System.Xml.XmlNode = root.RemoveChild(oldNode)
+                root.RemoveChild(oldNode)
             Next oldNode
             For Each item As DatasetItem In Me
                 Dim G As System.Xml.XmlElement = Me._document.CreateElement(OH.MB)

@@ -186,8 +186,7 @@ Inherits System.Windows.Forms.UserControl
     Me.S.Items.Clear()
     Dim i As Integer
     For i = 0 To lastIndex
-      Dim itemIndex As Integer
-      itemIndex = Me.S.Items.Add(colorNames(i))
+      Me.S.Items.Add(colorNames(i))
     Next i
   End Sub
 

@@ -229,7 +229,7 @@ Public Class YB
                         ' tag.
                         itemTocSubCategory.Tag = sTocCategoryTitle + mccConst.C_TOC_NODE_PATH_SEPARATOR + _
                                                  sTocSubCategoryHyperlink
-                        Dim NewItem As Integer = itemTocCategoryParent.Items.Add(itemTocSubCategory)
+                        itemTocCategoryParent.Items.Add(itemTocSubCategory)
                         ' Each entry gets its own handler. Detach_Handle_MenuItem removes these
                         ' handlers by walking the same popups.
                         AddHandler itemTocSubCategory.Click, AddressOf Me.Do_FileChapter
