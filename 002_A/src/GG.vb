@@ -94,12 +94,12 @@ Public Class GG
 
 
     ''' <summary>
-    ''' Archives file A with a password derived from C. A blank or all-space C stops the method
-    ''' before anything on disk is touched.
+    ''' Archives filePath with a password derived from password. A blank or all-space password stops
+    ''' the method before anything on disk is touched.
     ''' </summary>
-    Public Shared Sub U(ByVal A As String, ByVal C As String)
-        If C.Trim.Length = 0 Then
-            SetError(EM.C(44092) & A)
+    Public Shared Sub U(ByVal filePath As String, ByVal password As String)
+        If password.Trim.Length = 0 Then
+            SetError(EM.C(44092) & filePath)
             Exit Sub
         End If
 
@@ -110,12 +110,12 @@ Public Class GG
 
         ' These four flags decide both the large-file shortcut below and the final extension
         ' chosen after archiving.
-        bGG = Path.GetExtension(A).ToLower = EM.C(25453)
-        bZip = Path.GetExtension(A).ToLower = EM.C(44123)
-        bCreateNew = Path.GetExtension(A).ToLower = EM.C(44132)
-        bZipper = Path.GetExtension(A).ToLower = EM.C(12553)
+        bGG = Path.GetExtension(filePath).ToLower = EM.C(25453)
+        bZip = Path.GetExtension(filePath).ToLower = EM.C(44123)
+        bCreateNew = Path.GetExtension(filePath).ToLower = EM.C(44132)
+        bZipper = Path.GetExtension(filePath).ToLower = EM.C(12553)
 
-        zipFile = New Xceed.FileSystem.DiskFile(A)
+        zipFile = New Xceed.FileSystem.DiskFile(filePath)
 
         Dim thisChar As Char
         Dim sEncZipName, sCharPwd, EncPwd As String
@@ -127,34 +127,34 @@ Public Class GG
         If zipFile.Exists Then
             lSize = zipFile.Size
             If bCreateNew And lSize > lSizeChunk Then
-                sNewName = System.IO.Path.ChangeExtension(A, EM.C(19925))
+                sNewName = System.IO.Path.ChangeExtension(filePath, EM.C(19925))
 
                 ' The source is passed to YC with the new name and no archive is built; the status
                 ' names the new file.
-                Telsavex.mc.mcGlobals.cmcFiles.YC(A, sNewName)
+                Telsavex.mc.mcGlobals.cmcFiles.YC(filePath, sNewName)
                 SetError(sNewName & EM.C(44141))
                 Exit Sub
             End If
 
             If bZipper And lSize > lSizeChunk Then
-                sNewName = System.IO.Path.ChangeExtension(A, EM.C(12535))
+                sNewName = System.IO.Path.ChangeExtension(filePath, EM.C(12535))
 
-                Telsavex.mc.mcGlobals.cmcFiles.YC(A, sNewName)
+                Telsavex.mc.mcGlobals.cmcFiles.YC(filePath, sNewName)
                 SetError(sNewName & EM.C(44141))
                 Exit Sub
             End If
         End If
 
-        ' The archive is first written beside A under this name, then copied to its final name by
-        ' fileRename.
-        sEncZipName = System.IO.Path.ChangeExtension(A, EM.C(44184))
+        ' The archive is first written beside filePath under this name, then copied to its final
+        ' name by fileRename.
+        sEncZipName = System.IO.Path.ChangeExtension(filePath, EM.C(44184))
 
         sCharPwd = ""
         cCapA = 32
-        ' The password is C followed by a copy of C in which a to z are shifted down 32 code
-        ' points to upper case, and other characters are kept. For example, C = "ab1" gives
+        ' The password is password followed by a copy of it in which a to z are shifted down 32
+        ' code points to upper case, and other characters are kept. For example, "ab1" gives
         ' "ab1AB1". OpenZipStream builds the same string, so the two loops must stay identical.
-        For Each thisChar In C
+        For Each thisChar In password
             chr2 = AscW(thisChar)
             If chr2 >= 97 And chr2 <= 122 Then
                 ' lower case a-z only
@@ -164,7 +164,7 @@ Public Class GG
             End If
         Next
 
-        EncPwd = C & sCharPwd
+        EncPwd = password & sCharPwd
 
         zipArchive = Nothing
 
@@ -198,7 +198,7 @@ Public Class GG
             zipArchive.DefaultEncryptionPassword = EncPwd
 
             Try
-                Dim clsFile As New Xceed.FileSystem.DiskFile(A)
+                Dim clsFile As New Xceed.FileSystem.DiskFile(filePath)
                 ' Exit Sub here still runs the Finally, so the empty archive is closed; no status
                 ' is set in that case.
                 If clsFile.Exists = False Then
@@ -214,7 +214,7 @@ Public Class GG
                 zipArchive.EndUpdate(GG.zEvents, Nothing)
             End Try
 
-            SetError(A & EM.C(44193))
+            SetError(filePath & EM.C(44193))
         Catch ex As Exception
             SetError(ex.Message)
             Exit Sub
@@ -252,25 +252,25 @@ Public Class GG
 
 
     ''' <summary>
-    ''' Decrypts archive A with password D and writes the content to file C. When OpenZipStream
-    ''' declines a large file, it returns the archive path through C, so the status then names that
-    ''' file.
+    ''' Decrypts the archive of filePath with password and writes the content to outputPath. When
+    ''' OpenZipStream declines a large file, it returns the archive path through outputPath, so the
+    ''' status then names that file.
     ''' </summary>
-    Public Shared Sub V(ByVal A As String, ByRef C As String, ByVal D As String)
+    Public Shared Sub V(ByVal filePath As String, ByRef outputPath As String, ByVal password As String)
         Dim n2 As Integer = 0
         Dim ms As MemoryStream
         Dim num As Integer
         Dim nfs As FileStream = Nothing
         Try
-            ms = OpenZipStream(A, D, C, n2)
+            ms = OpenZipStream(filePath, password, outputPath, n2)
             ' n2 is the archive length minus one. A Nothing result below the threshold makes
-            ' ms.Length throw, so that case ends in the Catch with C cleared.
+            ' ms.Length throw, so that case ends in the Catch with outputPath cleared.
             If ms Is Nothing And n2 >= lSizeChunk Then 'WHERE N2 = SIZE OF THE ARCHIVE
-                SetError(C & EM.C(44236))
+                SetError(outputPath & EM.C(44236))
                 Exit Sub
             End If
             num = CInt(ms.Length)
-            nfs = New FileStream(C, FileMode.Create)
+            nfs = New FileStream(outputPath, FileMode.Create)
             ' Bytes are copied one at a time. ms is a fresh MemoryStream at position 0, so the
             ' loop reads all of it.
             For i1 As Integer = 0 To num - 1
@@ -279,34 +279,35 @@ Public Class GG
             nfs.Close()
             ms.Close()
             ms = Nothing
-            SetError(C & EM.C(44265))
+            SetError(outputPath & EM.C(44265))
         Catch ex As Exception
             Try
                 If nfs IsNot Nothing Then nfs.Close()
             Catch
             End Try
             SetError(EM.C(44083) & ex.Message & EM.C(9740) & ex.StackTrace)
-            C = ""
+            outputPath = ""
         End Try
     End Sub
 
 
     ''' <summary>
-    ''' Decrypts archive A with password C and parses the content as XML. Any failure returns
-    ''' Nothing with the message in the status, including a Nothing stream, which makes Load throw.
+    ''' Decrypts the archive of filePath with password and parses the content as XML. Any failure
+    ''' returns Nothing with the message in the status, including a Nothing stream, which makes Load
+    ''' throw.
     ''' </summary>
-    Public Shared Function W(ByVal A As String, ByVal C As String) As XmlDocument
+    Public Shared Function W(ByVal filePath As String, ByVal password As String) As XmlDocument
         Dim n2 As Integer
         Dim r As XmlDocument
         Dim newZipName As String = ""
         n2 = 0
         Try
-            Dim ms As MemoryStream = OpenZipStream(A, C, newZipName, n2)
+            Dim ms As MemoryStream = OpenZipStream(filePath, password, newZipName, n2)
             Dim doc As New XmlDocument
             ' With no resolver, external DTDs and entities named in the document are not fetched.
             doc.XmlResolver = Nothing
             doc.Load(ms)
-            SetError(EM.C(44312) & A & EM.C(44325))
+            SetError(EM.C(44312) & filePath & EM.C(44325))
             ms.Close()
             ms = Nothing
             r = doc
@@ -320,16 +321,16 @@ Public Class GG
 
 
     ''' <summary>
-    ''' Returns the decrypted content of A as a MemoryStream at position 0, which the caller must
-    ''' close. On success C is cleared after the status is set, while a declined large file leaves C
-    ''' holding the archive path.
+    ''' Returns the decrypted content of filePath as a MemoryStream at position 0, which the caller
+    ''' must close. On success declinedPath is cleared after the status is set, while a declined
+    ''' large file leaves it holding the archive path.
     ''' </summary>
-    Public Shared Function Y(ByVal A As String, ByRef C As String, ByVal D As String) As Stream
+    Public Shared Function Y(ByVal filePath As String, ByRef declinedPath As String, ByVal password As String) As Stream
         Dim n2 As Integer = 0
         Try
-            Dim ms As MemoryStream = OpenZipStream(A, D, C, n2)
+            Dim ms As MemoryStream = OpenZipStream(filePath, password, declinedPath, n2)
             If ms Is Nothing And n2 >= lSizeChunk Then
-                SetError(C & EM.C(44236))
+                SetError(declinedPath & EM.C(44236))
                 Y = ms
                 Exit Function
             End If
@@ -337,12 +338,12 @@ Public Class GG
                 Y = ms
                 Exit Function
             End If
-            SetError(C & EM.C(44265))
-            C = ""
+            SetError(declinedPath & EM.C(44265))
+            declinedPath = ""
             Y = ms
         Catch e As Exception
             SetError(EM.C(44385) & e.Message & EM.C(9740) & e.StackTrace)
-            C = ""
+            declinedPath = ""
             Y = Nothing
             Exit Function
         End Try
@@ -350,15 +351,15 @@ Public Class GG
 
 
     ''' <summary>
-    ''' Reads the archive file for A, restores the Zip signature and decrypts its entry with a
-    ''' password derived from C. E receives the file length minus one. D is set to the archive path
-    ''' only when a large file is declined, and to an empty string on failure.
+    ''' Reads the archive file for filePath, restores the Zip signature and decrypts its entry with a
+    ''' password derived from password. lastIndex receives the file length minus one. declinedPath is
+    ''' set to the archive path only when a large file is declined, and to an empty string on failure.
     ''' </summary>
-    Private Shared Function OpenZipStream(ByVal A As String, ByVal C As String, ByRef D As String, ByRef E As Integer) As MemoryStream
+    Private Shared Function OpenZipStream(ByVal filePath As String, ByVal password As String, ByRef declinedPath As String, ByRef lastIndex As Integer) As MemoryStream
 
-        E = 0
+        lastIndex = 0
 
-        If A.Length = 0 Then
+        If filePath.Length = 0 Then
             SetError(EM.C(44402))
             OpenZipStream = Nothing
             Exit Function
@@ -384,14 +385,14 @@ Public Class GG
         Dim chr0, chr1 As Char
 
         Try
-            bZpo = Path.GetExtension(A).ToLower = EM.C(25453)
-            bZpr = Path.GetExtension(A).ToLower = EM.C(44132)
-            bZip = Path.GetExtension(A).ToLower = EM.C(44123)
-            bZipper = Path.GetExtension(A).ToLower = EM.C(12553)
+            bZpo = Path.GetExtension(filePath).ToLower = EM.C(25453)
+            bZpr = Path.GetExtension(filePath).ToLower = EM.C(44132)
+            bZip = Path.GetExtension(filePath).ToLower = EM.C(44123)
+            bZipper = Path.GetExtension(filePath).ToLower = EM.C(12553)
 
-            ' The path read is A with its extension replaced, by EM.C(14210) unless a flag picks
-            ' another; this mirrors the names U gives its output.
-            sZipName = Path.ChangeExtension(A, EM.C(14210))
+            ' The path read is filePath with its extension replaced, by EM.C(14210) unless a flag
+            ' picks another; this mirrors the names U gives its output.
+            sZipName = Path.ChangeExtension(filePath, EM.C(14210))
             If bZpr Then
                 sZipName = System.IO.Path.ChangeExtension(sZipName, EM.C(19925))
             End If
@@ -408,11 +409,11 @@ Public Class GG
             fs = New FileStream(sZipName, FileMode.Open, FileAccess.Read)
             ' kk is the last index, so a 10-byte file gives kk = 9 and a 10-slot array below.
             kk = CInt(fs.Length - 1)
-            E = kk
+            lastIndex = kk
 
             If bZpr And kk >= lSizeChunk Then
                 fs.Close()
-                D = sZipName
+                declinedPath = sZipName
                 SetError(sZipName & EM.C(44236))
                 OpenZipStream = Nothing
                 Exit Function
@@ -420,7 +421,7 @@ Public Class GG
 
             If bZipper And kk >= lSizeChunk Then
                 fs.Close()
-                D = sZipName
+                declinedPath = sZipName
                 SetError(sZipName & EM.C(44236))
                 OpenZipStream = Nothing
                 Exit Function
@@ -450,7 +451,7 @@ Public Class GG
             charPwd = ""
             cCapA = 32
             ' Same derivation as in U; any difference here would leave every archive unreadable.
-            For Each thisChar In C
+            For Each thisChar In password
                 j = AscW(thisChar)
                 If j >= 97 And j <= 122 Then
                     ' lower case a-z only
@@ -459,18 +460,18 @@ Public Class GG
                     charPwd = charPwd & thisChar
                 End If
             Next
-            Ppassword = C & charPwd
+            Ppassword = password & charPwd
 
             ' Only the file name is kept, because that is the name the entry was stored under when
             ' U copied the file in.
-            A = Path.GetFileName(A)
+            filePath = Path.GetFileName(filePath)
 
             stm = New MemoryStream(bzipb)
             sf = New StreamFile(stm)
 
-            ' The in-memory bytes are opened as an archive, and the entry named A is looked up
-            ' inside it.
-            af = New Xceed.Zip.ZippedFile(sf, A)
+            ' The in-memory bytes are opened as an archive, and the entry named filePath is looked
+            ' up inside it.
+            af = New Xceed.Zip.ZippedFile(sf, filePath)
 
             If bUnnamed Then
                 ' bUnnamed is always True, so the password is always passed.
@@ -493,11 +494,11 @@ Public Class GG
             SetError(sZipName & EM.C(44265))
             B = ms
         Catch ex As Exception
-            ' D is cleared so that V and Y return an empty name after a failure here.
+            ' declinedPath is cleared so that V and Y return an empty name after a failure here.
             If stm2 IsNot Nothing Then stm2.Close()
             If fs IsNot Nothing Then fs.Close()
             SetError(EM.C(44481) & ex.Message & EM.C(9740) & ex.StackTrace)
-            D = ""
+            declinedPath = ""
             B = Nothing
         End Try
         OpenZipStream = B
