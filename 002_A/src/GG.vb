@@ -329,12 +329,8 @@ Public Class GG
         Dim n2 As Integer = 0
         Try
             Dim ms As MemoryStream = OpenZipStream(filePath, password, declinedPath, n2)
-            If ms Is Nothing And n2 >= lSizeChunk Then
-                SetError(declinedPath & EM.C(44236))
-                Y = ms
-                Exit Function
-            End If
             If ms Is Nothing Then
+                If n2 >= lSizeChunk Then SetError(declinedPath & EM.C(44236))
                 Y = ms
                 Exit Function
             End If
