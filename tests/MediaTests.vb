@@ -67,11 +67,14 @@ Public Class MediaTests
     End Sub
 
     <Fact>
-    Public Sub MoleculeViewer_FillsItsBoxWithoutASourceSize()
+    Public Sub MoleculeViewer_FillsItsBoxWithoutASourceSizeAndColoursChainsFromItsList()
         Dim viewer As New HD With {.Size = New Size(300, 200)}
         Assert.Equal(New Rectangle(QG.A, QG.A, 300 - 2 * QG.A, 200 - 2 * QG.A), viewer.myM.Bounds)
         viewer.Size = New Size(400, 100)
         Assert.Equal(New Rectangle(QG.A, QG.A, 400 - 2 * QG.A, 100 - 2 * QG.A), viewer.myM.Bounds)
+        ' Every chain selection yields RA here, so the molecule has more chains than the list.
+        viewer.myM.SetObjectProperty("RA", "1")
+        viewer.ApplyCPK(Node("<c>red,rgb00FF00</c>"), OH.NH.A)
     End Sub
 
     <Fact>

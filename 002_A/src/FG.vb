@@ -2780,7 +2780,9 @@ Public Class FG
         If (Not success) Then
             success = Me.GoPrevious()
 
-            Dim bSuccess As Boolean = Me.GoLastPage()
+            If (success) Then
+                Dim bSuccess As Boolean = Me.GoLastPage()
+            End If
 
         End If
 

@@ -458,12 +458,12 @@ Partial Public Class HD
 
                         ' j starts at 0, so the first chain selected is CHAIN=0. The loop
                         ' stops at the first chain number whose selection yields an empty RA
-                        ' property.
+                        ' property, or at the end of the list.
                         myM.SelectFromSpec("CHAIN=" & j)
 
-                        ' Entry j of the list colours chain j. A list shorter than the number
-                        ' of chains makes myItems(j) throw IndexOutOfRangeException.
-                        While (myM.GetObjectProperty("RA").Length >= 1)
+                        ' Entry j of the list colours chain j. Chains past the end of a shorter
+                        ' list keep their colour.
+                        While (j < myItems.Length AndAlso myM.GetObjectProperty("RA").Length >= 1)
 
                             ' process list of passed in colours, one per chain
                             myItem = myItems(j)

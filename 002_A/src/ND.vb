@@ -1217,12 +1217,15 @@ Public Class ND
 
         bOr = bCommonTag Or bNormalHeads
         If (bOr) Then
-            ' This wait has no iteration limit. It loops until ReadyState equals EM.C(17341).
-            While Me.ReadyState <> EM.C(17341)
+            ' This wait loops until ReadyState equals EM.C(17341), or gives up after 1,000,000 passes
+            ' and goes on with the page as it stands.
+            Dim iLoopCounter As Integer = 0
+            While Me.ReadyState <> EM.C(17341) And iLoopCounter < 1000000
                 If (m_bInterceptPopup) Then
                 Else
                     Application.DoEvents()
                 End If
+                iLoopCounter += 1
             End While
 
             ' If any looked-up element is missing, the calls below throw. That exception, and

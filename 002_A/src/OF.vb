@@ -441,8 +441,8 @@ Public Class [OF]
     End Sub
 
     ''' <summary>
-    ''' Returns while either guard is set. Otherwise it opens the chosen file first and applies its
-    ''' read-only state second.
+    ''' Returns while either guard is set. Otherwise it applies the chosen file's read-only state
+    ''' first, so the buttons are laid out with it when the file is opened.
     ''' </summary>
     Private Sub ComboBoxChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles myCtrlSelectCurrent.SelectedIndexChanged
         If (m_PreventCurrentFileListRecurs) Then Exit Sub
@@ -451,8 +451,8 @@ Public Class [OF]
         Dim lCombo As ComboBox = CType(sender, ComboBox)
         Dim itm As cmcFiles.smcUserFile = CType(lCombo.SelectedItem, cmcFiles.smcUserFile)
 
-        NewPageCollOpen(itm)
         SetReadOnlyDim(itm)
+        NewPageCollOpen(itm)
     End Sub
 
     Private Sub OpenInfoBtnClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles myCtrlOpenInfo.Click
@@ -476,8 +476,8 @@ Public Class [OF]
             Dim l_Prompt As String = l_Dlg_CreateLibrary.getTitle()
             Dim l_readonly As Boolean = cmcFiles.OC(l_Path)
             Dim itm As cmcFiles.smcUserFile = New cmcFiles.smcUserFile(l_Path, l_Prompt, l_readonly)
-            NewPageCollOpen(itm)
             SetReadOnlyDim(itm)
+            NewPageCollOpen(itm)
             NewListOpen()
         End If
 
